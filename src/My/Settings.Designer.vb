@@ -33,6 +33,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+        
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://localhost/swimmy/")>  _
+        Public ReadOnly Property DownloadURL() As String
+            Get
+                Return CType(Me("DownloadURL"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
