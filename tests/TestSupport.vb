@@ -1,0 +1,78 @@
+Imports System.Reflection
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' 試験の下ごしらえ：Data.mdb から試験用の大会を作って開き、出てくるモーダル画面を順に操作する。
+''' </summary>
+Friend Module TestSupport
+
+    ''' <summary>
+    ''' 一時フォルダを DATABASE_PATH にして Data.mdb を写した大会を開いた状態にする（大会ファイルのパスを返す）。
+    ''' </summary>
+    Function NewMeet(Optional name As String = "試験大会") As String
+        Dim dir As String = Path.Combine(Path.GetTempPath(), "swimmy-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dir)
+        Swimmy.ModuleMain.DATABASE_PATH = dir
+        Dim file As String = Path.Combine(dir, name & ".mdb")
+        IO.File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data.mdb"), file)
+        Swimmy.ModuleMain.PROVIDER = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & file
+        Swimmy.ModuleMain.strFilePath = file
+        Swimmy.ModuleMain.strFileCompName = name
+        Return file
+    End Function
+
+    Private ReadOnly handlers As New Queue(Of Action(Of Form))
+    Private ReadOnly seen As New HashSet(Of Form)
+    Private timer As Timer
+    Private timerThread As Threading.Thread
+
+    ''' <summary>モーダル画面を閉じずに拾った順に記録する（メッセージボックスの題名など）</summary>
+    Public ReadOnly ModalTitles As New List(Of String)
+
+    ''' <summary>
+    ''' 次に開くモーダル画面（ShowDialog、MessageBox）を順に actions に渡す。渡す先のない画面は閉じる。
+    ''' </summary>
+    Sub OnModal(ParamArray actions() As Action(Of Form))
+        For Each a In actions
+            handlers.Enqueue(a)
+        Next
+        ' タイマーは作ったスレッドのメッセージループでしか動かないので、試験のスレッドごとに作る
+        If timerThread IsNot Threading.Thread.CurrentThread Then
+            If timer IsNot Nothing Then timer.Dispose()
+            timerThread = Threading.Thread.CurrentThread
+            timer = New Timer With {.Interval = 50}
+            AddHandler timer.Tick, AddressOf Tick
+            timer.Start()
+        End If
+    End Sub
+
+    Private Sub Tick(sender As Object, e As EventArgs)
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
+            If f.Modal AndAlso f.Visible AndAlso Not seen.Contains(f) Then
+                seen.Add(f)
+                ModalTitles.Add(f.Text)
+                If handlers.Count > 0 Then
+                    handlers.Dequeue()(f)
+                Else
+                    f.Close()
+                End If
+            End If
+        Next
+    End Sub
+
+    ''' <summary>画面の Private なイベント処理などを呼ぶ</summary>
+    Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
+        Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
+    End Function
+
+    ''' <summary>条件が満たされるまでメッセージを回して待つ（作業スレッドを使う画面用）</summary>
+    Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 30)
+        Dim limit As Date = Now.AddSeconds(seconds)
+        Do Until condition() OrElse Now > limit
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+    End Sub
+
+End Module
