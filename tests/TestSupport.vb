@@ -22,6 +22,17 @@ Friend Module TestSupport
         Return file
     End Function
 
+    ''' <summary>
+    ''' 試験用の大会（tests/Meet.sql：新規作成の画面で作り、申込を入れた大会を書き出したもの）を開いた状態にする。
+    ''' </summary>
+    Function OpenSampleMeet() As String
+        Dim file As String = NewMeet()
+        IO.File.Delete(file)
+        Dim info As New ProcessStartInfo("sqlite3", """" & file & """ "".read '" & Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Meet.sql") & "'""") With {.UseShellExecute = False}
+        Process.Start(info).WaitForExit()
+        Return file
+    End Function
+
     Private ReadOnly handlers As New Queue(Of Action(Of Form))
     Private ReadOnly seen As New HashSet(Of Form)
     Private timer As Timer
