@@ -515,7 +515,7 @@ Module ModuleSQL
         strSQL = "TRANSFORM SUM(R.得点) SELECT TRUE AS C, R.所属ID, T.所属, 男女総合, 女子総合, 男子総合, 日付, 100 AS 順位 "
         ' Team rows credit their points to the 所属ID held in 選手ID; the comma join with 大会マスタ
         ' supplies 日付2.
-        strSQL &= "FROM (((((SELECT 得点, IIF(ST2.団体, R.選手ID, 所属ID) AS 所属ID, E.プログラムNO, M.日付2 AS 日付 FROM (((((SELECT * FROM 記録DB R, 大会マスタ M) R LEFT JOIN 競技DB E ON E.競技ID = R.競技ID) "
+        strSQL &= "FROM (((((SELECT 得点, IIF(ST2.団体, R.選手ID, 所属ID) AS 所属ID, E.プログラムNO, R.日付2 AS 日付 FROM (((((SELECT * FROM 記録DB R, 大会マスタ M) R LEFT JOIN 競技DB E ON E.競技ID = R.競技ID) "
         strSQL &= "LEFT JOIN 種目マスタ ST1 ON ST1.種目ID = E.種目ID) LEFT JOIN 泳法マスタ ST2 ON ST2.泳法ID = ST1.泳法ID) LEFT JOIN 選手マスタ S ON R.選手ID = S.選手ID)) R "
         ' The right join keeps every group, including those with no points.
         strSQL &= "RIGHT JOIN 所属マスタ T ON T.所属ID = R.所属ID) "

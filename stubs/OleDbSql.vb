@@ -35,8 +35,8 @@ Namespace Global.System.Data.OleDb
 
         Friend Shared Function Run(cmd As OleDbCommand, asTable As Boolean) As Object
             Dim cn = cmd.Connection.Db
-            Dim pivot As Integer = -1
-            Dim sql = Translate(cmd.CommandText, cn, pivot)
+            Dim pivot As Integer = -1, bools As New HashSet(Of String)
+            Dim sql = Translate(cmd.CommandText, cn, pivot, bools)
             Using c As New SqliteCommand(sql, cn)
                 If cmd.Connection.Tx IsNot Nothing Then c.Transaction = cmd.Connection.Tx.Tx
                 For i = 0 To cmd.Parameters.Count - 1
@@ -44,7 +44,7 @@ Namespace Global.System.Data.OleDb
                 Next
                 If Not asTable Then Return c.ExecuteNonQuery()
                 Using r = c.ExecuteReader()
-                    Return Fill(r, pivot)
+                    Return Fill(r, pivot, bools)
                 End Using
             End Using
         End Function
@@ -61,7 +61,8 @@ Namespace Global.System.Data.OleDb
         ' Result columns are typed from the declared column type (BIT, DATETIME, INTEGER, DOUBLE, TEXT),
         ' expressions from their values. Crosstab columns (from index pivot up to the hidden __pt column)
         ' share one type: from all their values, or the declared type of the TRANSFORM value when all are NULL.
-        Private Shared Function Fill(r As SqliteDataReader, pivot As Integer) As DataTable
+        ' Columns named in bools (TRUE AS C) are Boolean.
+        Private Shared Function Fill(r As SqliteDataReader, pivot As Integer, bools As HashSet(Of String)) As DataTable
             Dim n = r.FieldCount
             Dim names = Enumerable.Range(0, n).Select(Function(i) r.GetName(i)).ToArray()
             Dim decl = Enumerable.Range(0, n).Select(Function(i) r.GetDataTypeName(i)).ToArray()
@@ -81,6 +82,8 @@ Namespace Global.System.Data.OleDb
                 If pivot >= 0 AndAlso i >= pivot Then
                     types(i) = ColType("", rows.SelectMany(Function(v) v.Skip(pivot)))
                     If types(i) Is GetType(Object) Then types(i) = ColType(decl(n - 1), {})
+                ElseIf bools.Contains(names(i)) Then
+                    types(i) = GetType(Boolean)
                 Else
                     types(i) = ColType(decl(i), rows.Select(Function(v) v(col)))
                 End If
@@ -142,13 +145,22 @@ Namespace Global.System.Data.OleDb
 
         ' ---- Access SQL -> SQLite ----
 
-        ' pivot returns the index of the first crosstab column (-1 when not a TRANSFORM).
-        Friend Shared Function Translate(sql As String, cn As SqliteConnection, ByRef pivot As Integer) As String
+        ' pivot returns the index of the first crosstab column (-1 when not a TRANSFORM); bools gets the names of
+        ' columns that are TRUE/FALSE or IIF(x, TRUE|FALSE, TRUE|FALSE), which Jet gives as Yes/No.
+        Friend Shared Function Translate(sql As String, cn As SqliteConnection, ByRef pivot As Integer, bools As HashSet(Of String)) As String
             Dim L = Lex(sql)
             While L.Count > 0 AndAlso L(L.Count - 1).T = ";"
                 L.RemoveAt(L.Count - 1)
             End While
             Dim p = 0
+            For i = 1 To L.Count - 3
+                Dim e = If(IsBool(L(i)), i, -1)
+                If Up(L(i)) = "IIF" AndAlso L(i + 1).T = "(" Then
+                    Dim a = Split0(L, i + 2, Match(L, i + 1), ",")
+                    If a.Count = 3 AndAlso a(1).Count = 1 AndAlso IsBool(a(1)(0)) AndAlso a(2).Count = 1 AndAlso IsBool(a(2)(0)) Then e = Match(L, i + 1)
+                End If
+                If e >= 0 AndAlso e + 2 < L.Count AndAlso Up(L(e + 1)) = "AS" AndAlso (L(i - 1).T = "," OrElse Up(L(i - 1)) = "SELECT") Then bools.Add(L(e + 2).T.Trim("["c, "]"c))
+            Next
             For i = L.Count - 1 To 0 Step -1
                 Dim t = L(i)
                 If t.K = "w"c Then
@@ -355,6 +367,10 @@ Namespace Global.System.Data.OleDb
             Return Char.IsLetterOrDigit(c) OrElse c = "_"c OrElse c = "@"c OrElse (AscW(c) > 127 AndAlso Not Char.IsWhiteSpace(c))
         End Function
 
+        Private Shared Function IsBool(t As Tk) As Boolean
+            Return Up(t) = "TRUE" OrElse Up(t) = "FALSE"
+        End Function
+
         Private Shared Function Up(t As Tk) As String
             Return If(t.K = "w"c, t.T.ToUpperInvariant(), "")
         End Function
@@ -462,9 +478,16 @@ Namespace Global.System.Data.OleDb
         Friend Class AccCat
             Inherits SqliteFunction
             Public Overrides Function Invoke(args() As Object) As Object
-                Return String.Concat(args.Select(Function(a) AccText(a)))
+                Return String.Concat(args.Select(Function(a) If(TypeOf a Is String AndAlso IsIsoDate(CStr(a)), DateText(CStr(a)), AccText(a))))
             End Function
         End Class
+
+        ' Jet's text for a date (its CStr, Japanese regional settings): 2013/05/10, 9:30:00, 2013/05/10 9:30:00
+        Private Shared Function DateText(s As String) As String
+            Dim d = Date.ParseExact(s, "yyyy-MM-dd HH:mm:ss", CultureInfo.InvariantCulture)
+            If d.Date = New Date(1899, 12, 30) Then Return d.ToString("H:mm:ss", CultureInfo.InvariantCulture)
+            Return d.ToString(If(d.TimeOfDay = TimeSpan.Zero, "yyyy/MM/dd", "yyyy/MM/dd H:mm:ss"), CultureInfo.InvariantCulture)
+        End Function
 
         <SqliteFunctionAttribute(Name:="ACC_FORMAT", Arguments:=2, FuncType:=FunctionType.Scalar)>
         Friend Class AccFormat
