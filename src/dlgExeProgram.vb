@@ -273,7 +273,7 @@ Public Class dlgExeProgram
                         ElseIf drDefault("プログラムオーダーID") = 3 Then
                             drWk = dtEntry.Select("性別ID = " & drDefault("性別ID"))
                         ElseIf drDefault("プログラムオーダーID") = 4 Then
-                            drWk = dtEntry.Select("記録 IS NOT NULL")
+                            drWk = dtEntry.Select("記録ID <> -1")
                         End If
 
                         If drDefault("レースID") = 3 Then

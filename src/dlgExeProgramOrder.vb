@@ -66,9 +66,7 @@ Public Class dlgExeProgramOrder
             Dim ary() As DataRow, Kumi As Integer, KumiNew As Integer
             For i As Integer = 1 To dgvExeProgramOrder.Rows.Count
                 If Not dgvExeProgramOrder.Rows(i - 1).Cells("C").FormattedValue Then Continue For
-                ' The grid row index is used as the program number, so grid row i-1 must hold
-                ' プログラムNO i; this holds only while program numbers run 1..n without gaps.
-                ary = dt.Select("プログラムNO = " & i)
+                ary = dt.Select("プログラムNO = " & dgvExeProgramOrder.Rows(i - 1).Cells("プログラムNO").Value)
                 Kumi = -1 : KumiNew = 0
                 For j As Integer = 0 To ary.Length - 1
                     ' Rows come sorted by 組, so each new 組 value gets the next number, and -1

@@ -355,13 +355,13 @@ NEXTInsert:
                             If Not IsDBNull(rFinal("クラスID")) Then _
                                 Sql4 = "= " & rFinal("クラスID")
 
-                            ' Group filter by プログラムオーダーID: 1 gender and class, 2 class, 5 gender,
+                            ' Group filter by プログラムオーダーID: 1 gender and class, 2 class, 3 gender,
                             ' 4 everyone.
                             If tFinal.Rows(0)("プログラムオーダーID") = 1 Then
                                 Sql3 = "性別ID = " & rFinal("性別ID") & " AND クラスID " & Sql4
                             ElseIf tFinal.Rows(0)("プログラムオーダーID") = 2 Then
                                 Sql3 = "クラスID " & Sql4
-                            ElseIf tFinal.Rows(0)("プログラムオーダーID") = 5 Then
+                            ElseIf tFinal.Rows(0)("プログラムオーダーID") = 3 Then
                                 Sql3 = "性別ID = " & rFinal("性別ID")
                             ElseIf tFinal.Rows(0)("プログラムオーダーID") = 4 Then
                                 Sql3 = "記録ID <> -1"
@@ -382,10 +382,10 @@ NEXTInsert:
                                 ' where 8th and 9th both swam 31.0: "<=" gives 9, "<" gives 7, and
                                 ' the tied pair is left for manual placement.
                                 If rEntry.Length > intLoop Then
-                                    rEntry = tFinalEntry.Select("性別ID = " & rFinal("性別ID") & " AND クラスID " & Sql4 & " AND 記録 <= " & rEntry(intLoop - 1).Item("記録"), "記録")
+                                    rEntry = tFinalEntry.Select(Sql3 & " AND 記録 <= " & rEntry(intLoop - 1).Item("記録"), "記録")
 
                                     If rEntry.Length > intLoop Then
-                                        rEntry = tFinalEntry.Select("性別ID = " & rFinal("性別ID") & " AND クラスID " & Sql4 & " AND 記録 < " & rEntry(intLoop - 1).Item("記録"), "記録")
+                                        rEntry = tFinalEntry.Select(Sql3 & " AND 記録 < " & rEntry(intLoop - 1).Item("記録"), "記録")
 
                                         showAlertMsg = True
                                     End If
@@ -531,10 +531,10 @@ NEXT3:
                         ' Same tie cut as above with iTmp1 places. A tie on the last place drops
                         ' every swimmer with that time and raises the warning.
                         If r4.Length > iTmp1 Then
-                            r4 = t4.Select("性別ID = " & r3("性別ID") & " AND クラスID " & Sql4 & " AND 記録 <= " & r4(iTmp1 - 1).Item("記録"), "記録")
+                            r4 = t4.Select(Sql3 & " AND 記録 <= " & r4(iTmp1 - 1).Item("記録"), "記録")
 
                             If r4.Length > iTmp1 Then
-                                r4 = t4.Select("性別ID = " & r3("性別ID") & " AND クラスID " & Sql4 & " AND 記録 < " & r4(iTmp1 - 1).Item("記録"), "記録")
+                                r4 = t4.Select(Sql3 & " AND 記録 < " & r4(iTmp1 - 1).Item("記録"), "記録")
                                 showAlertMsg = True
                             End If
                         End If

@@ -242,6 +242,8 @@ Public Class dlgPrintPreview
     Private Sub ppcPreview_Click(sender As Object, e As System.EventArgs) Handles ppcPreview.Click
         ' Clicks alternate between doubling and halving Zoom, so two clicks return to the previous
         ' zoom.
+        ' Mono の PrintPreviewControl は AutoZoom 中の倍率を Zoom に入れない（0 のまま）ので、そのときは等倍から
+        If ppcPreview.Zoom <= 0 Then ppcPreview.Zoom = 1
         If ppcPreview.Tag Then
             ppcPreview.Zoom *= 2
         Else

@@ -77,6 +77,8 @@ Public Class dlgSetupStyleDetail
             SQL.Add("DELETE FROM 団体種目DB WHERE 種目ID = " & intID)
 
             objTable = dgvStyleDetail.DataSource
+            ' グリッドで削除した行（RowState = Deleted）を表から除いてから順に書く
+            objTable.AcceptChanges()
 
             For intRow As Integer = 0 To objTable.Rows.Count - 1
                 SQL.Add("INSERT INTO 団体種目DB (種目ID, 順序, 個人種目ID) VALUES (" & intID & ", " & intRow + 1 & ", " & objTable.Rows(intRow)("種目ID") & ")")

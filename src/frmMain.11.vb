@@ -73,7 +73,7 @@ Partial Public Class frmMain
                     ' Moves the existing relay record into this lane and makes it its own parent.
                     ' The statement runs only after the grid row is filled.
                     Dim updateStr As String = "UPDATE 記録DB SET プログラムNO = " & dr("プログラムNO") & ", 組 = " & dr("組") & ", レーン = " & dr("レーン") & ", 親記録ID = " & eventstr & " WHERE 記録ID = " & eventstr
-                    dr("選手ID") = CInt(group) : dr("氏名") = f.cmbGroup.Text
+                    dr("記録ID") = CInt(eventstr) : dr("選手ID") = CInt(group) : dr("氏名") = f.cmbGroup.Text
                     dr("性別ID") = dr1(0)("性別ID") : dr("性別") = dr1(0)("性別")
                     dr("クラスID") = dr1(0)("クラスID") : dr("クラス") = dr1(0)("クラス")
                     dr("種目") = dr1(0)("種目") : dr("競技ID") = dr1(0)("競技ID")

@@ -62,13 +62,14 @@ Partial Public Class frmMain
 
         '組一覧の更新
         _Table = DirectCast(dgvProgramSet.DataSource, BindingSource).DataSource
-        ' A heat of 0 means the event now has no swimmers. Its heat row 組 = 1 is deleted and the
-        ' event's 組数 is set to 0. Otherwise the heat's 出場 count drops by one.
+        ' A heat of 0 means the event now has no swimmers. The emptied heat's row, the only one still
+        ' counting an entrant, is deleted and the event's 組数 drops by one. Otherwise the heat's
+        ' 出場 count drops by one.
         If dgvProgramRace.CurrentRow.Cells("組").Value = 0 Then
-            _Table.Select("プログラムNO = " & dgvProgramRace.CurrentRow.Cells("プログラムNO").Value & " AND 組 = 1")(0).Delete()
+            _Table.Select("プログラムNO = " & dgvProgramRace.CurrentRow.Cells("プログラムNO").Value & " AND 出場 > 0")(0).Delete()
             _Table = dgvProgramEvent.DataSource
             _Rows = _Table.Select("プログラムNO = " & dgvProgramRace.CurrentRow.Cells("プログラムNO").Value)
-            _Rows(0)("組数") = 0
+            _Rows(0)("組数") -= 1
         Else
             With _Table.Select("プログラムNO = " & dgvProgramRace.CurrentRow.Cells("プログラムNO").Value & " AND 組 = " & dgvProgramRace.CurrentRow.Cells("組").Value)(0)
                 .Item("出場") -= 1

@@ -147,7 +147,7 @@ Partial Public Class frmMain
             e.Graphics.FillRectangle(New SolidBrush(e.CellStyle.BackColor), rect)
 
             ' Row 0 shows GR whenever its 記録 cell has text.
-            If e.RowIndex = 0 AndAlso dgvProgramScoreboard.Rows(e.RowIndex).Cells("記録").Value.ToString <> "" Then
+            If e.RowIndex = 0 AndAlso Convert.ToString(dgvProgramScoreboard.Rows(e.RowIndex).Cells("記録").Value) <> "" Then
                 ' GR
                 TextRenderer.DrawText(e.Graphics, "GR", e.CellStyle.Font, rect, p, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
 

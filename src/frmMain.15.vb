@@ -131,7 +131,7 @@ Partial Public Class frmMain
         Next
 
         '「途中記録の入力」チェックがない場合
-        If chkProgramLap.Checked = False Then
+        If chkProgramLap.Checked = False AndAlso distance = 25 Then
             ' Without intermediate input, the rows at 25, 75, 125 and so on are removed. A 100
             ' race at 25 intervals keeps only 50 and 100.
             For i As Integer = 25 To tblLap.Rows(0)("競技距離") Step 50

@@ -46,6 +46,13 @@ Partial Public Class frmMain
             dgv.CurrentRow.Cells("大会記録ID").Value = InsertAndGetIdentity(strSQL)
         End If
 
+        ' 新記録の行（カテゴリ 1）は大会記録IDを持たないので、除外はその種目の大会記録の行（カテゴリ 2）に付ける
+        If dgv.CurrentRow.Cells("カテゴリ").Value = 1 Then
+            For Each drEvent As DataRow In DT.Select("カテゴリ = 2 AND 種目ID = " & DR("種目ID") & " AND 性別ID = " & DR("性別ID") & " AND ISNULL(クラスID, -1) = " & If(DR("クラスID") Is DBNull.Value, -1, DR("クラスID")))
+                dgv.CurrentRow.Cells("大会記録ID").Value = drEvent("大会記録ID")
+            Next
+        End If
+
         ' 大会記録が空の場合
         If dgv.CurrentRow.Cells("大会記録ID").Value Is DBNull.Value Then
             Dim strClass As String = "NULL" : If dgv.CurrentRow.Cells("クラスID").Value.ToString() <> "" Then strClass = dgv.CurrentRow.Cells("クラスID").Value.ToString()
@@ -97,6 +104,8 @@ Partial Public Class frmMain
         ' Each grid row is inserted if it has no record ID, otherwise updated, so every event ends
         ' up with a record row.
         For Each dgr As DataGridViewRow In dgvRecord.Rows
+            ' 新記録の行（カテゴリ 1）は種目の大会記録の行（カテゴリ 2）と重なるので飛ばす
+            If dgr.Cells("カテゴリ").Value = 1 Then Continue For
             If dgr.Cells("大会記録ID").Value Is DBNull.Value Then
                 Dim strClass As String = "NULL" : If dgr.Cells("クラスID").Value.ToString() <> "" Then strClass = dgr.Cells("クラスID").Value.ToString()
                 Dim strSQL As String = "INSERT INTO 大会記録DB (種目ID, 性別ID, クラスID, 無効) VALUES ("

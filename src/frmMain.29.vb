@@ -14,8 +14,8 @@ Partial Public Class frmMain
 
     ''' <summary>
     ''' Exports the winner lists to an .xls file on the desktop. Each row of dgvWinStyle becomes one
-    ''' sheet: row 0 takes every row of dgvWinNew, and each other row takes the dgvWinView rows of
-    ''' its own カテゴリID.
+    ''' sheet: row 0 takes every row of dgvWinNew, 優秀選手 the rows dgvWinMVP shows, and each other
+    ''' row takes the dgvWinView rows of its own カテゴリID.
     ''' </summary>
     Private Sub FileExportWin()
         If dgvWinView.Rows.Count = 0 AndAlso dgvWinNew.Rows.Count = 0 Then
@@ -52,6 +52,11 @@ Partial Public Class frmMain
                 dgvwDGV = Me.dgvWinNew
                 Dim dtDatas As DataTable = CType(dgvwDGV.DataSource, DataTable)
                 drsDatas = dtDatas.Select("")
+            ElseIf dgvwsRow.Cells("カテゴリ").Value = "優秀選手" Then
+                ' 優秀選手は dgvWinView ではなく dgvWinMVP の行を、画面の絞り込みと並びのまま出す
+                dgvwDGV = Me.dgvWinMVP
+                Dim bsDatas As BindingSource = CType(dgvwDGV.DataSource, BindingSource)
+                drsDatas = CType(bsDatas.DataSource, DataTable).Select(bsDatas.Filter, bsDatas.Sort)
             Else
                 dgvwDGV = Me.dgvWinView
                 Dim dtDatas As DataTable = CType(CType(dgvwDGV.DataSource, BindingSource).DataSource, DataTable)
@@ -127,6 +132,8 @@ Partial Public Class frmMain
                     ' dgvWinNew's column widths.
                     If objWorksheet.Name = "大会新記録" Then
                         dgvDGV = Me.dgvWinNew
+                    ElseIf objWorksheet.Name = "優秀選手" Then
+                        dgvDGV = Me.dgvWinMVP
                     Else
                         dgvDGV = Me.dgvWinView
                     End If

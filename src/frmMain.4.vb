@@ -10,7 +10,7 @@ Partial Public Class frmMain
             tlpMenuView.Controls.Clear()
             ' When no screens are listed yet, the method exits with tlpMenuView still hidden and
             ' empty.
-            If tscbSelectView.Items.Count = 0 Then Exit Sub
+            If tscbSelectView.Items.Count = 0 OrElse tscbSelectView.SelectedIndex = -1 Then Exit Sub
             ' VIEW_LIST_INDEX maps the combo position to the screen ID. The same ID is used as
             ' 画面ID in 印刷マスタ.
             If VIEW_LIST_INDEX(tscbSelectView.SelectedIndex) = 0 Then SetmiViewOrder() _
@@ -24,7 +24,7 @@ Partial Public Class frmMain
             Else If VIEW_LIST_INDEX(tscbSelectView.SelectedIndex) = 8 Then SetmiViewRecord() _
             Else If VIEW_LIST_INDEX(tscbSelectView.SelectedIndex) = 9 Then SetmiViewWin() _
             Else If VIEW_LIST_INDEX(tscbSelectView.SelectedIndex) = 10 Then SetmiViewSchedule()
-            If miView.DropDownItems.Count <> 0 Then
+            If tlpMenuView.Controls.Count <> 0 Then
                 ' The last control in tlpMenuView is taken as the show/hide-all box.
                 Dim chkViewAll As CheckBox = tlpMenuView.Controls(tlpMenuView.Controls.Count - 1)
                 Dim blnAllChecked As Boolean = True

@@ -179,7 +179,7 @@ Partial Public Class frmMain
         '2015/06/13
         'dgvOrderIndividualはCurrentCellChanged。CurrentRowChanged時までに処理される
         '従って動的に変更する処理は考慮が必要
-        If dgvOrderGroup.CurrentRow Is Nothing OrElse dgvOrderGroup.CurrentRow.IsNewRow Then
+        If dgvOrderGroup.CurrentRow Is Nothing OrElse dgvOrderGroup.CurrentRow.IsNewRow OrElse Convert.ToString(dgvOrderGroup.CurrentRow.Cells("所属ID").Value) = "" Then
             Exit Sub
         End If
 

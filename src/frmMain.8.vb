@@ -420,7 +420,7 @@ Partial Public Class frmMain
         ' With no current club, or a club row without an ID, the filter uses 所属ID = -1, so no
         ' swimmer or team of a real club is listed.
         Dim s As String = "所属ID = -1"
-        If Not Me.dgvOrderGroup.CurrentRow Is Nothing AndAlso Not Me.dgvOrderGroup.CurrentRow.Cells("所属ID").Value Is DBNull.Value Then
+        If Not Me.dgvOrderGroup.CurrentRow Is Nothing AndAlso Convert.ToString(Me.dgvOrderGroup.CurrentRow.Cells("所属ID").Value) <> "" Then
             s = "所属ID = " & dgvOrderGroup.CurrentRow.Cells("所属ID").Value
         End If
         ' Apostrophes are doubled for the filter expression. With an empty box, '%%' matches every

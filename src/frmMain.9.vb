@@ -300,8 +300,10 @@ Partial Public Class frmMain
         UpdateDatabase(strSQLDML)
         strSQLDML = New List(Of String)
         ' This runs after the swimmers are deleted so the subquery no longer sees them. It removes
-        ' every record whose swimmer is gone, not only this club's.
-        strSQLDML.Add("DELETE FROM 記録DB WHERE 選手ID NOT IN (SELECT DISTINCT 選手ID FROM 選手マスタ)")
+        ' every individual record whose swimmer is gone and every relay record (選手ID holds the
+        ' 所属ID) whose club is gone, not only this club's; heat placeholders (競技ID -100) stay.
+        strSQLDML.Add("DELETE FROM 記録DB WHERE 選手ID NOT IN (SELECT DISTINCT 選手ID FROM 選手マスタ) AND 競技ID IN (SELECT E.競技ID FROM (競技DB E INNER JOIN 種目マスタ ST ON ST.種目ID = E.種目ID) INNER JOIN 泳法マスタ W ON W.泳法ID = ST.泳法ID WHERE W.団体 = FALSE)")
+        strSQLDML.Add("DELETE FROM 記録DB WHERE 選手ID NOT IN (SELECT 所属ID FROM 所属マスタ) AND 競技ID IN (SELECT E.競技ID FROM (競技DB E INNER JOIN 種目マスタ ST ON ST.種目ID = E.種目ID) INNER JOIN 泳法マスタ W ON W.泳法ID = ST.泳法ID WHERE W.団体 = TRUE)")
         UpdateDatabase(strSQLDML)
         Return False
     End Function
@@ -312,7 +314,7 @@ Partial Public Class frmMain
         If MessageBox.Show(strMember & " を削除しますか？" & strMsg, "確認", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = DialogResult.Cancel Then Return True
         Dim strSQLDML As New List(Of String)
         strSQLDML.Add("DELETE FROM 選手マスタ WHERE 選手ID = " & intMemberID)
-        strSQLDML.Add("DELETE FROM 記録DB WHERE 選手ID = " & intMemberID)
+        strSQLDML.Add("DELETE FROM 記録DB WHERE 選手ID = " & intMemberID & " AND 競技ID IN (SELECT E.競技ID FROM (競技DB E INNER JOIN 種目マスタ ST ON ST.種目ID = E.種目ID) INNER JOIN 泳法マスタ W ON W.泳法ID = ST.泳法ID WHERE W.団体 = FALSE)")
         strSQLDML.Add("DELETE FROM 団体オーダーDB WHERE 選手ID = " & intMemberID)
         UpdateDatabase(strSQLDML)
         For Each r As DataGridViewRow In dgvOrderTeam.Rows

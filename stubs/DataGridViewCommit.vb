@@ -1,0 +1,84 @@
+' Stand-in for the edit commit of the .NET Framework's DataGridView, which Mono's DataGridView lacks: Mono's
+' CommitEdit runs the typed text through the column type's default conversion, raises CellValidating with the
+' converted value and stores it; it never raises CellParsing. So "1:05.32" or an empty time ends in DataError,
+' and the project's CellValidating / CellParsing handlers never see the typed text.
+' On Mono, before a text edit of a DataGridViewEX is ended (the current cell moves, a mouse click, the grid is
+' left: see DataGridViewRowEvents.vb), CommitTextEdit commits it the .NET way: CellValidating with the typed
+' text, then CellParsing, the value stored, CellValidated, CellEndEdit. Mono's CommitEdit is then not reached.
+Imports System.Globalization
+Imports System.Reflection
+
+Partial Public Class DataGridViewEX
+
+    Private _Committing As Boolean = False
+
+    ''' <summary>
+    ''' 編集中の文字列を Windows と同じ順に確定する。CellValidating で取り消されたとき、変換できないときは False。
+    ''' </summary>
+    Friend Function CommitTextEdit() As Boolean
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsCurrentCellInEditMode OrElse TypeOf EditingControl IsNot TextBox _
+            OrElse CurrentCell.RowIndex = NewRowIndex Then Return True
+        ' A handler that moves the cell or opens a window while the commit runs must not start Mono's commit.
+        If _Committing Then Return False
+
+        Dim cell As DataGridViewCell = CurrentCell
+        Dim style As DataGridViewCellStyle = cell.InheritedStyle
+        Dim formattedValue As Object = cell.EditedFormattedValue
+        Dim dirty As Boolean = Not Object.Equals(formattedValue, cell.FormattedValue)
+        Dim focused As Boolean = EditingControl.ContainsFocus
+        Dim value As Object = cell.Value
+        ' As in .NET, a cell without a type of its own has its column's (Mono's bound cells give Object).
+        Dim valueType As Type = If(cell.OwningColumn.ValueType, cell.ValueType)
+        _Committing = True
+        If dirty Then NotifyCurrentCellDirty(True)
+        Try
+            Dim eValidating As DataGridViewCellValidatingEventArgs = Activator.CreateInstance(GetType(DataGridViewCellValidatingEventArgs),
+                BindingFlags.Instance Or BindingFlags.NonPublic, Nothing, New Object() {cell.ColumnIndex, cell.RowIndex, formattedValue}, Nothing)
+            OnCellValidating(eValidating)
+            If eValidating.Cancel Then
+                If focused Then EditingControl.Focus()
+                Return False
+            End If
+
+            If dirty Then
+                ' The handler's value is kept when it is of the cell's type; otherwise the typed text is parsed, an
+                ' empty text giving the data source's null.
+                Dim eParsing As New DataGridViewCellParsingEventArgs(cell.RowIndex, cell.ColumnIndex, formattedValue, valueType, style)
+                OnCellParsing(eParsing)
+                ' The database stand-in reads Jet's Single columns as Double, so a Single from a handler is taken as
+                ' that Double (through its shortest text, as the stand-in stores a Single).
+                If TypeOf eParsing.Value Is Single AndAlso valueType Is GetType(Double) Then
+                    eParsing.Value = Double.Parse(CSng(eParsing.Value).ToString("R", CultureInfo.InvariantCulture), CultureInfo.InvariantCulture)
+                End If
+                If eParsing.ParsingApplied AndAlso eParsing.Value IsNot Nothing AndAlso valueType IsNot Nothing AndAlso valueType.IsInstanceOfType(eParsing.Value) Then
+                    value = eParsing.Value
+                ElseIf Object.Equals(formattedValue, style.NullValue) Then
+                    value = style.DataSourceNullValue
+                Else
+                    Try
+                        value = cell.ParseFormattedValue(formattedValue, style, Nothing, Nothing)
+                    Catch ex As Exception
+                        Dim eError As New DataGridViewDataErrorEventArgs(ex, cell.ColumnIndex, cell.RowIndex, DataGridViewDataErrorContexts.Commit)
+                        OnDataError(False, eError)
+                        If eError.ThrowException Then Throw
+                        If focused Then EditingControl.Focus()
+                        Return False
+                    End Try
+                End If
+            End If
+            CancelEdit()
+            If dirty Then cell.Value = value
+        Finally
+            _Committing = False
+        End Try
+        If focused Then Focus()
+        OnCellValidated(New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex))
+        OnCellEndEdit(New DataGridViewCellEventArgs(cell.ColumnIndex, cell.RowIndex))
+        Return True
+    End Function
+
+    Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+        If CommitTextEdit() Then MyBase.OnMouseDown(e)
+    End Sub
+
+End Class

@@ -1,0 +1,176 @@
+' Stands in for what the .NET Framework's DataGridView does and Mono's leaves out, for the project's grids:
+' - IsCurrentCellDirty / CurrentCellDirtyStateChanged: Mono's editing controls never call NotifyCurrentCellDirty,
+'   so the flag stays False. Here an edit sets it, and it stays set until the row is left (in Mono
+'   IsCurrentRowDirty reads the same flag);
+' - DefaultValuesNeeded when the new row is entered, and RowValidating / RowValidated when a row or the grid is
+'   left, with the bound row's edit committed in between;
+' - after ending or cancelling an edit in the row being added, Mono moves on to the next new row, which adds
+'   another row and commits the first; .NET stays in the row;
+' - Mono keeps the index of the first displayed column when the columns are cleared, and the next paint then
+'   fails (the application closes);
+' - Mono's DataGridViewComboBoxCell shows its value (an ID) instead of the matching DisplayMember text.
+' Only under Mono; on the .NET Framework the base class does all of this.
+Imports System.ComponentModel
+Imports System.Reflection
+
+Partial Public Class DataGridViewEX
+
+    Private Shared ReadOnly MONO_RUNTIME As Boolean = Type.GetType("Mono.Runtime") IsNot Nothing
+    Private Shared ReadOnly FIELD_CELL_DIRTY As FieldInfo = GetType(DataGridView).GetField("isCurrentCellDirty", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private Shared ReadOnly FIELD_CURRENT_CELL As FieldInfo = GetType(DataGridView).GetField("currentCell", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private Shared ReadOnly METHOD_REMOVE_ROW As MethodInfo = GetType(DataGridViewRowCollection).GetMethod("RemoveAtInternal", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private Shared ReadOnly FIELD_FIRST_COLUMN As FieldInfo = GetType(DataGridView).GetField("first_col_index", BindingFlags.Instance Or BindingFlags.NonPublic)
+
+    Private _InCore As Boolean = False
+    Private _RowLeaving As Boolean = False
+    Private _BeginningEdit As Boolean = False
+    Private _AddingRow As Boolean = False
+    Private _Manager As CurrencyManager
+
+    Public Overrides Sub NotifyCurrentCellDirty(dirty As Boolean)
+        MyBase.NotifyCurrentCellDirty(dirty)
+        If Not MONO_RUNTIME OrElse FIELD_CELL_DIRTY Is Nothing OrElse IsCurrentCellDirty = dirty Then Return
+        FIELD_CELL_DIRTY.SetValue(Me, dirty)
+        OnCurrentCellDirtyStateChanged(EventArgs.Empty)
+    End Sub
+
+    Public Overrides Function BeginEdit(selectAll As Boolean) As Boolean
+        _BeginningEdit = True
+        Try
+            Return MyBase.BeginEdit(selectAll)
+        Finally
+            _BeginningEdit = False
+        End Try
+    End Function
+
+    Protected Overrides Sub OnEditingControlShowing(e As DataGridViewEditingControlShowingEventArgs)
+        MyBase.OnEditingControlShowing(e)
+        If Not MONO_RUNTIME Then Return
+        ' 編集コントロールは使い回されるので、付け直す
+        RemoveHandler e.Control.TextChanged, AddressOf EditingControl_TextChanged
+        AddHandler e.Control.TextChanged, AddressOf EditingControl_TextChanged
+    End Sub
+
+    Private Sub EditingControl_TextChanged(sender As Object, e As EventArgs)
+        If Not _BeginningEdit AndAlso IsCurrentCellInEditMode Then NotifyCurrentCellDirty(True)
+    End Sub
+
+    Protected Overrides Function SetCurrentCellAddressCore(columnIndex As Integer, rowIndex As Integer, setAnchorCellAddress As Boolean, validateCurrentCell As Boolean, throughMouseClick As Boolean) As Boolean
+        If Not MONO_RUNTIME Then Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        ' 新しい行を追加する途中の Mono の移動はすべて止め、追加のあとで追加した行へ移る
+        If _AddingRow Then Return True
+        If _InCore OrElse _RowLeaving Then
+            ' Mono が行の確定・取消の途中で新しい行へ移ろうとするのは止める
+            If rowIndex >= 0 AndAlso Rows(rowIndex).IsNewRow AndAlso Rows(rowIndex).DataBoundItem Is Nothing Then Return True
+            Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
+        End If
+
+        Dim intRow As Integer = CurrentCellAddress.Y
+        If intRow >= 0 AndAlso rowIndex >= 0 AndAlso rowIndex <> intRow AndAlso Not LeaveRow() Then Return False
+        _InCore = True
+        Try
+            If Not MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick) Then Return False
+        Finally
+            _InCore = False
+        End Try
+        If CurrentCellAddress.Y <> intRow Then
+            NotifyCurrentCellDirty(False)
+            If CurrentRow IsNot Nothing AndAlso IsAddedRow(CurrentRow) Then OnDefaultValuesNeeded(New DataGridViewRowEventArgs(CurrentRow))
+        End If
+        Return True
+    End Function
+
+    Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
+        If Not MONO_RUNTIME OrElse FIELD_CURRENT_CELL Is Nothing Then
+            MyBase.OnUserAddedRow(e)
+            Return
+        End If
+        ' Mono は追加の途中で現在のセルを動かし、そのたびに追加を取り消しては足し直すので、
+        ' 途中の移動は止め、追加した行（最後の行）へ移る
+        Dim intColumn As Integer = CurrentCellAddress.X
+        _AddingRow = True
+        Try
+            MyBase.OnUserAddedRow(e)
+        Finally
+            _AddingRow = False
+        End Try
+        If CurrentCell IsNot Nothing AndAlso CurrentCell.DataGridView Is Me Then Return
+        FIELD_CURRENT_CELL.SetValue(Me, Nothing)
+        MyBase.SetCurrentCellAddressCore(intColumn, Rows.Count - 1, True, False, False)
+    End Sub
+
+    Protected Overrides Sub OnDataBindingComplete(e As DataGridViewBindingCompleteEventArgs)
+        MyBase.OnDataBindingComplete(e)
+        If Not MONO_RUNTIME OrElse METHOD_REMOVE_ROW Is Nothing Then Return
+        If _Manager IsNot Nothing Then RemoveHandler _Manager.ListChanged, AddressOf Manager_ListChanged
+        _Manager = Nothing
+        If DataSource Is Nothing OrElse BindingContext Is Nothing Then Return
+        _Manager = TryCast(BindingContext(DataSource, DataMember), CurrencyManager)
+        If _Manager IsNot Nothing Then AddHandler _Manager.ListChanged, AddressOf Manager_ListChanged
+    End Sub
+
+    Private Sub Manager_ListChanged(sender As Object, e As ListChangedEventArgs)
+        ' 追加途中の行が確定すると一覧は ItemAdded をもう一度送り、Mono はそのたびに行を足すので、余分な行を除く
+        If e.ListChangedType <> ListChangedType.ItemAdded Then Return
+        Dim intRows As Integer = _Manager.Count
+        If Rows.Count > 0 AndAlso Rows(Rows.Count - 1).IsNewRow AndAlso Rows(Rows.Count - 1).DataBoundItem Is Nothing Then intRows += 1
+        Do While Rows.Count > intRows
+            METHOD_REMOVE_ROW.Invoke(Rows, New Object() {_Manager.Count})
+        Loop
+    End Sub
+
+    Protected Overrides Sub OnCellFormatting(e As DataGridViewCellFormattingEventArgs)
+        MyBase.OnCellFormatting(e)
+        If Not MONO_RUNTIME OrElse e.FormattingApplied OrElse e.ColumnIndex < 0 OrElse e.Value Is Nothing OrElse e.Value Is DBNull.Value Then Return
+        Dim column As DataGridViewComboBoxColumn = TryCast(Columns(e.ColumnIndex), DataGridViewComboBoxColumn)
+        If column Is Nothing OrElse column.ValueMember = "" OrElse column.DisplayMember = "" Then Return
+        Dim list As IList = If(TypeOf column.DataSource Is IListSource, CType(column.DataSource, IListSource).GetList(), TryCast(column.DataSource, IList))
+        If list Is Nothing Then Return
+        For Each item As Object In list
+            Dim row As DataRowView = TryCast(item, DataRowView)
+            If row IsNot Nothing AndAlso Convert.ToString(row(column.ValueMember)) = Convert.ToString(e.Value) Then
+                e.Value = row(column.DisplayMember)
+                e.FormattingApplied = True
+                Return
+            End If
+        Next
+    End Sub
+
+    Protected Overrides Sub OnPaint(e As PaintEventArgs)
+        If MONO_RUNTIME AndAlso FIELD_FIRST_COLUMN IsNot Nothing AndAlso CInt(FIELD_FIRST_COLUMN.GetValue(Me)) >= Columns.Count Then FIELD_FIRST_COLUMN.SetValue(Me, 0)
+        MyBase.OnPaint(e)
+    End Sub
+
+    Protected Overrides Sub OnLeave(e As EventArgs)
+        If MONO_RUNTIME AndAlso Not _InCore AndAlso Not _RowLeaving AndAlso CurrentCellAddress.Y >= 0 Then LeaveRow()
+        MyBase.OnLeave(e)
+    End Sub
+
+    ''' <summary>
+    ''' 現在の行を離れるときの検証と確定。False のときは行に留まる。
+    ''' </summary>
+    Private Function LeaveRow() As Boolean
+        _RowLeaving = True
+        Try
+            If IsCurrentCellInEditMode AndAlso Not EndEdit() Then Return False
+            Dim row As DataGridViewRow = CurrentRow
+            If row Is Nothing OrElse row.DataBoundItem Is Nothing AndAlso row.IsNewRow Then Return True
+            ' 何も入力されなかった追加行は Mono が取り消す
+            If IsAddedRow(row) AndAlso Not IsCurrentCellDirty Then Return True
+            Dim args As New DataGridViewCellCancelEventArgs(CurrentCellAddress.X, row.Index)
+            OnRowValidating(args)
+            If args.Cancel Then Return False
+            If TypeOf row.DataBoundItem Is DataRowView Then CType(row.DataBoundItem, DataRowView).EndEdit()
+            OnRowValidated(New DataGridViewCellEventArgs(CurrentCellAddress.X, row.Index))
+            NotifyCurrentCellDirty(False)
+            Return True
+        Finally
+            _RowLeaving = False
+        End Try
+    End Function
+
+    Private Shared Function IsAddedRow(row As DataGridViewRow) As Boolean
+        Return TypeOf row.DataBoundItem Is DataRowView AndAlso CType(row.DataBoundItem, DataRowView).IsNew
+    End Function
+
+End Class
