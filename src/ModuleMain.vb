@@ -481,7 +481,7 @@ Module ModuleMain
     ''' ヒント（実行フォルダの Hint.txt、1行に1つ）から一つを選んで表示する。
     ''' </summary>
     Public Sub GetHint()
-        Dim strPath As String = Application.StartupPath & "\Hint.txt"
+        Dim strPath As String = AppDomain.CurrentDomain.BaseDirectory & "Hint.txt"
         If Not File.Exists(strPath) Then Exit Sub
 
         Dim lstHint As New List(Of String)
@@ -497,13 +497,13 @@ Module ModuleMain
     End Sub
 
     ''' <summary>
-    ''' ヘルプ（実行フォルダの Help.html）を開く。
+    ''' ヘルプ（実行フォルダの Help.txt）を表示する。
     ''' </summary>
     Public Sub LoadHelp()
         Try
-            Process.Start(Path.Combine(Application.StartupPath, "Help.html"))
+            MessageBox.Show(File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "Help.txt"), "ヘルプ", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
-            MessageBox.Show("ヘルプを表示できませんでした。" & vbCrLf & ex.Message, "ヘルプ", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("ヘルプを表示できませんでした。" & vbCrLf & ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
     End Sub
 

@@ -187,7 +187,8 @@ ByVal cIndex As Integer) As Integer
         ' Takes the first printer paper size whose Kind equals the stored integer. If none
         ' matches, pgsPaperSize stays Nothing.
         For Each prtPaperSize As System.Drawing.Printing.PaperSize In pdDocument.PrinterSettings.PaperSizes
-            If prtPaperSize.Kind = intPapaerSize Then
+            ' Mono（CUPS）の用紙は A4 なども Kind が Custom なので、種類の名前でも探す
+            If prtPaperSize.Kind = intPapaerSize OrElse prtPaperSize.PaperName = CType(intPapaerSize, Printing.PaperKind).ToString Then
                 pgsPaperSize = prtPaperSize
                 Exit For
             End If
@@ -3169,7 +3170,10 @@ ByVal cIndex As Integer) As Integer
         Else
             'DB記録
             Dim strUpdateSQL As String = "UPDATE 印刷マスタ SET "
-            strUpdateSQL += "用紙サイズ = " & CInt(pdSettings.PageSettings.PaperSize.Kind) & ", "
+            Dim kindPaper As Printing.PaperKind = pdSettings.PageSettings.PaperSize.Kind
+            ' Mono（CUPS）の用紙は Kind が Custom なので、名前から種類に戻して記録する
+            If kindPaper = Printing.PaperKind.Custom Then [Enum].TryParse(pdSettings.PageSettings.PaperSize.PaperName, kindPaper)
+            strUpdateSQL += "用紙サイズ = " & CInt(kindPaper) & ", "
             strUpdateSQL += "用紙方向 = " & pdSettings.PageSettings.Landscape.ToString & ", "
             strUpdateSQL += "左余白 = " & pdSettings.PageSettings.Margins.Left & ", "
             strUpdateSQL += "右余白 = " & pdSettings.PageSettings.Margins.Right & ", "

@@ -646,7 +646,8 @@ Public Class dlgImport
                         Next
                     End If
 
-                    If AgeOrGrade > Row("年齢") Then
+                    ' 学年のクラスは学年の位置（LIST_GRADE の添字 = 学年ID - 1）同士で比べる
+                    If AgeOrGrade > If(tblClass.Rows(0)("クラスカテゴリID") = 1, Row("年齢"), Row("学年ID") - 1) Then
                         '年齢が予選の対象クラスに達していない場合、勝ち上がりの対象クラスを予選と決勝の境界クラスとする。
                         strClassID = CStr(tblClass.Rows(0)("クラスID"))
                     Else

@@ -561,7 +561,7 @@ Public Class dlgPrintPreviewStartList
                 strClass &= frmPrint.dgvProgramRace.Rows(index).Cells("クラスID").Value
             Next
             ' Each condition is added only if at least one lane supplied a value. The result is ""
-            ' when unchecked or when no lane qualifies.
+            ' when unchecked and TRUE when no lane qualifies.
             If strEvent <> "" Then filter = "実泳種目ID IN (" & strEvent & ")"
             If strSex <> "" Then
                 If filter <> "" Then filter &= " AND "
@@ -571,6 +571,7 @@ Public Class dlgPrintPreviewStartList
                 If filter <> "" Then filter &= " AND "
                 filter &= "クラスID IN (" & strClass & ")"
             End If
+            If filter = "" Then filter = "TRUE"
         End If
         Return filter
     End Function

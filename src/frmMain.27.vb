@@ -478,8 +478,13 @@ Partial Public Class frmMain
 
     Private Sub tsmiWinValid_Click(sender As Object, e As EventArgs) Handles tsmiWinValid.Click, tsmiWinInvalid.Click
         Dim tsmiSender As ToolStripMenuItem = sender
-        ' No WHERE clause, so every record in 記録DB gets the same flag.
-        UpdateDatabase("UPDATE 記録DB SET 無効 = " & (tsmiSender Is tsmiWinInvalid))
+        ' Only the records listed as new records get the flag; a record set 無効 beforehand would
+        ' come out uncertified when a later time makes it a new record.
+        Dim strRecordIDs As String = "0"
+        For Each dgvr As DataGridViewRow In dgvWinNew.Rows
+            strRecordIDs &= ", " & dgvr.Cells("記録ID").Value
+        Next
+        UpdateDatabase("UPDATE 記録DB SET 無効 = " & (tsmiSender Is tsmiWinInvalid) & " WHERE 記録ID IN (" & strRecordIDs & ")")
         Dim idxView As Integer = tscbSelectView.SelectedIndex
         ' Clearing and then restoring the index changes the selection twice, so the current view
         ' is selected again after the reset.

@@ -2,7 +2,9 @@
 ' - clicking the check box of the current cell marks the cell dirty (NotifyCurrentCellDirty raises
 '   CurrentCellDirtyStateChanged), where the project's grids commit it at once (dgvRecord 除外, dgvWinNew 認定);
 ' - a CellValueChanged handler that rebinds the grid (ResetView8) makes Mono's EndEdit commit the same cell again,
-'   raising CellValueChanged inside itself without end; .NET commits a cell once, so the nested raise is dropped.
+'   raising CellValueChanged inside itself without end; .NET commits a cell once, so the nested raise is dropped;
+' - the rebinding leaves no current cell, and the dirty state that goes with it is not reported (the handlers read
+'   CurrentCell).
 ' Only under Mono.
 Partial Public Class DataGridViewEX
 
@@ -11,6 +13,11 @@ Partial Public Class DataGridViewEX
     Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
         MyBase.OnCellContentClick(e)
         If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso IsCurrentCellInEditMode AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell Then NotifyCurrentCellDirty(True)
+    End Sub
+
+    Protected Overrides Sub OnCurrentCellDirtyStateChanged(e As EventArgs)
+        If CurrentCell Is Nothing AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then Return
+        MyBase.OnCurrentCellDirtyStateChanged(e)
     End Sub
 
     Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)

@@ -5,6 +5,7 @@
 ' On Mono, before a text edit of a DataGridViewEX is ended (the current cell moves, a mouse click, the grid is
 ' left: see DataGridViewRowEvents.vb), CommitTextEdit commits it the .NET way: CellValidating with the typed
 ' text, then CellParsing, the value stored, CellValidated, CellEndEdit. Mono's CommitEdit is then not reached.
+' Also: as in .NET, no edit begins on a key release or on a key held with Ctrl or Alt (the shortcuts Ctrl+X / C / V).
 Imports System.Globalization
 Imports System.Reflection
 
@@ -79,6 +80,29 @@ Partial Public Class DataGridViewEX
 
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
         If CommitTextEdit() Then MyBase.OnMouseDown(e)
+    End Sub
+
+    ' Mono also begins an edit when a letter or digit key is released, or pressed with Ctrl or Alt (.NET does neither),
+    ' and hands the key to the editing box, so Ctrl+X / C / V on a cell cut / copy / paste there too, after frmMain's
+    ' own handlers.
+    Private _KeyWithModifier As Boolean = False
+
+    Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
+        Const WM_KEYUP As Integer = &H101, WM_SYSKEYUP As Integer = &H105
+        _KeyWithModifier = Not IsCurrentCellInEditMode AndAlso (m.Msg = WM_KEYUP OrElse m.Msg = WM_SYSKEYUP OrElse (ModifierKeys And (Keys.Control Or Keys.Alt)) <> Keys.None)
+        Try
+            Return MyBase.ProcessKeyEventArgs(m)
+        Finally
+            _KeyWithModifier = False
+        End Try
+    End Function
+
+    Protected Overrides Sub OnCellBeginEdit(e As DataGridViewCellCancelEventArgs)
+        If _KeyWithModifier Then
+            e.Cancel = True
+            Return
+        End If
+        MyBase.OnCellBeginEdit(e)
     End Sub
 
 End Class

@@ -237,10 +237,9 @@ Public Class SetupJobsTests
         main.Close()
     End Sub
 
-    ' 23 ヘルプ：F1 で LoadHelp が起動フォルダの Help.html を開く（試験ホストの起動フォルダには
-    ' ないので、開けなかったことを告げる）
+    ' 23 ヘルプ：F1 で LoadHelp が実行フォルダの Help.txt を表示する（読めなければ「エラー」）
     <Fact>
-    Public Sub Help_F1OpensHelpFromStartupFolder()
+    Public Sub Help_F1ShowsHelpText()
         Dim main As Swimmy.frmMain = OpenMain(OpenSampleMeet())
         ModalTitles.Clear()
         OnModal()

@@ -1,0 +1,212 @@
+''' <summary>
+''' データの仕事（8 切り取り・コピー・貼り付け、9 CSV インポート）と表の入力の確定（stubs/DataGridViewCommit.vb）：
+''' 試験用の大会（tests/Meet.sql）をメイン画面で開き、ボタンの処理・表の操作・インポート画面から確かめる
+''' </summary>
+Public Class DataJobsTests
+
+    ''' <summary>試験用の大会をメイン画面の「開く」で開く（ヒントなどのモーダル画面は閉じる）</summary>
+    Private Shared Function OpenSampleInMain() As Swimmy.frmMain
+        OpenSampleMeet()
+        Dim main As New Swimmy.frmMain
+        ' frmMain_Load は PROVIDER を exe の隣の Data.mdb（ここでは試験ホストのフォルダ）にし、Shown がそれを読む
+        Dim provider As String = Swimmy.ModuleMain.PROVIDER
+        AddHandler main.Load, Sub() Swimmy.ModuleMain.PROVIDER = provider
+        OnModal()
+        main.Show()
+        Application.DoEvents()
+        OnModal(ChooseFile(Swimmy.ModuleMain.strFilePath))
+        CallPrivate(main, "btnOpen_Click", main, EventArgs.Empty)
+        Return main
+    End Function
+
+    ''' <summary>ファイルを開く画面（Mono）：ファイル名の欄に書いて「Open」</summary>
+    Private Shared Function ChooseFile(file As String) As Action(Of Form)
+        Return Sub(f)
+                   f.Controls.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
+                   f.Controls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+               End Sub
+    End Function
+
+    ''' <summary>個人の申込の表（さくらSC）で、1行目の選手の自由形50m（種目ID 2、0:38.50）を選んだ状態にする</summary>
+    Private Shared Function SelectEntryTime(main As Swimmy.frmMain) As Swimmy.DataGridViewEX
+        Dim grid As Swimmy.DataGridViewEX = main.dgvOrderIndividual
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(0).Cells("2")
+        Return grid
+    End Function
+
+    <Fact>
+    Public Sub CutAndPaste_MoveAnEntryTimeThroughTheClipboard()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim grid As Swimmy.DataGridViewEX = SelectEntryTime(main)
+        CallPrivate(main, "btnCut_Click", main, EventArgs.Empty)
+        Assert.Equal(DBNull.Value, grid.CurrentCell.Value)
+        Assert.Equal("38.5", Clipboard.GetText())
+        CallPrivate(main, "btnPaste_Click", main, EventArgs.Empty)
+        Assert.Equal(38.5, CDbl(grid.CurrentCell.Value))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Paste_ConvertsATime_AndRefusesSecondsOver59()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim grid As Swimmy.DataGridViewEX = SelectEntryTime(main)
+        Clipboard.SetText("1:05.32")
+        CallPrivate(main, "btnPaste_Click", main, EventArgs.Empty)
+        Assert.Equal(105.32, CDbl(grid.CurrentCell.Value))
+        Clipboard.SetText("1:65.00")
+        ModalTitles.Clear()
+        OnModal()
+        CallPrivate(main, "btnPaste_Click", main, EventArgs.Empty)
+        Assert.Equal({"エラー"}, ModalTitles)
+        Assert.Equal(105.32, CDbl(grid.CurrentCell.Value))
+        main.Close()
+    End Sub
+
+    ''' <summary>Mono の表でも、打ったタイムは CellValidating・CellParsing（画面の処理）を通ってまとめた数値で入る</summary>
+    <Fact>
+    Public Sub TypedTime_GoesThroughCellParsing_AndIsStoredPacked()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim grid As Swimmy.DataGridViewEX = SelectEntryTime(main)
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = "1:05.32"
+        grid.CurrentCell = grid.Rows(0).Cells("備考")
+        Assert.False(grid.IsCurrentCellInEditMode)
+        Assert.Equal(105.32, CDbl(grid.Rows(0).Cells("2").Value))
+        ' 秒が 60 以上なら画面の CellValidating が止め、編集が続く
+        grid.CurrentCell = grid.Rows(0).Cells("2")
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = "1:65.00"
+        ModalTitles.Clear()
+        OnModal()
+        grid.CurrentCell = grid.Rows(0).Cells("備考")
+        Assert.Equal({"エラー"}, ModalTitles)
+        Assert.True(grid.IsCurrentCellInEditMode)
+        ' 空にすると DBNull
+        grid.EditingControl.Text = ""
+        grid.CurrentCell = grid.Rows(0).Cells("備考")
+        Assert.Equal(DBNull.Value, grid.Rows(0).Cells("2").Value)
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' インポート画面（画面 view）で csv を取り込む：ファイルを選び、読み込まれたらインポートを押す。
+    ''' その後に開く画面（エラー一覧・完了のメッセージ）は after に渡す（なければ閉じる）。
+    ''' </summary>
+    Private Shared Sub Import(view As Integer, csv As String, ParamArray after() As Action(Of Form))
+        Dim file As String = Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "import.csv")
+        IO.File.WriteAllText(file, csv, Text.Encoding.Default)
+        Dim actions As New List(Of Action(Of Form)) From {AddressOf ImportWhenLoaded}
+        If view = 0 Then actions.Add(Sub(box) box.Close())   ' エントリーファイルのみ取り込める旨の確認
+        actions.Add(ChooseFile(file))
+        actions.AddRange(after)
+        OnModal(actions.ToArray())
+        Dim dlg As New Swimmy.dlgImport(view)
+        dlg.ShowDialog()
+    End Sub
+
+    Private Shared Sub ImportWhenLoaded(f As Form)
+        Dim dlg As Swimmy.dlgImport = CType(f, Swimmy.dlgImport)
+        Dim t As New Timer With {.Interval = 50}
+        AddHandler t.Tick, Sub()
+                               If dlg.dgvImport.DataSource Is Nothing OrElse Not dlg.btnImport.Enabled Then Exit Sub
+                               t.Stop()
+                               dlg.btnImport.PerformClick()
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>エラー一覧（dlgImportInfo）の行を "エラー 内容" で集めて閉じる</summary>
+    Private Shared Function ReadErrors(errors As List(Of String)) As Action(Of Form)
+        Return Sub(f)
+                   For Each r As DataRow In CType(CType(f, Swimmy.dlgImportInfo).dgvImportInfo.DataSource, DataTable).Rows
+                       errors.Add(r("エラー") & " " & r("内容"))
+                   Next
+                   f.Close()
+               End Sub
+    End Function
+
+    <Fact>
+    Public Sub Import_IndividualEntries_AddsTheSwimmerAndTheEntry()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Import(0, "所属,氏名,ﾌﾘｶﾞﾅ,生年月日,性別,自由形50m" & vbCrLf & "さくらSC,試験 花子,ｼｹﾝ ﾊﾅｺ,2016/04/02,女子,0:40.10" & vbCrLf)
+        Dim swimmer As DataTable = GetTableFromSQL("SELECT 選手ID, 所属ID, クラスID FROM 選手マスタ WHERE 氏名 = '試験 花子'")
+        Assert.Equal(1, swimmer.Rows.Count)
+        Assert.Equal({1, 1}, {CInt(swimmer.Rows(0)("所属ID")), CInt(swimmer.Rows(0)("クラスID"))})
+        ' 自由形50m 女子 10歳以下（競技ID 1）のエントリー
+        Dim entry As DataTable = GetTableFromSQL("SELECT 競技ID, エントリー FROM 記録DB WHERE 選手ID = " & swimmer.Rows(0)("選手ID"))
+        Assert.Equal(1, entry.Rows.Count)
+        Assert.Equal({1.0, 40.1}, {CDbl(entry.Rows(0)("競技ID")), CDbl(entry.Rows(0)("エントリー"))})
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Import_RelayEntry_AddsTheTeamAndItsSwimmers()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        ' みなとスイミングのﾘﾚｰ200m 女子 13歳以上（競技ID 40）を消してから、エントリーファイルの形で取り込み直す
+        UpdateDatabase(New List(Of String) From {"DELETE FROM 団体オーダーDB WHERE 記録ID = 33", "DELETE FROM 記録DB WHERE 記録ID = 33"})
+        Import(0, "所属,競技,エントリー,備考,第1泳者,第2泳者,第1泳者VIEW,第2泳者VIEW" & vbCrLf &
+                  "みなとスイミング,ﾘﾚｰ200m 女子 13歳以上 タイム決勝,2:02.50,,田中 さくら_ﾀﾅｶ ｻｸﾗ_2010/06/30_女子,伊藤 結衣_ｲﾄｳ ﾕｲ_2009/09/12_女子,田中 さくら,伊藤 結衣" & vbCrLf)
+        Dim team As DataTable = GetTableFromSQL("SELECT 記録ID, エントリー FROM 記録DB WHERE 選手ID = 2 AND 競技ID = 40")
+        Assert.Equal(1, team.Rows.Count)
+        Assert.Equal(202.5, CDbl(team.Rows(0)("エントリー")))
+        Dim order As DataTable = GetTableFromSQL("SELECT 順序, 選手ID FROM 団体オーダーDB WHERE 記録ID = " & team.Rows(0)("記録ID") & " ORDER BY 順序")
+        Assert.Equal({5, 6}, order.Rows.Cast(Of DataRow).Select(Function(r) CInt(r("選手ID"))).ToArray())
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 学年別のクラスで、種目が開かれていないクラスの選手は、開かれているクラスの中ほどの学年より下なら
+    ''' 一番下のクラスの競技に入る（学年同士で比べる）
+    ''' </summary>
+    <Fact>
+    Public Sub Import_GradeClassSwimmerBelowTheHeldClasses_EntersTheLowest()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        ' クラス 1 小学1〜4年、2 小学5・6年、3 中学、4 高校。自由形100m は 3（女子 予選 競技ID 32）と 4（同 31）だけ
+        Assert.True(UpdateDatabase(New List(Of String) From {
+            "DELETE FROM クラスDB",
+            "INSERT INTO クラスDB SELECT クラス基準ID, IIF(クラス基準ID <= 104, 1, IIF(クラス基準ID <= 106, 2, IIF(クラス基準ID <= 109, 3, 4))) FROM クラス基準DB WHERE クラス基準ID BETWEEN 101 AND 112",
+            "UPDATE 競技DB SET クラスID = 3 WHERE 種目ID = 3 AND クラスID = 5"}))
+        ' 小学6年（11歳）
+        Import(0, "所属,氏名,ﾌﾘｶﾞﾅ,生年月日,性別,自由形100m" & vbCrLf & "さくらSC,試験 花子,ｼｹﾝ ﾊﾅｺ,2014/05/01,女子,1:20.00" & vbCrLf)
+        Assert.Equal(32, CInt(GetValuefromSQL("SELECT R.競技ID FROM 記録DB R INNER JOIN 選手マスタ S ON S.選手ID = R.選手ID WHERE S.氏名 = '試験 花子'")))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub Import_WithABadRow_ListsItAndImportsNothing()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim before As Integer = GetTableFromSQL("SELECT * FROM 標準記録DB").Rows.Count
+        Dim errors As New List(Of String)
+        Import(7, "性別,種目,10歳以下" & vbCrLf & "女子,自由形50m,0:40.00" & vbCrLf & "不明,自由形50m,abc" & vbCrLf, ReadErrors(errors))
+        Assert.Equal({"3行目 性別が登録されていません。（不明）", "3行目 標準記録が数値として読み取れませんでした。"}, errors)
+        Assert.Equal(before, GetTableFromSQL("SELECT * FROM 標準記録DB").Rows.Count)
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 結果の記録に違反のキー（S）を打つと、CellValidating は打った文字を見て違反を DNS にし、CellParsing は記録を 0
+    ''' にする（行を離れると記録なし・違反 DNS で保存）。Mono の CommitEdit の順（変換してから検証）では違反が入らない
+    ''' </summary>
+    <Fact>
+    Public Sub ViolationKeyTypedAsResult_IsSavedAsTheViolation()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim dlg As New Swimmy.dlgExeProgram
+        dlg.Show()
+        OnModal(Sub(box) box.DialogResult = DialogResult.OK)
+        dlg.btnOK.PerformClick()
+        WaitFor(Function() dlg.IsDisposed)
+        main.tscbSelectView.SelectedIndex = Swimmy.ModuleMain.VIEW_LIST_INDEX.IndexOf(1)
+        Dim grid As Swimmy.DataGridViewEX = main.dgvProgramRace
+        Dim row As DataGridViewRow = grid.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("氏名").Value IsNot DBNull.Value)
+        grid.Focus()
+        grid.CurrentCell = row.Cells("記録")
+        grid.BeginEdit(True)
+        grid.EditingControl.Text = "S"
+        grid.CurrentCell = grid.Rows(row.Index + 1).Cells("記録")
+        Dim saved As DataRow = GetTableFromSQL("SELECT 記録, 違反 FROM 記録DB WHERE 記録ID = " & row.Cells("記録ID").Value).Rows(0)
+        Assert.Equal({DBNull.Value, CObj("DNS")}, {saved("記録"), saved("違反")})
+        main.Close()
+    End Sub
+
+End Class
