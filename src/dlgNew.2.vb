@@ -217,6 +217,8 @@ Partial Public Class dlgNew
         dtProgram.Columns.Add(iMax.ToString, GetType(Boolean))
         ' The new lane starts enabled in row 0, so that row must already exist.
         dtProgram.Rows(0)(iMax.ToString) = True
+        ' Mono の DataGridView は表に足した列を出さないので、結び直す
+        dgvLane.DataSource = Nothing : dgvLane.DataSource = dtProgram
 
         SetDataGridViewColumnLane()
     End Sub
@@ -228,6 +230,8 @@ Partial Public Class dlgNew
 
         ' Only the highest-numbered lane is removed.
         dtProgram.Columns.RemoveAt(dtProgram.Columns.Count - 1)
+        ' Mono の DataGridView は表から消した列を残し、描画で落ちるので、結び直す
+        dgvLane.DataSource = Nothing : dgvLane.DataSource = dtProgram : SetDataGridViewColumnLane()
     End Sub
 
 End Class

@@ -379,7 +379,7 @@ Partial Public Class frmMain
             End If
             Dim dr() As DataRow = DT.Select("種目ID = " & dgv.Rows(RowIndex).Cells("種目ID").Value & " AND 性別ID = " & dgv.Rows(RowIndex).Cells("性別ID").Value & " AND クラスID " & ClassSQL)
             ' Same rule as for individual times: only a time greater than the standard is flagged.
-            If dr.Length > 0 AndAlso dr(0)("記録") < dgv.Rows(RowIndex).Cells("記録").Value Then cell.ErrorText = "標準記録に達していません。"
+            If dr.Length > 0 AndAlso cell.Value IsNot DBNull.Value AndAlso dr(0)("記録") < cell.Value Then cell.ErrorText = "標準記録に達していません。"
         End If
 
     End Sub

@@ -59,7 +59,7 @@ Partial Public Class frmMain
         If Not dgv.CurrentRow.IsNewRow AndAlso cmbOrderFilterClassIndividual.Items.Count <> 1 AndAlso dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "生年月日" Then
             Dim fromDate As Date
             fromDate = GetValuefromSQL("SELECT 基準日 FROM 大会マスタ")
-            If GetClass(value, fromDate, "") Is Nothing Then
+            If IsDBNull(GetClass(value, fromDate, "")) Then
                 If MessageBox.Show("入力された生年月日は大会に出場できるクラスがありません。エントリーを続行しますか？", "確認", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Cancel Then
                     e.Cancel = True
                 End If

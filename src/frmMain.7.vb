@@ -142,7 +142,7 @@ Partial Public Class frmMain
             ' them in one UpdateDatabase call.
             Dim query2 As String = "UPDATE 選手マスタ SET 氏名 = '" & rows(0)("氏名").ToString().Replace("'", "''") & "', ﾌﾘｶﾞﾅ = '" & rows(0)("ﾌﾘｶﾞﾅ").ToString().Replace("'", "''")
             query2 &= "', 生年月日 = #" & Date.Parse(CStr(rows(0)("生年月日"))).ToString("yyyy/MM/dd") & "#, 性別ID = " & rows(0)("性別ID").ToString()
-            query2 &= ", 所属ID = " & dgvOrderGroup.CurrentRow.Cells("所属ID").Value & ", 年齢 = '" & rows(0)("年齢").ToString().Replace("'", "''") & "', 学年ID = " & rows(0)("学年ID").ToString() & ", クラスID = "
+            query2 &= ", 所属ID = " & dgvOrderGroup.CurrentRow.Cells("所属ID").Value & ", 年齢 = '" & rows(0)("年齢").ToString().Replace("'", "''") & "', 学年ID = " & IIf(rows(0)("学年ID").ToString() = "", "NULL", rows(0)("学年ID").ToString()) & ", クラスID = "
             query2 &= IIf(rows(0)("クラスID").ToString() = "", "NULL", rows(0)("クラスID").ToString()) & ", 特別資格 = "
             query2 &= IIf(rows(0)("特別資格").ToString() = "", "NULL", "'" & rows(0)("特別資格").ToString().Replace("'", "''") & "'")
             query2 &= ", 備考 = " & IIf(rows(0)("備考").ToString() = "", "NULL", "'" & rows(0)("備考").ToString().Replace("'", "''") & "'") & " WHERE 選手ID = " & rows(0)("選手ID").ToString()

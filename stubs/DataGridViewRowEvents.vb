@@ -8,7 +8,9 @@
 '   another row and commits the first; .NET stays in the row;
 ' - Mono keeps the index of the first displayed column when the columns are cleared, and the next paint then
 '   fails (the application closes);
-' - Mono's DataGridViewComboBoxCell shows its value (an ID) instead of the matching DisplayMember text.
+' - Mono's DataGridViewComboBoxCell shows its value (an ID) instead of the matching DisplayMember text;
+' - Mono's RowPostPaint gives a row style without the grid's ForeColor and Font (.NET's inherits them), so
+'   the row numbers were drawn in Color.Empty, i.e. not at all.
 ' Only under Mono; on the .NET Framework the base class does all of this.
 Imports System.ComponentModel
 Imports System.Reflection
@@ -141,8 +143,27 @@ Partial Public Class DataGridViewEX
         MyBase.OnPaint(e)
     End Sub
 
+    Protected Overrides Sub OnRowPostPaint(e As DataGridViewRowPostPaintEventArgs)
+        If MONO_RUNTIME Then
+            ' .NET の行のスタイル：グリッドの既定、行の既定、交互の行、行自身の順に重ねる
+            Dim style As New DataGridViewCellStyle(DefaultCellStyle)
+            style.ApplyStyle(RowsDefaultCellStyle)
+            If e.RowIndex Mod 2 = 1 Then style.ApplyStyle(AlternatingRowsDefaultCellStyle)
+            style.ApplyStyle(e.InheritedRowStyle)
+            e = New DataGridViewRowPostPaintEventArgs(Me, e.Graphics, e.ClipBounds, e.RowBounds, e.RowIndex, e.State, e.ErrorText, style, e.IsFirstDisplayedRow, e.IsLastVisibleRow)
+        End If
+        MyBase.OnRowPostPaint(e)
+    End Sub
+
     Protected Overrides Sub OnLeave(e As EventArgs)
-        If MONO_RUNTIME AndAlso Not _InCore AndAlso Not _RowLeaving AndAlso CurrentCellAddress.Y >= 0 Then LeaveRow()
+        If MONO_RUNTIME AndAlso Not _InCore AndAlso Not _RowLeaving AndAlso CurrentCellAddress.Y >= 0 AndAlso LeaveRow() AndAlso
+            CurrentRow IsNot Nothing AndAlso IsAddedRow(CurrentRow) AndAlso Not IsCurrentCellDirty Then
+            ' 何も入力されなかった追加行は、表を離れるときにも取り消す
+            _RowLeaving = True
+            CancelEdit()
+            _RowLeaving = False
+            If CurrentCell IsNot Nothing AndAlso CurrentCell.DataGridView IsNot Me Then FIELD_CURRENT_CELL.SetValue(Me, Nothing)
+        End If
         MyBase.OnLeave(e)
     End Sub
 

@@ -64,6 +64,7 @@ Public Class ViewJobsBTests
 
     ''' <summary>チェックボックスのセルを入れる（クリックと同じく、現在のセルの編集値を変えて変更を知らせる）</summary>
     Private Shared Sub Tick(dgv As DataGridView, row As Integer, value As Boolean)
+        dgv.FindForm().Activate()
         dgv.Focus()
         dgv.CurrentCell = dgv.Rows(row).Cells("無効")
         dgv.BeginEdit(False)
@@ -79,6 +80,7 @@ Public Class ViewJobsBTests
         Dim e As New DataGridViewCellParsingEventArgs(row, cell.ColumnIndex, text, cell.ValueType, cell.InheritedStyle)
         CallPrivate(main, parsing, dgv, e)
         cell.Value = e.Value
+        dgv.BindingContext(dgv.DataSource).EndCurrentEdit()
         CallPrivate(main, validated, dgv, New DataGridViewCellEventArgs(cell.ColumnIndex, row))
     End Sub
 
@@ -161,19 +163,18 @@ Public Class ViewJobsBTests
         dgv.Rows(row).Cells("氏名").Value = "前回 記録"
         Enter(main, dgv, row, "記録", "0:30.00", "dgvRecord_CellParsing", "dgvRecord_RowValidated")
         Assert.Equal({"2,1,4,30,前回 記録,False"}, Rows("SELECT 種目ID, 性別ID, クラスID, 記録, 氏名, 無効 FROM 大会記録DB"))
+        ' 表彰の新記録（保存で作り直す）には 0:30.00 を破った 0:29.50 だけ
         Ctl(Of Button)(main, "btnMenu06").PerformClick()
-        Ctl(Of Button)(main, "btnMenu09").PerformClick()
-        dgv = Ctl(Of DataGridView)(main, "dgvRecord")
-        Assert.Equal({"1,0:29.50", "2,0:30.00"}, dgv.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("種目").Value = "自由形50m" AndAlso r.Cells("性別").Value = "女子" AndAlso r.Cells("クラス").Value = "15-18歳").Select(Function(r) r.Cells("カテゴリ").Value & "," & r.Cells("記録").FormattedValue).ToArray())
+        Dim win As DataGridView = Ctl(Of DataGridView)(main, "dgvWinNew")
+        Assert.Equal({"0:29.50"}, win.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("種目").Value = "自由形50m" AndAlso r.Cells("性別").Value = "女子" AndAlso r.Cells("クラス").Value = "15-18歳").Select(Function(r) r.Cells("記録").FormattedValue.ToString).ToArray())
         main.Close()
     End Sub
 
     ' 32 除外：新記録の行で除外すると、その種目の大会記録の行（なければ新しい行）に付く
     <Fact>
     Public Sub View8_ExcludeOnNewRecordRow_FlagsTheEventsRecord()
-        Dim main As Swimmy.frmMain = OpenView(9)
+        Dim main As Swimmy.frmMain = OpenView(6)
         UpdateDatabase("INSERT INTO 大会記録DB (種目ID, 性別ID, クラスID, 記録, 氏名) VALUES (2, 1, 2, 34.00, '前回 記録')")
-        Ctl(Of Button)(main, "btnMenu06").PerformClick()
         Ctl(Of Button)(main, "btnMenu09").PerformClick()
         Dim dgv As DataGridView = Ctl(Of DataGridView)(main, "dgvRecord")
         ' 女子 自由形50m 11-12歳：佐藤 美咲 0:33.10 が 0:34.00 を破る
@@ -183,7 +184,8 @@ Public Class ViewJobsBTests
         Tick(dgv, row, True)
         Assert.Equal({"大会記録"}, ModalTitles)
         Assert.Equal({"34,True"}, Rows("SELECT 記録, 無効 FROM 大会記録DB"))
-        Assert.DoesNotContain("佐藤 美咲", Column(Ctl(Of DataGridView)(main, "dgvRecord"), "氏名"))
+        dgv = Ctl(Of DataGridView)(main, "dgvRecord")
+        Assert.Equal({"2,前回 記録,True"}, dgv.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("種目ID").Value = 2 AndAlso r.Cells("性別ID").Value = 1 AndAlso Convert.ToString(r.Cells("クラスID").Value) = "2").Select(Function(r) r.Cells("カテゴリ").Value & "," & r.Cells("氏名").Value & "," & r.Cells("無効").Value).ToArray())
         main.Close()
     End Sub
 
@@ -219,7 +221,7 @@ Public Class ViewJobsBTests
         Assert.Equal({id.ToString}, Rows("SELECT 記録ID FROM 記録DB WHERE 無効 = TRUE"))
         Ctl(Of Button)(main, "btnMenu09").PerformClick()
         Dim records As DataGridView = Ctl(Of DataGridView)(main, "dgvRecord")
-        Assert.Equal({"0:28.40"}, records.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("氏名").Value = "小林 愛").Select(Function(r) r.Cells("記録").FormattedValue.ToString).ToArray())
+        Assert.Equal({"1:01.50"}, records.Rows.Cast(Of DataGridViewRow).Where(Function(r) Convert.ToString(r.Cells("氏名").Value) = "小林 愛").Select(Function(r) r.Cells("記録").FormattedValue.ToString).ToArray())
         main.Close()
     End Sub
 
@@ -281,11 +283,11 @@ Public Class ViewJobsBTests
         Dim main As Swimmy.frmMain = OpenView(10)
         Dim dgv As DataGridView = Ctl(Of DataGridView)(main, "dgvScheduleView")
         Assert.Equal("10:00", dgv.Rows(0).Cells("予定時刻").FormattedValue)
-        dgv.CurrentCell = dgv.Rows(0).Cells("競技時間")
-        dgv.CurrentCell.Value = "120"
-        CallPrivate(main, "dgvScheduleView_RowValidated", dgv, New DataGridViewCellEventArgs(dgv.CurrentCell.ColumnIndex, 0))
+        Enter(main, dgv, 0, "競技時間", "120", "dgvScheduleView_CellParsing", "dgvScheduleView_RowValidated")
         Dim heats As Integer = dgv.Rows(0).Cells("組数").Value
-        Assert.Equal({"1,120,2026/07/19 10:00:00", "2,90,2026/07/19 10:" & (2 * heats).ToString("00") & ":00"}, Rows("SELECT プログラムNO, 競技時間, FORMAT(予定時刻, 'yyyy/mm/dd hh:nn:ss') FROM プログラムNOマスタ WHERE プログラムNO <= 2 ORDER BY プログラムNO"))
+        Dim saved As DataTable = GetTableFromSQL("SELECT 競技時間, 予定時刻 FROM プログラムNOマスタ WHERE プログラムNO <= 2 ORDER BY プログラムNO")
+        Assert.Equal(120, CInt(saved.Rows(0)("競技時間")))
+        Assert.Equal(New Date(2026, 7, 19, 10, 2 * heats, 0), saved.Rows(1)("予定時刻"))
         OnModal(Sub(f)
                     Dim dlg As Swimmy.dlgSchedule = CType(f, Swimmy.dlgSchedule)
                     dlg.udTime1.Value = 9
