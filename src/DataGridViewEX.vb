@@ -101,7 +101,7 @@ Public Class DataGridViewEX
                     rc.Inflate(-2, -2)
                     ' Numbers are 1-based: row index 0 shows "1".
                     TextRenderer.DrawText(e.Graphics, (e.RowIndex + 1).ToString(),
-                    If(e.InheritedRowStyle.Font, Me.Font), rc, e.InheritedRowStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
+                    e.InheritedRowStyle.Font, rc, e.InheritedRowStyle.ForeColor, TextFormatFlags.Right Or TextFormatFlags.VerticalCenter)
                 End If
             End If
         End If

@@ -481,7 +481,7 @@ Module ModuleMain
     ''' ヒント（実行フォルダの Hint.txt、1行に1つ）から一つを選んで表示する。
     ''' </summary>
     Public Sub GetHint()
-        Dim strPath As String = AppDomain.CurrentDomain.BaseDirectory & "Hint.txt"
+        Dim strPath As String = My.Application.Info.DirectoryPath & "\Hint.txt"
         If Not File.Exists(strPath) Then Exit Sub
 
         Dim lstHint As New List(Of String)
@@ -501,7 +501,7 @@ Module ModuleMain
     ''' </summary>
     Public Sub LoadHelp()
         Try
-            MessageBox.Show(File.ReadAllText(AppDomain.CurrentDomain.BaseDirectory & "Help.txt"), "ヘルプ", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show(File.ReadAllText(My.Application.Info.DirectoryPath & "\Help.txt"), "ヘルプ", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
             MessageBox.Show("ヘルプを表示できませんでした。" & vbCrLf & ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -6,6 +6,8 @@
 '   left, with the bound row's edit committed in between;
 ' - after ending or cancelling an edit in the row being added, Mono moves on to the next new row, which adds
 '   another row and commits the first; .NET stays in the row;
+' - Mono adds a row (AddNew) whenever the current cell reaches the new row, also while it rebuilds its rows
+'   for a re-filtered list, which left a blank pending row in the list; that one is not added;
 ' - Mono keeps the index of the first displayed column when the columns are cleared, and the next paint then
 '   fails (the application closes);
 ' - Mono's DataGridViewComboBoxCell shows its value (an ID) instead of the matching DisplayMember text;
@@ -67,6 +69,7 @@ Partial Public Class DataGridViewEX
             Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
         End If
 
+        If (columnIndex <> CurrentCellAddress.X OrElse rowIndex <> CurrentCellAddress.Y) AndAlso Not CommitTextEdit() Then Return False
         Dim intRow As Integer = CurrentCellAddress.Y
         If intRow >= 0 AndAlso rowIndex >= 0 AndAlso rowIndex <> intRow AndAlso Not LeaveRow() Then Return False
         _InCore = True
@@ -87,6 +90,9 @@ Partial Public Class DataGridViewEX
             MyBase.OnUserAddedRow(e)
             Return
         End If
+        ' Mono は行を作り直す途中（Rows.Clear）でも新しい行へ移って行を足す。表と一覧の行数が合わないときは足さない
+        Dim manager As CurrencyManager = If(DataSource Is Nothing OrElse BindingContext Is Nothing, Nothing, TryCast(BindingContext(DataSource, DataMember), CurrencyManager))
+        If manager IsNot Nothing AndAlso Rows.Count - 1 <> manager.Count Then Return
         ' Mono は追加の途中で現在のセルを動かし、そのたびに追加を取り消しては足し直すので、
         ' 途中の移動は止め、追加した行（最後の行）へ移る
         Dim intColumn As Integer = CurrentCellAddress.X
@@ -96,7 +102,7 @@ Partial Public Class DataGridViewEX
         Finally
             _AddingRow = False
         End Try
-        If CurrentCell IsNot Nothing AndAlso CurrentCell.DataGridView Is Me Then Return
+        If CurrentRow IsNot Nothing AndAlso CurrentRow.DataGridView Is Me AndAlso CurrentRow.Index = Rows.Count - 1 AndAlso IsAddedRow(CurrentRow) Then Return
         FIELD_CURRENT_CELL.SetValue(Me, Nothing)
         MyBase.SetCurrentCellAddressCore(intColumn, Rows.Count - 1, True, False, False)
     End Sub
@@ -173,7 +179,7 @@ Partial Public Class DataGridViewEX
     Private Function LeaveRow() As Boolean
         _RowLeaving = True
         Try
-            If IsCurrentCellInEditMode AndAlso Not EndEdit() Then Return False
+            If Not CommitTextEdit() OrElse IsCurrentCellInEditMode AndAlso Not EndEdit() Then Return False
             Dim row As DataGridViewRow = CurrentRow
             If row Is Nothing OrElse row.DataBoundItem Is Nothing AndAlso row.IsNewRow Then Return True
             ' 何も入力されなかった追加行は Mono が取り消す

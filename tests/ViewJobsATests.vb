@@ -77,6 +77,7 @@ Public Class ViewJobsATests
         Assert.NotNull(clubID)
         ' 選手の追加：年齢・学年・クラスは生年月日と基準日（2026/04/01）から決まり、エントリータイムは記録DBへ
         groups.CurrentCell = groups.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("所属").Value = "テストSC").Cells("所属")
+        Assert.Equal(0, swimmers.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
         swimmers.Focus()
         swimmers.CurrentCell = swimmers.Rows(swimmers.NewRowIndex).Cells("氏名")
         Dim swimmer As DataGridViewRow = swimmers.CurrentRow
