@@ -66,8 +66,8 @@ Partial Public Class frmMain
                     ' least three integer digits, group separators and two decimals.
                     strValues &= "'" & Single.Parse(DR(DTC.Name)).ToString("#,#0,00.00") & "'"
                 ElseIf DTC.Name = "無効" Then
-                    ' True is written as 〇 and anything else as blank.
-                    strValues &= "'" & IIf(DR(DTC.Name), "〇", "") & "'"
+                    ' True is written as 〇 and anything else (also Null: an event without a record) as blank.
+                    strValues &= "'" & IIf(DR(DTC.Name) IsNot DBNull.Value AndAlso DR(DTC.Name), "〇", "") & "'"
                 Else
                     ' Doubling single quotes keeps the SQL string literal intact.
                     strValues &= "'" & DR(DTC.Index).ToString.Replace("'", "''") & "'"
