@@ -82,6 +82,8 @@ Namespace Global.Microsoft.Office.Interop.Excel
         Private _path As String
         Private ReadOnly _styles As New Dictionary(Of String, ICellStyle)
         Private Shared ReadOnly ConvertLock As New Object
+        ' Excel never hands out a half-written file: the award dialog's workers save and open the same .tmp at once.
+        Private Shared ReadOnly FileLock As New Object
 
         Friend Sub New(book As IWorkbook, fileName As String)
             Me.Book = book
@@ -95,7 +97,9 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
         ''' <summary>WorkbookFactory looks at the content (OLE2 = .xls, zip = .xlsx), not the extension.</summary>
         Friend Shared Function Load(fileName As String) As IWorkbook
-            Return WorkbookFactory.Create(New MemoryStream(File.ReadAllBytes(Native(fileName))))
+            SyncLock FileLock
+                Return WorkbookFactory.Create(New MemoryStream(File.ReadAllBytes(Native(fileName))))
+            End SyncLock
         End Function
 
         Public ReadOnly Property Worksheets As Sheets
@@ -106,9 +110,11 @@ Namespace Global.Microsoft.Office.Interop.Excel
 
         Public Sub Save()
             If _path Is Nothing Then Throw New InvalidOperationException("The workbook has no file name yet (use SaveAs).")
-            Using fs As New FileStream(Native(_path), FileMode.Create, FileAccess.Write)
-                Book.Write(fs)
-            End Using
+            SyncLock FileLock
+                Using fs As New FileStream(Native(_path), FileMode.Create, FileAccess.Write)
+                    Book.Write(fs)
+                End Using
+            End SyncLock
         End Sub
 
         ''' <summary>Written in the workbook's own format (a new workbook is .xlsx, one from an .xls stays .xls).</summary>
