@@ -258,8 +258,8 @@ Partial Public Class frmMain
         Dim dtStyleTeamCount As DataTable = GetTableFromSQL(GetSQL_StyleTeamCount)
         ' A null 順序 means there are no team events, so the team panel stays collapsed. Otherwise
         ' 順序 is the number of member columns.
-        scOrderView2.Panel2Collapsed = dtStyleTeamCount.Rows(0)("順序") Is DBNull.Value
-        If Not scOrderView2.Panel2Collapsed Then
+        scResultView2.Panel2Collapsed = dtStyleTeamCount.Rows(0)("順序") Is DBNull.Value
+        If Not scResultView2.Panel2Collapsed Then
             'テーブル取得
             dtResult = GetTableFromSQL(GetSQL_ResultTeam)
 
