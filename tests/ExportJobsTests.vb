@@ -32,10 +32,9 @@ Public Class ExportJobsTests
 
     ''' <summary>起動して大会を開く（起動フォルダの Data.mdb の代わりに、Load の後は試験の大会を読ませる）</summary>
     Private Sub StartMain(file As String)
-        Dim provider As String = PROVIDER
         OnModal()
         main = New Swimmy.frmMain
-        AddHandler main.Load, Sub() PROVIDER = provider
+        AddHandler main.Load, Sub() PROVIDER = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & file
         main.Show()
         CallPrivate(main, "OpenFile", file)
     End Sub
