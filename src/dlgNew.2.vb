@@ -160,6 +160,8 @@ Partial Public Class dlgNew
             listSql = New List(Of String)
 
             For Each dr As DataRow In tbMaster.Rows
+                ' 大会記録画面には記録のまだない種目・性別・クラスの行もある（無効も NULL で INSERT が通らない）ので、写さない
+                If dr("記録") Is DBNull.Value Then Continue For
                 ' A DBNull column becomes the SQL keyword NULL. Text values are quoted with single
                 ' quotes doubled, so a'b becomes 'a''b'. Dates become Jet literals such as
                 ' #2020/06/10#.

@@ -185,11 +185,18 @@ Partial Public Class frmMain
             'バックアップ
             CreateBackup(False)
 
+            ' パスワードで取り消されたときに戻すため、開いていた大会を覚えておく
+            Dim strOldName As String = strFileCompName, strOldPath As String = strFilePath, dateOld As Date = dateFileUpdate
             strFileCompName = Path.GetFileName(ofd.FileName).Replace(".mdb", "")
             strFilePath = ofd.FileName
             dateFileUpdate = File.GetLastWriteTime(ofd.FileName)
 
             OpenFile(ofd.FileName)
+            ' 取り消されると OpenFile は PROVIDER を元に戻して抜けるので、開いていた大会のままにする
+            If Not PROVIDER.EndsWith(ofd.FileName) Then
+                strFileCompName = strOldName : strFilePath = strOldPath : dateFileUpdate = dateOld
+                Exit Sub
+            End If
 
             'ランキングをダウンロード
             Dim dtSetup As DataTable = GetTableFromSQL("SELECT * FROM 大会マスタ")

@@ -57,6 +57,14 @@ Public Class ExportJobsTests
         Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub() action(f)))
     End Function
 
+    ''' <summary>ライセンスキーの画面（出るときにモニタリング募集のメッセージを出す）をキーを入れずに閉じる</summary>
+    Private Shared Sub CloseLicence()
+        OnModal(Later(Sub(licence)
+                          WaitFor(Function() ModalTitles.Contains("モニタリング試用募集中"), 5)
+                          licence.Close()
+                      End Sub), Sub(box) box.Close())
+    End Sub
+
     ''' <summary>ファイルを開く画面（Mono の OpenFileDialog）でファイル名を入れて開く</summary>
     Private Shared Function ChooseFile(file As String) As Action(Of Form)
         Return Sub(f)

@@ -161,4 +161,220 @@ Public Class FileJobsTests
         Assert.True(PreviewPages() >= 1)
     End Sub
 
+    ' 2 新規作成：案内の全頁（クラスはサンプルから）を通ると、大会ファイルができ、バックアップされて開かれる
+    <Fact>
+    Public Sub New_WizardWritesTheMeetThenOpensIt()
+        Dim past As String = OpenSampleMeet()
+        StartMain()
+        CallPrivate(main, "OpenFile", past)
+        ModalTitles.Clear()
+        Dim wizard As Swimmy.dlgNew = Nothing
+        OnModal(Later(Sub(f)
+                          Dim d As Swimmy.dlgNew = CType(f, Swimmy.dlgNew)
+                          wizard = d
+                          d.cmbRaceName.Text = "新しい大会"
+                          d.cmbRacePlace.Text = "市民プール"
+                          d.dtpRaceDate1.Value = #2026-07-19#
+                          d.btnLaneDelete.PerformClick()
+                          d.btnClassSample.PerformClick()
+                          d.btnNext1.PerformClick()
+                          d.btnNext2.PerformClick()
+                          ' 開催競技：自由形50m と ﾘﾚｰ200m を 女子・男子、タイム決勝、全クラスで
+                          For Each held In {New With {.dgv = d.dgvRace1Individual, .ev = 2}, New With {.dgv = d.dgvRace1Team, .ev = 24}}
+                              Dim dt As DataTable = Table(held.dgv)
+                              Dim classes As List(Of DataColumn) = dt.Columns.Cast(Of DataColumn).Where(Function(c) IsInteger(c.ColumnName)).ToList()
+                              Dim row As DataRow = dt.NewRow()
+                              row("種目ID") = held.ev : row("性別ID") = 1 : row("レースID") = 1
+                              For Each c In classes : row(c) = True : Next
+                              row("クラス") = String.Join(",", classes.Select(Function(c) c.ColumnName))
+                              dt.Rows.Add(row)
+                              For Each blank In dt.Select("種目ID IS NULL") : blank.Delete() : Next   ' 画面の空の新しい行
+                          Next
+                          d.btnNext3.PerformClick()
+                          ' 競技方法：女子・男子を別のプログラムに、クラスは 1, 2, … の順
+                          Dim no As Integer = 0
+                          For Each prog In {New With {.dgv = d.dgvRace2Individual, .ev = 2}, New With {.dgv = d.dgvRace2Team, .ev = 24}}
+                              Dim dt As DataTable = Table(prog.dgv)
+                              For Each sex In {1, 2}
+                                  no += 1
+                                  Dim row As DataRow = dt.NewRow()
+                                  row("プログラムNO") = no : row("種目ID") = prog.ev : row("性別ID") = sex : row("レースID") = 1
+                                  row("種目") = GetValuefromSQL("SELECT 種目 FROM 種目マスタ WHERE 種目ID = " & prog.ev)
+                                  row("性別") = If(sex = 1, "女子", "男子") : row("レース") = "タイム決勝"
+                                  Dim k As Integer = 0
+                                  For Each c In dt.Columns.Cast(Of DataColumn).Where(Function(x) IsInteger(x.ColumnName))
+                                      k += 1 : row(c) = k.ToString
+                                  Next
+                                  dt.Rows.Add(row)
+                                  Dim g As DataGridViewRow = prog.dgv.Rows.Cast(Of DataGridViewRow).First(Function(r) r.DataBoundItem IsNot Nothing AndAlso CType(r.DataBoundItem, DataRowView).Row Is row)
+                                  g.Cells("種目").Value = row("種目") : g.Cells("性別").Value = row("性別") : g.Cells("レース").Value = row("レース")
+                              Next
+                              For Each blank In dt.Select("種目ID IS NULL") : blank.Delete() : Next
+                          Next
+                          d.btnNext4.PerformClick()
+                          d.btnNext5.PerformClick()
+                          d.btnNext6.PerformClick()
+                      End Sub),
+                Sub(f)
+                    Dim sample As Swimmy.dlgClassSample = CType(f, Swimmy.dlgClassSample)
+                    sample.cmbClassSample.SelectedValue = "年齢別"
+                    sample.btnOK.PerformClick()
+                End Sub)
+        CallPrivate(main, "btnNew_Click", main, EventArgs.Empty)
+
+        Dim file As String = Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "新しい大会.mdb")
+        Assert.Equal(DialogResult.OK, wizard.DialogResult)
+        Assert.Equal({"新規作成 ( 1 / 6 ) - 基本情報", "クラスサンプル"}, ModalTitles)
+        Assert.Equal(file, Swimmy.ModuleMain.strFilePath.Replace("\", "/"))
+        Assert.EndsWith("新しい大会.mdb", Swimmy.ModuleMain.PROVIDER)
+        Assert.Equal("新しい大会", GetValuefromSQL("SELECT 大会 FROM 大会マスタ"))
+        Assert.Equal(7, GetValuefromSQL("SELECT COUNT(*) FROM レーンマスタ"))
+        Assert.Equal(7, GetValuefromSQL("SELECT COUNT(*) FROM クラスマスタ"))
+        Assert.Equal(5 * 2 + 2 * 2, GetValuefromSQL("SELECT COUNT(*) FROM 競技DB"))
+        Assert.Equal(4, GetValuefromSQL("SELECT COUNT(*) FROM プログラムNOマスタ"))
+        Assert.Equal(16, GetValuefromSQL("SELECT 得点 FROM 得点DB WHERE プログラムNO = 3 AND 順位 = 1"))
+        Assert.False(IO.File.Exists(Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "NewData.mdb")))
+        ' 切り替えの前（開いていた大会）と後（新しい大会）のバックアップ
+        Assert.Equal(2, Directory.GetFiles(Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "BK"), "*.dat").Length)
+        Assert.EndsWith(" - 新しい大会", main.Text)
+    End Sub
+
+    ' 2 新規作成：すでにある大会の名前では次の頁へ進まない
+    <Fact>
+    Public Sub New_RefusesANameAlreadyUsed()
+        OpenSampleMeet()
+        Dim stayed As Boolean = False
+        OnModal(Later(Sub(f)
+                          Dim d As Swimmy.dlgNew = CType(f, Swimmy.dlgNew)
+                          d.cmbRaceName.Text = "試験大会"
+                          d.cmbRacePlace.Text = "市民プール"
+                          d.btnNext1.PerformClick()
+                          stayed = d.pnlNewRace1.Visible
+                          d.btnCancel1.PerformClick()
+                      End Sub))
+        Assert.Equal(DialogResult.Cancel, New Swimmy.dlgNew(True).ShowDialog())
+        Assert.True(stayed)
+        ' 一覧の名前と同じなので過去の大会の写しを尋ねられ（取り消し）、次へで名前の誤り
+        Assert.Equal({"過去の大会より設定", "エラー"}, ModalTitles.Skip(1))
+    End Sub
+
+    ' 2 新規作成：過去の大会を選ぶと、設定と大会記録を写し、申込・選手・キー・パスワードは写さない（写しは最適化する）
+    <Fact>
+    Public Sub New_CopiesAPastMeetWithoutEntries()
+        Dim past As String = OpenSampleMeet()
+        UpdateDatabase("INSERT INTO 大会記録DB (種目ID, 性別ID, クラスID, 記録, 氏名, 無効) VALUES (2, 1, 5, 27.5, '記録保持者', FALSE)")
+        UpdateDatabase("UPDATE 大会マスタ SET ライセンスキー = 'KEY'")
+        SetPassword(past, "secret")
+        Dim copied As DataTable = Nothing
+        Dim counts As Object() = Nothing
+        OnModal(Later(Sub(f)
+                          Dim d As Swimmy.dlgNew = CType(f, Swimmy.dlgNew)
+                          d.cmbRaceName.SelectedIndex = d.cmbRaceName.Items.IndexOf("試験大会")
+                          copied = GetTableFromSQL("SELECT 大会, 会場, ライセンスキー, パスワード FROM 大会マスタ")
+                          counts = {GetValuefromSQL("SELECT COUNT(*) FROM 大会記録DB"), GetValuefromSQL("SELECT COUNT(*) FROM 選手マスタ"),
+                                    GetValuefromSQL("SELECT COUNT(*) FROM 記録DB"), GetValuefromSQL("SELECT COUNT(*) FROM 競技DB")}
+                          d.btnCancel1.PerformClick()
+                      End Sub),
+                Sub(box) box.DialogResult = DialogResult.OK)
+        Call New Swimmy.dlgNew(True).ShowDialog()
+        Assert.Equal("過去の大会より設定", ModalTitles(1))
+        Assert.Equal(New Object() {"テスト水泳大会", "市民プール", DBNull.Value, DBNull.Value}, copied.Rows(0).ItemArray)
+        Assert.Equal(New Object() {1, 0, 0, 46}, counts)
+    End Sub
+
+    ' 3 開く：パスワードが違えば開かず、取り消すと前の大会が開いたまま
+    <Fact>
+    Public Sub Open_WrongPasswordThenCancel_KeepsTheOpenMeet()
+        Dim first As String = OpenSampleMeet()
+        Dim second As String = Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "第二大会.mdb")
+        IO.File.Copy(first, second)
+        SetPassword(second, "secret")
+        StartMain()
+        CallPrivate(main, "OpenFile", first)
+        Dim title As String = main.Text
+        ModalTitles.Clear()
+        OnModal(Sub(f) ChooseFile(f, second),
+                Later(Sub(f)
+                          Dim dlg As Swimmy.dlgPassword = CType(f, Swimmy.dlgPassword)
+                          dlg.txtPassword.Text = "wrong"
+                          dlg.btnOK.PerformClick()
+                          dlg.btnCancel.PerformClick()
+                      End Sub))
+        CallPrivate(main, "btnOpen_Click", main, EventArgs.Empty)
+        Assert.Equal({"パスワード"}, ModalTitles.Skip(2))   ' 開く、パスワードの画面、違うという知らせだけ
+        Assert.Equal(first, Swimmy.ModuleMain.strFilePath)
+        Assert.Equal("試験大会", Swimmy.ModuleMain.strFileCompName)
+        Assert.EndsWith(first, Swimmy.ModuleMain.PROVIDER)
+        Assert.Equal(title, main.Text)
+    End Sub
+
+    ' 4 印刷：どの画面もプレビューの頁が描ける
+    <Fact>
+    Public Sub Print_PreviewDrawsPagesOfEveryView()
+        Dim file As String = OpenSampleMeet()
+        StartMain()
+        CallPrivate(main, "OpenFile", file)
+        Dim pages As New List(Of Integer)
+        For i As Integer = 0 To Swimmy.ModuleMain.VIEW_LIST.Length - 1
+            main.tscbSelectView.SelectedIndex = i
+            Dim dlg As New Swimmy.dlgPrintPreview(main)
+            dlg.Show()
+            Assert.Equal(1, PreviewPages())
+            pages.Add(Swimmy.ModulePrint.MaximumPage)
+            ' プレビューのクリックで拡大、もう一度で戻る
+            CallPrivate(dlg, "ppcPreview_Click", dlg.ppcPreview, EventArgs.Empty)
+            CallPrivate(dlg, "ppcPreview_Click", dlg.ppcPreview, EventArgs.Empty)
+            Assert.True(dlg.ppcPreview.Zoom > 0 AndAlso CBool(dlg.ppcPreview.Tag))
+            dlg.Close()
+        Next
+        ' 申込は 16 人で 2 頁、プログラムは組がまだないので 0 頁
+        Assert.Equal(2, pages(0))
+        Assert.Equal(0, pages(1))
+    End Sub
+
+    ' 4 印刷：プログラムの印刷設定（2列印刷）が記録され、プレビューに使われる
+    <Fact>
+    Public Sub Print_SetupPrintChoosesTheProgramLayout()
+        Dim file As String = OpenSampleMeet()
+        StartMain()
+        CallPrivate(main, "OpenFile", file)
+        main.tscbSelectView.SelectedIndex = 1
+        Dim dlg As New Swimmy.dlgPrintPreview(main)
+        dlg.Show()
+        OnModal(Sub(f)
+                    Dim setup As Swimmy.dlgSetupPrint = CType(f, Swimmy.dlgSetupPrint)
+                    setup.cmbType.SelectedIndex = 1
+                    setup.btnOK.PerformClick()
+                End Sub)
+        dlg.btnSetupPrint.PerformClick()
+        Assert.Equal(1, Swimmy.ModulePrint.intPrintType)
+        Assert.Equal(1, GetValuefromSQL("SELECT タイプ FROM 印刷マスタ WHERE 画面ID = 1"))
+        Assert.Equal(1, PreviewPages())
+        dlg.Close()
+    End Sub
+
+    ' 4 印刷：印刷とプログラムの Excel 出力はライセンスの確認から始まり、キーがなければ何もしない
+    <Fact>
+    Public Sub Print_PrintAndExcelBeginBehindTheLicenceCheck()
+        Dim file As String = OpenSampleMeet()
+        StartMain()
+        CallPrivate(main, "OpenFile", file)
+        main.tscbSelectView.SelectedIndex = 1
+        Dim dlg As New Swimmy.dlgPrintPreview(main)
+        dlg.Show()
+        Assert.True(dlg.btnExcel.Visible)
+        For Each button As Button In {dlg.btnPrint, dlg.btnExcel}
+            ModalTitles.Clear()
+            ' ライセンスキーの画面（出るときにモニタリング募集のメッセージを出す）をキーを入れずに閉じる
+            OnModal(Later(Sub(licence)
+                              WaitFor(Function() ModalTitles.Contains("モニタリング試用募集中"), 5)
+                              licence.Close()
+                          End Sub), Sub(box) box.Close())
+            button.PerformClick()
+            Assert.Equal({"ライセンスキー", "モニタリング試用募集中"}, ModalTitles)
+        Next
+        Assert.False(IO.File.Exists(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.Desktop), "試験大会 - 印刷用プログラム.xlsx")))
+        dlg.Close()
+    End Sub
+
 End Class
