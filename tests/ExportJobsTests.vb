@@ -70,7 +70,7 @@ Public Class ExportJobsTests
         Return Sub(f)
                    Dim all As Func(Of Control, IEnumerable(Of Control)) = Nothing
                    all = Function(c) c.Controls.Cast(Of Control).SelectMany(Function(k) {k}.Concat(all(k)))
-                   all(f).OfType(Of ComboBox).First(Function(c) c.Text.StartsWith("*.")).Text = file
+                   all(f).OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = file
                    all(f).OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
                End Sub
     End Function
@@ -103,6 +103,43 @@ Public Class ExportJobsTests
         WaitFor(Function() rank.IsDisposed)
     End Sub
 
+    ' 10 エクスポート：申込はライセンスなしで、所属ごとの .xls に画面と同じ列と選手を書く（列幅も画面から）
+    <Fact>
+    Public Sub Export_EntriesWriteAnXlsPerClubLikeTheGrid()
+        StartMain(OpenSampleMeet())
+        ShowView(0)
+        OnModal(AddressOf PressOK, AddressOf PressOK)
+        Click("btnExport")
+        Assert.Equal(3, Directory.GetFiles(desktop, "試験大会 - 申込(*).xls").Length)
+        Dim sheet As ISheet
+        Using fs As FileStream = File.OpenRead(OnDesktop("申込(さくらSC).xls"))
+            sheet = New HSSFWorkbook(fs).GetSheet("個人")
+        End Using
+        Dim grid As List(Of DataGridViewColumn) = main.dgvOrderIndividual.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
+        Assert.Equal(grid.Select(Function(c) c.HeaderText), Cells(sheet.GetRow(0)))
+        Assert.Equal(Rows("SELECT 氏名 FROM 選手マスタ WHERE 所属ID = 1").OrderBy(Function(n) n), Enumerable.Range(1, sheet.LastRowNum).Select(Function(r) sheet.GetRow(r).GetCell(0).ToString()).OrderBy(Function(n) n))
+        Assert.Equal(CInt(main.dgvOrderIndividual.Columns("氏名").Width / 6 * 256), sheet.GetColumnWidth(0))
+    End Sub
+
+    ' 10 エクスポート：他の画面はライセンスの確認から始まる。確認の後ろでは、所属別結果を所属ごとに個人と団体のシートへ
+    <Fact>
+    Public Sub Export_ResultsBeginBehindTheLicenceCheck()
+        StartMain(OpenSampleMeet())
+        ShowView(3)
+        CloseLicence()
+        Click("btnExport")
+        Assert.Contains("ライセンスキー", ModalTitles)
+        Assert.Empty(Directory.GetFiles(desktop, "試験大会 - *"))
+        OnModal(AddressOf PressOK, AddressOf PressOK)
+        CallPrivate(main, "FileExportResult")
+        Using fs As FileStream = File.OpenRead(OnDesktop("所属別結果(北高校水泳部).xls"))
+            Dim book As New HSSFWorkbook(fs)
+            Assert.Equal({"個人", "団体"}, Enumerable.Range(0, book.NumberOfSheets).Select(Function(i) book.GetSheetName(i)))
+            Assert.Equal(6, book.GetSheet("個人").LastRowNum)
+            Assert.Equal(2, book.GetSheet("団体").LastRowNum)
+        End Using
+    End Sub
+
     ' 10 エクスポート：団体種目のない大会では、所属別結果の団体の欄は閉じていて、団体のシートは作らない
     <Fact>
     Public Sub Export_ResultsOfAMeetWithoutRelaysHaveNoRelaySheet()
@@ -121,6 +158,54 @@ Public Class ExportJobsTests
         End Using
     End Sub
 
+    ' 10 エクスポート：大会記録のない種目（除外も Null）は空欄で書く
+    <Fact>
+    Public Sub Export_EventsWithoutAMeetRecordAreWrittenBlank()
+        StartMain(OpenSampleMeet())
+        ShowView(8)
+        OnModal(AddressOf PressOK, AddressOf PressOK)
+        CallPrivate(main, "FileExportRecord")
+        Using fs As FileStream = File.OpenRead(OnDesktop("大会記録.xls"))
+            Dim sheet As ISheet = New HSSFWorkbook(fs).GetSheet("大会記録")
+            Assert.Equal(main.dgvRecord.Rows.Count, sheet.LastRowNum)
+            Assert.Equal("", sheet.GetRow(1).GetCell(Cells(sheet.GetRow(0)).ToList().IndexOf("除外")).ToString())
+        End Using
+    End Sub
+
+    ' 5 賞状：テンプレート.xls の賞状シートの ##キー## を1位の選手で埋めた PDF をプレビューに出す。印刷はライセンスの確認から
+    <Fact>
+    Public Sub Award_CertificateIsAPdfOfTheWinner()
+        OpenSampleMeet()
+        SwimProgramOne()
+        ' 実行ファイルの隣のテンプレート.xls は試験ホストの起動フォルダにないので、写し先に先に置く
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "テンプレート.xls"), Path.Combine(DATABASE_PATH, "テンプレート.xls"))
+        StartMain(strFilePath)
+        Dim winner As String = "", text As String = ""
+        OnModal(Later(Sub(f)
+                          Dim dlg As Swimmy.dlgPrintPreviewAward = CType(f, Swimmy.dlgPrintPreviewAward)
+                          WaitFor(Function() dlg.cmbAwardType.DataSource IsNot Nothing)
+                          dlg.cmbAwardType.SelectedValue = 1
+                          WaitFor(Function() dlg.btnPrint.Enabled AndAlso File.Exists(Path.Combine(DATABASE_PATH, "tmp", "賞状.tmp")))
+                          winner = dlg.dgvAwardTarget1.Rows(0).Cells("氏名").Value
+                          dlg.dgvAwardTarget1.CurrentCell = dlg.dgvAwardTarget1.Rows(0).Cells("氏名")
+                          WaitFor(Function() dlg.pdfPreview.BackgroundImage IsNot Nothing)
+                          Dim info As New ProcessStartInfo("pdftotext", """" & Path.Combine(DATABASE_PATH, "tmp", "賞状.tmpp") & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+                          Using p As Process = Process.Start(info)
+                              text = p.StandardOutput.ReadToEnd()
+                          End Using
+                          ModalTitles.Clear()
+                          CloseLicence()
+                          dlg.btnPrint.PerformClick()
+                          dlg.btnExit.PerformClick()
+                      End Sub))
+        Click("btnPrintAward")
+        Assert.Equal("山田 花子", winner)
+        Assert.Contains("山田 花子", text)
+        Assert.Contains("0:38.50", text)
+        Assert.Equal("ライセンスキー", ModalTitles(0))
+        Assert.DoesNotContain("Print", ModalTitles)
+    End Sub
+
     ' 6 復元：選んだバックアップを大会に戻し、戻す前の状態もバックアップに残す
     <Fact>
     Public Sub Restore_PutsTheBackupBackAndKeepsTheCurrentState()
@@ -133,6 +218,46 @@ Public Class ExportJobsTests
         Click("btnRestore")
         Assert.Equal(3, main.dgvOrderGroup.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Count())
         Assert.Equal(2, Directory.GetFiles(Path.Combine(DATABASE_PATH, "BK")).Length)
+    End Sub
+
+    ' 7 終了：メイン画面を閉じ、開いている大会をバックアップする
+    <Fact>
+    Public Sub Exit_ClosesAndBacksUpTheMeet()
+        StartMain(OpenSampleMeet())
+        Click("btnExit")
+        Assert.True(main.IsDisposed)
+        Assert.Single(Directory.GetFiles(Path.Combine(DATABASE_PATH, "BK"), "試験大会_*.dat"))
+    End Sub
+
+    ' 11 エントリーファイル：所属ごとの個人と団体の CSV を作り、空にした大会へ取り込むと同じ申込に戻る
+    <Fact>
+    Public Sub EntryFile_CsvPerClubImportsBack()
+        StartMain(OpenSampleMeet())
+        ShowView(0)
+        Const SQL_ENTRIES As String = "SELECT G.所属, S.氏名, S.ﾌﾘｶﾞﾅ, S.生年月日, R.競技ID, R.エントリー FROM (記録DB R INNER JOIN 選手マスタ S ON S.選手ID = R.選手ID) INNER JOIN 所属マスタ G ON G.所属ID = S.所属ID WHERE R.競技ID NOT IN (SELECT 競技ID FROM 競技DB WHERE 種目ID IN (SELECT 種目ID FROM 団体種目DB)) ORDER BY S.ﾌﾘｶﾞﾅ, R.競技ID"
+        Const SQL_RELAYS As String = "SELECT G.所属, R.競技ID, R.エントリー, O.順序, S.氏名 FROM ((記録DB R INNER JOIN 所属マスタ G ON G.所属ID = R.選手ID) INNER JOIN 団体オーダーDB O ON O.記録ID = R.記録ID) INNER JOIN 選手マスタ S ON S.選手ID = O.選手ID ORDER BY R.競技ID, G.所属, O.順序"
+        Dim entries As String() = Rows(SQL_ENTRIES), relays As String() = Rows(SQL_RELAYS)
+        OnModal(AddressOf PressOK, AddressOf PressOK)
+        Click("btnEntryFile")
+        Dim individual As String() = Directory.GetFiles(desktop, "試験大会 - エントリーファイル個人(*).csv")
+        Dim team As String() = Directory.GetFiles(desktop, "試験大会 - エントリーファイル団体(*).csv")
+        Assert.Equal(3, individual.Length)
+        Assert.Equal(3, team.Length)
+        UpdateDatabase(New List(Of String) From {"DELETE FROM 団体オーダーDB", "DELETE FROM 記録DB", "DELETE FROM 選手マスタ", "DELETE FROM 所属マスタ"})
+        For Each csv As String In individual.Concat(team)
+            Dim dlg As New Swimmy.dlgImport(0)
+            ' ファイルは作業スレッドが読むので、読み終えて取込ボタンが使えるようになってから押す
+            Dim poll As New Timer With {.Interval = 100}
+            AddHandler poll.Tick, Sub()
+                                      If dlg.dgvImport.DataSource Is Nothing OrElse Not dlg.btnImport.Enabled Then Exit Sub
+                                      poll.Stop()
+                                      dlg.btnImport.PerformClick()
+                                  End Sub
+            OnModal(Sub(f) poll.Start(), AddressOf PressOK, ChooseFile(csv), AddressOf PressOK)
+            Assert.Equal(DialogResult.OK, dlg.ShowDialog())
+        Next
+        Assert.Equal(entries, Rows(SQL_ENTRIES))
+        Assert.Equal(relays, Rows(SQL_RELAYS))
     End Sub
 
     ' 印刷用プログラム（印刷のプレビューからの Excel 出力）：ライセンスの確認の後ろから、組・レーンの並んだ .xlsx を作る
