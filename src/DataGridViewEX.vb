@@ -260,7 +260,8 @@ Public Class DataGridViewEX
 
         'ヘッダーチェックボックスのサイズ、位置設定--------------------------------------------------------
         Dim checkBoxHeaderPos As System.Drawing.Rectangle = GetCellDisplayRectangle(Columns(ColumnName).Index, -1, True)
-        Dim checkBoxHeaderSize As System.Drawing.Size = MyCheckBox.DisplayRectangle.Size
+        ' The auto size, not DisplayRectangle: Mono lays the box out later and gives its default 104 x 24 here.
+        Dim checkBoxHeaderSize As System.Drawing.Size = MyCheckBox.PreferredSize
         'チェックボックスの大きさを取得
         '列幅より大きくなる時は自動的に列幅を広げ、下のSetBoundに反映される
         Columns(ColumnName).HeaderText = Columns(ColumnName).HeaderText

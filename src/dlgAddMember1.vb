@@ -128,6 +128,8 @@ Public Class dlgAddMember1
             Dim filter As String = "所属ID = " & cmbGroup.SelectedValue
             Dim obj As BindingSource = cmbMember.DataSource
             obj.Filter = filter
+            ' Mono は絞り込んだ一覧の選択を外す（.NET は先頭の選手）ので、先頭を選び直す
+            If cmbMember.Items.Count <> 0 Then cmbMember.SelectedIndex = 0
         End If
 
     End Sub

@@ -80,6 +80,8 @@ Public Class dlgAddSet
 
         Dim bs = CType(cmbSet.DataSource, BindingSource)
         bs.Filter = "プログラムNO = " & cmbNO.SelectedValue
+        ' Mono は絞り込んだ一覧の選択を外す（.NET は先頭の組）ので、先頭を選び直す
+        If cmbSet.Items.Count <> 0 Then cmbSet.SelectedIndex = 0
 
     End Sub
 

@@ -77,6 +77,8 @@ Public Class dlgMoveMember
             Exit Sub
         Else
             bs.Filter = "プログラムNO = " & cmbNO.SelectedValue
+            ' Mono は絞り込んだ一覧の選択を外す（.NET は先頭）ので、先頭を選び直す
+            If cmbSet.Items.Count <> 0 Then cmbSet.SelectedIndex = 0
         End If
 
     End Sub
@@ -92,6 +94,7 @@ Public Class dlgMoveMember
             Exit Sub
         Else
             bs.Filter = "プログラムNO = " & cmbNO.SelectedValue & " AND 組 = " & cmbSet.SelectedValue
+            If cmbLane.Items.Count <> 0 Then cmbLane.SelectedIndex = 0
         End If
 
     End Sub

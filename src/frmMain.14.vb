@@ -498,6 +498,8 @@ Partial Public Class frmMain
 
             End Select
         Next
+        ' Mono sizes the Fill column when it is set and again only on layout, not when the columns after it are hidden.
+        dgvProgramEvent.PerformLayout()
 
     End Sub
 

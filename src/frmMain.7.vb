@@ -289,6 +289,10 @@ Partial Public Class frmMain
         e.Row.Cells("記録ID").Value = -1
         e.Row.Cells("競技ID").Value = table.Rows(0)("競技ID")
         e.Row.Cells("競技").Value = table.Rows(0)("競技ID")
+        ' 競技のセルを通らずに保存しても標準記録の確認（CheckOrderError）ができるように
+        e.Row.Cells("種目ID").Value = table.Rows(0)("種目ID")
+        e.Row.Cells("性別ID").Value = table.Rows(0)("性別ID")
+        e.Row.Cells("クラスID").Value = table.Rows(0)("クラスID")
         e.Row.Cells("所属ID").Value = dgvOrderGroup.CurrentRow.Cells("所属ID").Value
         e.Row.Cells("人数").Value = table.Rows(0)("人数")
     End Sub

@@ -136,6 +136,22 @@ Public Class ViewJobsATests
     End Sub
 
     <Fact>
+    Public Sub View0_RelayEnteredWithDefaultEventIsSaved()
+        Dim main As Swimmy.frmMain = OpenMain()
+        ' さくらSC のリレー：競技は既定（一覧の先頭）のまま、エントリータイムだけ入れて行を離れる
+        Dim team As DataGridView = main.dgvOrderTeam
+        team.Focus()
+        team.CurrentCell = team.Rows(team.NewRowIndex).Cells("エントリー")
+        Dim relay As DataGridViewRow = team.CurrentRow
+        Type(team, relay, "エントリー", "2:40.00", "備考")
+        OnModal(AddressOf PressOK)
+        main.dgvOrderGroup.Focus()
+        main.dgvOrderGroup.CurrentCell = main.dgvOrderGroup.Rows(1).Cells("所属")
+        Assert.Equal(240.0, CDbl(Value("SELECT エントリー FROM 記録DB WHERE 選手ID = 1 AND 距離 = 200")))
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub View1_HeatsResultsAndStartList()
         Dim main As Swimmy.frmMain = OpenMain()
         CreateProgram(main)
@@ -182,6 +198,59 @@ Public Class ViewJobsATests
         main.btnAddMember.PerformClick()
         Assert.Equal(recordID, CInt(free.Cells("記録ID").Value))
         Assert.Equal(free.Cells("レーン").Value, Value("SELECT レーン FROM 記録DB WHERE 記録ID = " & recordID))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub View1_HeatInsertedBeforeTheFirstHeatOfTheProgramChosenInTheDialog()
+        ' プログラム1 の2組から組の挿入を開き、プログラムを2に替えて OK：プログラム2 の1組の前に空の組
+        Dim main As Swimmy.frmMain = OpenMain()
+        CreateProgram(main)
+        Dim heats As Integer = CInt(Value("SELECT MAX(組) FROM 記録DB WHERE プログラムNO = 2"))
+        main.dgvProgramRace.CurrentCell = Lane(main, 1, 2, 1).Cells("氏名")
+        OnModal(Later(Sub(f)
+                          Dim dlg = CType(f, Swimmy.dlgAddSet)
+                          dlg.cmbNO.SelectedValue = 2
+                          dlg.btnOK.PerformClick()
+                      End Sub))
+        main.btnInsertSet.PerformClick()
+        Assert.Equal(-100, CInt(Value("SELECT 選手ID FROM 記録DB WHERE プログラムNO = 2 AND 組 = 1")))
+        Assert.Equal(heats + 1, CInt(Value("SELECT MAX(組) FROM 記録DB WHERE プログラムNO = 2")))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub View1_SwimmerAddedToLaneWithTheDialogsFirstChoice()
+        ' 佐藤 美咲（さくらSC の一覧の先頭）の背泳ぎ50m をプログラム作成のあとで申し込み、選手はそのままで OK
+        Dim main As Swimmy.frmMain = OpenMain()
+        CreateProgram(main)
+        Assert.True(UpdateDatabase("INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー) VALUES (2, 12, 50, 40)"))
+        main.dgvProgramRace.CurrentCell = Lane(main, 1, 1, 1).Cells("氏名")
+        ModalTitles.Clear()
+        OnModal(Later(Sub(f)
+                          CType(f, Swimmy.dlgAddMember1).btnOK.PerformClick()
+                          If f.Visible Then f.Close()
+                      End Sub))
+        main.btnAddMember.PerformClick()
+        Assert.DoesNotContain("エラー", ModalTitles)
+        Assert.Equal(1, CInt(Value("SELECT COUNT(*) FROM 記録DB WHERE 選手ID = 2 AND プログラムNO = 1 AND 組 = 1 AND レーン = 1")))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub View1_SwimmerMovedToTheDialogsFirstHeatAndLane()
+        ' 山田 花子（プログラム1 の1組4レーン）を移動、プログラムはそのままで OK：1組の空いた最初のレーンへ
+        Dim main As Swimmy.frmMain = OpenMain()
+        CreateProgram(main)
+        main.dgvProgramRace.CurrentCell = Lane(main, 1, 1, 4).Cells("氏名")
+        ModalTitles.Clear()
+        OnModal(Later(Sub(f)
+                          CType(f, Swimmy.dlgMoveMember).btnOK.PerformClick()
+                          If f.Visible Then f.Close()
+                      End Sub))
+        main.btnMoveMember.PerformClick()
+        Assert.DoesNotContain("エラー", ModalTitles)
+        Assert.Equal({1, 1}, {CInt(Value("SELECT 組 FROM 記録DB WHERE プログラムNO = 1 AND 選手ID = 1")), CInt(Value("SELECT レーン FROM 記録DB WHERE プログラムNO = 1 AND 選手ID = 1"))})
         main.Close()
     End Sub
 

@@ -277,6 +277,30 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 33 表彰などのチェック列：見出しのチェックボックス（すべて選ぶ・外す）はチェック列の見出しの中に出る
+    <Fact>
+    Public Sub HeaderCheckBox_SitsInTheTickColumnHeader()
+        OpenSampleMeet()
+        Dim dlg As New Swimmy.dlgExeProgramOrder
+        dlg.Show()
+        Application.DoEvents()
+        Dim dgv As DataGridView = dlg.dgvExeProgramOrder
+        Dim box As CheckBox = dgv.Controls.OfType(Of CheckBox)().Single()
+        Assert.True(dgv.GetCellDisplayRectangle(dgv.Columns("C").Index, -1, True).Contains(box.Bounds), box.Bounds.ToString())
+        dlg.Close()
+    End Sub
+
+    ' 25 画面1を出したままエントリータイムのコピー（プログラム作成も同じ）で作り直しても、プログラム名の列は残りの幅に広がる
+    <Fact>
+    Public Sub View1_RebuiltWhileShown_ProgramNamesKeepTheirWidth()
+        Dim main As Swimmy.frmMain = OpenView(1)
+        Dim before As Integer = Ctl(Of DataGridView)(main, "dgvProgramEvent").Columns("プログラム").Width
+        OnModal(Sub(box) box.DialogResult = DialogResult.OK, Sub(box) box.DialogResult = DialogResult.OK)
+        CallPrivate(main, "btnExeCopyEntryTime_Click", main, EventArgs.Empty)
+        Assert.Equal(before, Ctl(Of DataGridView)(main, "dgvProgramEvent").Columns("プログラム").Width)
+        main.Close()
+    End Sub
+
     ' 34 スケジュール：競技時間を変えると以後の予定時刻が組数 × 競技時間ずつずれ、開始時刻は dlgSchedule で
     <Fact>
     Public Sub View10_Schedule_DurationAndStartTimeRecompute()
