@@ -138,7 +138,8 @@ Public Class DataGridViewEX
     End Sub
 
     Private Sub DataGridViewEX_KeyDown(sender As Object, e As KeyEventArgs) Handles Me.KeyDown
-        If CurrentCell Is Nothing OrElse CurrentCell.ReadOnly Then
+        ' 行を選んだ Delete は行の削除（UserDeletingRow がセルの値を読む）なので、セルは空にしない
+        If CurrentCell Is Nothing OrElse CurrentCell.ReadOnly OrElse CurrentRow.Selected Then
             Exit Sub
         End If
         '編集不可セルなら何もしない

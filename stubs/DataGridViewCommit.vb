@@ -5,7 +5,12 @@
 ' On Mono, before a text edit of a DataGridViewEX is ended (the current cell moves, a mouse click, the grid is
 ' left: see DataGridViewRowEvents.vb), CommitTextEdit commits it the .NET way: CellValidating with the typed
 ' text, then CellParsing, the value stored, CellValidated, CellEndEdit. Mono's CommitEdit is then not reached.
+' A choice from a combo box cell's list is committed the same way, its text turned into the list's ValueMember
+' value as .NET's DataGridViewComboBoxCell.ParseFormattedValue does (Mono's parses the shown text as the cell's
+' String type, so the ID column got the text and the choice never reached the database).
+' A click on a row header makes the row's leftmost cell the current cell, as in .NET (Mono only selects the row).
 ' Also: as in .NET, no edit begins on a key release or on a key held with Ctrl or Alt (the shortcuts Ctrl+X / C / V).
+Imports System.ComponentModel
 Imports System.Globalization
 Imports System.Reflection
 
@@ -17,7 +22,7 @@ Partial Public Class DataGridViewEX
     ''' 編集中の文字列を Windows と同じ順に確定する。CellValidating で取り消されたとき、変換できないときは False。
     ''' </summary>
     Friend Function CommitTextEdit() As Boolean
-        If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsCurrentCellInEditMode OrElse TypeOf EditingControl IsNot TextBox _
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsCurrentCellInEditMode OrElse TypeOf EditingControl IsNot TextBox AndAlso TypeOf EditingControl IsNot ComboBox _
             OrElse CurrentCell.RowIndex = NewRowIndex Then Return True
         ' A handler that moves the cell or opens a window while the commit runs must not start Mono's commit.
         If _Committing Then Return False
@@ -30,6 +35,8 @@ Partial Public Class DataGridViewEX
         Dim value As Object = cell.Value
         ' As in .NET, a cell without a type of its own has its column's (Mono's bound cells give Object).
         Dim valueType As Type = If(cell.OwningColumn.ValueType, cell.ValueType)
+        Dim list As DataView = ComboList(cell)
+        If list IsNot Nothing Then valueType = list.Table.Columns(CType(cell.OwningColumn, DataGridViewComboBoxColumn).ValueMember).DataType
         _Committing = True
         If dirty Then NotifyCurrentCellDirty(True)
         Try
@@ -53,11 +60,11 @@ Partial Public Class DataGridViewEX
                 End If
                 If eParsing.ParsingApplied AndAlso eParsing.Value IsNot Nothing AndAlso valueType IsNot Nothing AndAlso valueType.IsInstanceOfType(eParsing.Value) Then
                     value = eParsing.Value
-                ElseIf Object.Equals(formattedValue, style.NullValue) Then
+                ElseIf list Is Nothing AndAlso Object.Equals(formattedValue, style.NullValue) Then
                     value = style.DataSourceNullValue
                 Else
                     Try
-                        value = cell.ParseFormattedValue(formattedValue, style, Nothing, Nothing)
+                        value = If(list Is Nothing, cell.ParseFormattedValue(formattedValue, style, Nothing, Nothing), ParseComboValue(cell, list, formattedValue))
                     Catch ex As Exception
                         Dim eError As New DataGridViewDataErrorEventArgs(ex, cell.ColumnIndex, cell.RowIndex, DataGridViewDataErrorContexts.Commit)
                         OnDataError(False, eError)
@@ -78,8 +85,36 @@ Partial Public Class DataGridViewEX
         Return True
     End Function
 
+    ''' <summary>コンボボックスの列の一覧（DataView）。ValueMember のない列は Nothing</summary>
+    Private Shared Function ComboList(cell As DataGridViewCell) As DataView
+        Dim column As DataGridViewComboBoxColumn = TryCast(cell.OwningColumn, DataGridViewComboBoxColumn)
+        If column Is Nothing OrElse column.ValueMember = "" Then Return Nothing
+        Dim source As Object = column.DataSource
+        If TypeOf source Is BindingSource Then source = CType(source, BindingSource).List
+        If TypeOf source Is IListSource Then source = CType(source, IListSource).GetList()
+        Return TryCast(source, DataView)
+    End Function
+
+    ''' <summary>表示の文字に当たる項目の ValueMember の値（空の文字は表示が Null の項目）。ない文字は FormatException</summary>
+    Private Shared Function ParseComboValue(cell As DataGridViewCell, list As DataView, formattedValue As Object) As Object
+        Dim column As DataGridViewComboBoxColumn = CType(cell.OwningColumn, DataGridViewComboBoxColumn)
+        For Each item As DataRowView In list
+            If Convert.ToString(item(If(column.DisplayMember = "", column.ValueMember, column.DisplayMember))) = Convert.ToString(formattedValue) Then Return item(column.ValueMember)
+        Next
+        If Object.Equals(formattedValue, cell.InheritedStyle.NullValue) Then Return cell.InheritedStyle.DataSourceNullValue
+        Throw New FormatException("Formatted value of the cell has a wrong type.")
+    End Function
+
     Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
-        If CommitTextEdit() Then MyBase.OnMouseDown(e)
+        If Not CommitTextEdit() Then Return
+        MyBase.OnMouseDown(e)
+        ' .NET は行見出しを押すと行を選び、その行の左端のセルを現在のセルにする。Mono は行を選ぶだけで、現在のセル
+        ' （Delete で空にされるセル）は前の行に残る
+        Dim hit As HitTestInfo = HitTest(e.X, e.Y)
+        If Type.GetType("Mono.Runtime") Is Nothing OrElse hit.Type <> DataGridViewHitTestType.RowHeader OrElse hit.RowIndex < 0 OrElse hit.RowIndex = CurrentCellAddress.Y _
+            OrElse SelectionMode <> DataGridViewSelectionMode.RowHeaderSelect AndAlso SelectionMode <> DataGridViewSelectionMode.FullRowSelect Then Return
+        Dim column As DataGridViewColumn = Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).FirstOrDefault()
+        If column IsNot Nothing AndAlso SetCurrentCellAddressCore(column.Index, hit.RowIndex, True, False, True) Then Rows(hit.RowIndex).Selected = True
     End Sub
 
     ' Mono also begins an edit when a letter or digit key is released, or pressed with Ctrl or Alt (.NET does neither),

@@ -8,9 +8,15 @@
 '   another row and commits the first; .NET stays in the row;
 ' - Mono adds a row (AddNew) whenever the current cell reaches the new row, also while it rebuilds its rows
 '   for a re-filtered list, which left a blank pending row in the list; that one is not added;
+' - a row being added that is left untouched is cancelled before the move, as in .NET; Mono cancels it in the
+'   middle of the move, moving the current cell (and raising CurrentCellChanged) as rows go, and when the grids
+'   are rebuilt with such a row (ResetView0 after an import) it read a removed cell and failed;
 ' - Mono keeps the index of the first displayed column when the columns are cleared, and the next paint then
 '   fails (the application closes);
-' - Mono's DataGridViewComboBoxCell shows its value (an ID) instead of the matching DisplayMember text;
+' - Mono's DataGridViewComboBoxCell shows its value (an ID) instead of the matching DisplayMember text, and its
+'   editing box, bound to a list, starts on the list's last choice instead of the cell's value; and a list given
+'   to the column later (the relay legs get the club's swimmers) reaches only the column's template, not its cells,
+'   so the box listed another club's swimmers;
 ' - Mono's RowPostPaint gives a row style without the grid's ForeColor and Font (.NET's inherits them), so
 '   the row numbers were drawn in Color.Empty, i.e. not at all.
 ' Only under Mono; on the .NET Framework the base class does all of this.
@@ -23,12 +29,16 @@ Partial Public Class DataGridViewEX
     Private Shared ReadOnly FIELD_CELL_DIRTY As FieldInfo = GetType(DataGridView).GetField("isCurrentCellDirty", BindingFlags.Instance Or BindingFlags.NonPublic)
     Private Shared ReadOnly FIELD_CURRENT_CELL As FieldInfo = GetType(DataGridView).GetField("currentCell", BindingFlags.Instance Or BindingFlags.NonPublic)
     Private Shared ReadOnly METHOD_REMOVE_ROW As MethodInfo = GetType(DataGridViewRowCollection).GetMethod("RemoveAtInternal", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private Shared ReadOnly FIELD_EDITING_ROW As FieldInfo = GetType(DataGridView).GetField("editing_row", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private Shared ReadOnly FIELD_NEW_ROW_EDITING As FieldInfo = GetType(DataGridView).GetField("new_row_editing", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private Shared ReadOnly METHOD_PREPARE_EDITING_ROW As MethodInfo = GetType(DataGridView).GetMethod("PrepareEditingRow", BindingFlags.Instance Or BindingFlags.NonPublic)
     Private Shared ReadOnly FIELD_FIRST_COLUMN As FieldInfo = GetType(DataGridView).GetField("first_col_index", BindingFlags.Instance Or BindingFlags.NonPublic)
 
     Private _InCore As Boolean = False
     Private _RowLeaving As Boolean = False
     Private _BeginningEdit As Boolean = False
     Private _AddingRow As Boolean = False
+    Private _CancellingAdd As Boolean = False
     Private _Manager As CurrencyManager
 
     Public Overrides Sub NotifyCurrentCellDirty(dirty As Boolean)
@@ -40,6 +50,8 @@ Partial Public Class DataGridViewEX
 
     Public Overrides Function BeginEdit(selectAll As Boolean) As Boolean
         _BeginningEdit = True
+        Dim column As DataGridViewComboBoxColumn = If(MONO_RUNTIME AndAlso CurrentCell IsNot Nothing, TryCast(CurrentCell.OwningColumn, DataGridViewComboBoxColumn), Nothing)
+        If column IsNot Nothing AndAlso TypeOf CurrentCell Is DataGridViewComboBoxCell Then CType(CurrentCell, DataGridViewComboBoxCell).DataSource = column.DataSource
         Try
             Return MyBase.BeginEdit(selectAll)
         Finally
@@ -52,6 +64,9 @@ Partial Public Class DataGridViewEX
         If Not MONO_RUNTIME Then Return
         ' 編集コントロールは使い回されるので、付け直す
         RemoveHandler e.Control.TextChanged, AddressOf EditingControl_TextChanged
+        If TypeOf e.Control Is ComboBox AndAlso ComboList(CurrentCell) IsNot Nothing Then
+            CType(e.Control, ComboBox).SelectedIndex = CType(e.Control, ComboBox).FindStringExact(Convert.ToString(CurrentCell.FormattedValue))
+        End If
         AddHandler e.Control.TextChanged, AddressOf EditingControl_TextChanged
     End Sub
 
@@ -64,6 +79,7 @@ Partial Public Class DataGridViewEX
         ' 新しい行を追加する途中の Mono の移動はすべて止め、追加のあとで追加した行へ移る
         If _AddingRow Then Return True
         If _InCore OrElse _RowLeaving Then
+            If _CancellingAdd Then Return True
             ' Mono が行の確定・取消の途中で新しい行へ移ろうとするのは止める
             If rowIndex >= 0 AndAlso Rows(rowIndex).IsNewRow AndAlso Rows(rowIndex).DataBoundItem Is Nothing Then Return True
             Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
@@ -74,6 +90,7 @@ Partial Public Class DataGridViewEX
         If intRow >= 0 AndAlso rowIndex >= 0 AndAlso rowIndex <> intRow AndAlso Not LeaveRow() Then Return False
         _InCore = True
         Try
+            If intRow >= 0 AndAlso rowIndex <> intRow AndAlso CurrentRow IsNot Nothing AndAlso FIELD_NEW_ROW_EDITING IsNot Nothing AndAlso FIELD_EDITING_ROW IsNot Nothing AndAlso CBool(FIELD_NEW_ROW_EDITING.GetValue(Me)) Then CancelAddedRow()
             If Not MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick) Then Return False
         Finally
             _InCore = False
@@ -84,6 +101,32 @@ Partial Public Class DataGridViewEX
         End If
         Return True
     End Function
+
+    ''' <summary>
+    ''' 何も入力されずに離れる追加途中の行を、.NET のように移る前に取り消して新しい行に戻す。Mono の取消は移る途中で
+    ''' 行を消し、そのたびに現在のセルを動かして（画面の CurrentCellChanged も呼ぶ）、表を作り直すとき（インポート後の
+    ''' ResetView0）には消えたセルを読んで落ちる。
+    ''' </summary>
+    Private Sub CancelAddedRow()
+        If CurrentRow.DataBoundItem Is Nothing AndAlso CurrentRow.Index = Rows.Count - 1 Then
+            ' 一覧がもう取り消した（絞り込みの変更など）：その行を新しい行とし、Mono が一覧から行を作り直す
+            FIELD_NEW_ROW_EDITING.SetValue(Me, False)
+            FIELD_EDITING_ROW.SetValue(Me, CurrentRow)
+            Return
+        End If
+        If Not IsAddedRow(CurrentRow) OrElse METHOD_PREPARE_EDITING_ROW Is Nothing Then Return
+        Dim intColumn As Integer = CurrentCellAddress.X
+        Dim intRow As Integer = CurrentCellAddress.Y
+        FIELD_NEW_ROW_EDITING.SetValue(Me, False)
+        _CancellingAdd = True
+        Try
+            CType(CurrentRow.DataBoundItem, DataRowView).CancelEdit()
+            METHOD_PREPARE_EDITING_ROW.Invoke(Me, New Object() {False, False})
+        Finally
+            _CancellingAdd = False
+        End Try
+        If intRow < Rows.Count Then FIELD_CURRENT_CELL.SetValue(Me, Rows(intRow).Cells(intColumn))
+    End Sub
 
     Protected Overrides Sub OnUserAddedRow(e As DataGridViewRowEventArgs)
         If Not MONO_RUNTIME OrElse FIELD_CURRENT_CELL Is Nothing Then
@@ -182,7 +225,7 @@ Partial Public Class DataGridViewEX
             If Not CommitTextEdit() OrElse IsCurrentCellInEditMode AndAlso Not EndEdit() Then Return False
             Dim row As DataGridViewRow = CurrentRow
             If row Is Nothing OrElse row.DataBoundItem Is Nothing AndAlso row.IsNewRow Then Return True
-            ' 何も入力されなかった追加行は Mono が取り消す
+            ' 何も入力されなかった追加行は移る前に取り消す（CancelAddedRow）
             If IsAddedRow(row) AndAlso Not IsCurrentCellDirty Then Return True
             Dim args As New DataGridViewCellCancelEventArgs(CurrentCellAddress.X, row.Index)
             OnRowValidating(args)

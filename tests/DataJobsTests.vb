@@ -209,4 +209,81 @@ Public Class DataJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' 団体の泳者（一覧から選ぶ ID のコンボボックス）：所属を選び直した後の一覧から選んだ泳者が、表示名でなく
+    ''' 選手ID で保存される（Mono の表は前の所属の一覧を出し、選んだ表示名を ID の列に入れようとした）
+    ''' </summary>
+    <Fact>
+    Public Sub RelayLegChosenFromTheList_IsStoredAsTheSwimmerID()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        main.dgvOrderGroup.CurrentCell = main.dgvOrderGroup.Rows(1).Cells("所属")
+        Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
+        team.Focus()
+        team.CurrentCell = team.Rows(0).Cells("3")
+        team.BeginEdit(True)
+        Dim box As ComboBox = CType(team.EditingControl, ComboBox)
+        box.SelectedIndex = box.FindStringExact("井上 七海")
+        main.dgvOrderIndividual.Focus()
+        Assert.Equal(8, CInt(GetValuefromSQL("SELECT 選手ID FROM 団体オーダーDB WHERE 記録ID = 33 AND 順序 = 3")))
+        main.Close()
+    End Sub
+
+    ''' <summary>所属の行を選んで Delete：画面の UserDeletingRow（確認のうえ所属と選手を消す）を通って行が消える</summary>
+    <Fact>
+    Public Sub DeleteKeyOnASelectedClub_AsksAndDeletesTheClub()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
+        groups.Focus()
+        groups.CurrentCell = groups.Rows(2).Cells("人数")
+        ModalTitles.Clear()
+        OnModal(Sub(box) box.DialogResult = DialogResult.OK)
+        CallPrivate(groups, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+        Assert.Equal({"確認"}, ModalTitles)
+        Assert.Equal(0, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 所属マスタ WHERE 所属ID = 3")))
+        Assert.Equal(0, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 選手マスタ WHERE 所属ID = 3")))
+        Assert.Equal(2, groups.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 設定の泳法：新しい行に入力すると泳法マスタに足される（Mono の表は新しい行のセルに DefaultValuesNeeded の
+    ''' 値が見えず、入力を始めると「初期データの編集はできません」になった）
+    ''' </summary>
+    <Fact>
+    Public Sub SetupMasterTypedInTheNewRow_IsAdded()
+        NewMeet()
+        Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
+        Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
+        tc.SelectedIndex = 1
+        CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
+        Dim dgv As DataGridView = CType(dlg.Controls.Find("dgvEvent", True)(0), DataGridView)
+        ModalTitles.Clear()
+        OnModal()
+        dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells("泳法")
+        dgv.BeginEdit(True)
+        dgv.EditingControl.Text = "潜水"
+        dgv.CurrentCell = dgv.Rows(0).Cells("泳法")
+        Assert.Empty(ModalTitles)
+        Assert.Equal(1, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 泳法マスタ WHERE 泳法 = '潜水' AND 団体 = FALSE")))
+    End Sub
+
+    ''' <summary>
+    ''' 選手の新しい行に入ったままインポートする：取り込んだ後の ResetView0（表の作り直し）が、追加途中の行の
+    ''' 取消で落ちない
+    ''' </summary>
+    <Fact>
+    Public Sub ImportWhileInTheNewSwimmerRow_RebuildsView0()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim swimmers As Swimmy.DataGridViewEX = main.dgvOrderIndividual
+        swimmers.Focus()
+        swimmers.CurrentCell = swimmers.Rows(swimmers.NewRowIndex).Cells("氏名")
+        Dim file As String = Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "import.csv")
+        IO.File.WriteAllText(file, "所属,氏名,ﾌﾘｶﾞﾅ,生年月日,性別,自由形50m" & vbCrLf & "さくらSC,試験 花子,ｼｹﾝ ﾊﾅｺ,2016/04/02,女子,0:40.10" & vbCrLf, Text.Encoding.Default)
+        OnModal(AddressOf ImportWhenLoaded, Sub(box) box.Close(), ChooseFile(file))
+        CallPrivate(main, "btnImport_Click", main, EventArgs.Empty)
+        Assert.Equal(1, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 選手マスタ WHERE 氏名 = '試験 花子'")))
+        Assert.Equal(3, main.dgvOrderGroup.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        main.Close()
+    End Sub
+
 End Class
