@@ -62,7 +62,8 @@ Public Class dlgLicenseKey
         Dim IsVip As Boolean = True
         Dim waitingMonitoringMsg As String
 
-        If MONITORING_TERM Then
+        ' Mono は Load で閉じた（キー登録済みの）画面も表示して Shown を起こすので、閉じる画面には出さない
+        If MONITORING_TERM AndAlso DialogResult = Windows.Forms.DialogResult.None Then
 
             waitingMonitoringMsg = "現在、Swimmyのモニタリングにご協力いただける主催者様を募集しております。"
             waitingMonitoringMsg &= "ご協力いただける主催者様には、ライセンスキーの購入費用を無料とさせていただいております。"

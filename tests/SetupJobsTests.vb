@@ -248,4 +248,20 @@ Public Class SetupJobsTests
         main.Close()
     End Sub
 
+    ' キー登録済みの大会では Load が OK で閉じる：Mono でもモニタリングの案内は出さずに OK を返す
+    ' （キーは作らないので、その分岐と同じく Load の中で OK にして閉じる）
+    <Fact>
+    Public Sub LicenseKey_ClosedInLoad_ShowsNoMonitoringMessage()
+        OpenSampleMeet()
+        Dim dlg As New Swimmy.dlgLicenseKey
+        AddHandler dlg.Load, Sub()
+                                 dlg.DialogResult = DialogResult.OK
+                                 dlg.Close()
+                             End Sub
+        ModalTitles.Clear()
+        OnModal()
+        Assert.Equal(DialogResult.OK, dlg.ShowDialog())
+        Assert.DoesNotContain("モニタリング試用募集中", ModalTitles)
+    End Sub
+
 End Class
