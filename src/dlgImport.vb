@@ -419,11 +419,11 @@ Public Class dlgImport
                 Row("性別ID") = strID
             End If
 
-            'データチェック　同じ選手が登録されていないか
-            strID = CStr(GetValuefromSQL("SELECT 選手ID FROM 選手マスタ WHERE 氏名 = '" & EscapeSQL(Row("氏名")) & _
+            'データチェック　同じ選手が登録されていないか（性別・生年月日の誤りは上で記録済み。空のままでは SQL にならない）
+            strID = If(Row("性別ID") Is DBNull.Value OrElse Row("生年月日") Is DBNull.Value, "", CStr(GetValuefromSQL("SELECT 選手ID FROM 選手マスタ WHERE 氏名 = '" & EscapeSQL(Row("氏名")) & _
                 "' AND ﾌﾘｶﾞﾅ = '" & EscapeSQL(Row("ﾌﾘｶﾞﾅ")) & "' AND 生年月日 = #" & _
                 Row("生年月日") & "# AND 性別ID = " & Row("性別ID") & _
-                " AND 所属ID = " & Row("所属ID") & ""))
+                " AND 所属ID = " & Row("所属ID") & "")))
             If strID = "" Then
                 Row("選手ID") = -1
             Else

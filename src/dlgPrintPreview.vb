@@ -87,6 +87,9 @@ Public Class dlgPrintPreview
         btnExcel.Visible = (frmPrint.tscbSelectView.SelectedIndex = 1)
 
         ' ここで各項目を初期化
+        ' Mono's preview control keeps the print controller an earlier preview left on pdDocument
+        ' (its pages go to that closed preview); a plain one lets this preview put in its own.
+        pdDocument.PrintController = New Printing.StandardPrintController
         ppcPreview.Document = pdDocument
         ppcPreview.AutoZoom = True
         ' Tag holds the click-zoom state: True means the next click doubles Zoom. It is reset
@@ -104,8 +107,9 @@ Public Class dlgPrintPreview
     End Sub
 
     Private Sub dlgPrintPreview_Move(sender As Object, e As System.EventArgs) Handles Me.Move
-        ' Move can come before the constructor has stored the main form.
-        If _frm Is Nothing Then Exit Sub
+        ' Move can come before the constructor has stored the main form, and (under Mono, while
+        ' the dialog is already Visible) before Load has put the dialog over it.
+        If _frm Is Nothing OrElse ppcPreview.Document Is Nothing Then Exit Sub
 
         ' While the dialog is visible and the main form is in normal state, moving the dialog
         ' carries the main form along. Otherwise the dialog snaps back onto the main form's

@@ -45,7 +45,8 @@ Partial Public Class dlgPrintPreviewAward
     ''' Normal, the main window follows; otherwise the dialog snaps back to the main window.
     ''' </summary>
     Private Sub dlgPrintPreviewAward_Move(sender As Object, e As EventArgs) Handles Me.Move
-        If _frm Is Nothing Then Return
+        ' Under Mono Move comes while Visible before Load has put the dialog over the main window.
+        If _frm Is Nothing OrElse Not MoveFlag Then Return
         If Visible AndAlso (_frm.WindowState = FormWindowState.Normal) Then
             _frm.Top = Top
             _frm.Left = Left

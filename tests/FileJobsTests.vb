@@ -71,11 +71,21 @@ Public Class FileJobsTests
 
     ''' <summary>印刷プレビューと同じく、今の画面の頁を描いて頁数を返す</summary>
     Private Shared Function PreviewPages() As Integer
-        Dim controller As New PreviewPrintController
+        ' .NET のプレビューと同じく、描いた後は元の PrintController に戻す
+        Dim controller As New PreviewPrintController, before As PrintController = Swimmy.ModulePrint.pdDocument.PrintController
         Swimmy.ModulePrint.pdDocument.PrintController = controller
         Swimmy.ModulePrint.CurrentPage = 1
         Swimmy.ModulePrint.pdDocument.Print()
+        Swimmy.ModulePrint.pdDocument.PrintController = before
         Return controller.GetPreviewPageInfo().Length
+    End Function
+
+    ''' <summary>プレビュー画面に白い頁が描かれているか</summary>
+    Private Shared Function ShowsAPage(preview As PrintPreviewControl) As Boolean
+        Using shot As New Drawing.Bitmap(preview.Width, preview.Height)
+            preview.DrawToBitmap(shot, New Drawing.Rectangle(Drawing.Point.Empty, shot.Size))
+            Return Enumerable.Range(0, shot.Width).Any(Function(x) shot.GetPixel(x, shot.Height \ 10).ToArgb() = Drawing.Color.White.ToArgb())
+        End Using
     End Function
 
     ' 1 起動：ヒントを出し、閉じるときに開いている大会をバックアップする
@@ -315,10 +325,14 @@ Public Class FileJobsTests
         StartMain()
         CallPrivate(main, "OpenFile", file)
         Dim pages As New List(Of Integer)
+        Dim bounds As Drawing.Rectangle = main.Bounds
         For i As Integer = 0 To Swimmy.ModuleMain.VIEW_LIST.Length - 1
             main.tscbSelectView.SelectedIndex = i
             Dim dlg As New Swimmy.dlgPrintPreview(main)
             dlg.Show()
+            ' プレビューはメイン画面に重なり（メイン画面は動かない）、前のプレビューを閉じた後も頁を描く
+            Assert.Equal(bounds, main.Bounds)
+            Assert.True(ShowsAPage(dlg.ppcPreview), Swimmy.ModuleMain.VIEW_LIST(i))
             Assert.Equal(1, PreviewPages())
             pages.Add(Swimmy.ModulePrint.MaximumPage)
             ' プレビューのクリックで拡大、もう一度で戻る
