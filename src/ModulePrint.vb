@@ -3135,6 +3135,8 @@ ByVal cIndex As Integer) As Integer
                 ' ToPage.
                 CurrentPage = pdCalibration.PrinterSettings.FromPage
             End If
+            ' Mono のプレビューは自分の PrintController を残す（.NET は戻す）ので、印刷はプリンターへ
+            pdDocument.PrintController = New Printing.StandardPrintController
             pdDocument.Print()
             ' Set back for preview once printing has returned.
             PreviewFlag = True

@@ -391,4 +391,23 @@ Public Class FileJobsTests
         dlg.Close()
     End Sub
 
+    ' 4 印刷（確認の後ろから）：プレビューを出した後の印刷も、頁はプレビューでなくプリンターへ行く
+    <Fact>
+    Public Sub Print_AfterThePreviewGoesToThePrinter()
+        Dim file As String = OpenSampleMeet()
+        StartMain()
+        CallPrivate(main, "OpenFile", file)
+        Dim dlg As New Swimmy.dlgPrintPreview(main)
+        dlg.Show()
+        Application.DoEvents()
+        Dim toPreview As New List(Of Boolean)
+        Dim page As PrintPageEventHandler = Sub() toPreview.Add(Swimmy.ModulePrint.pdDocument.PrintController.IsPreview)
+        AddHandler Swimmy.ModulePrint.pdDocument.PrintPage, page
+        OnModal(Sub(print) print.DialogResult = DialogResult.OK)
+        Swimmy.ModulePrint.Print()
+        RemoveHandler Swimmy.ModulePrint.pdDocument.PrintPage, page
+        dlg.Close()
+        Assert.Equal({False, False}, toPreview)
+    End Sub
+
 End Class
