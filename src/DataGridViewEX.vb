@@ -143,7 +143,7 @@ Public Class DataGridViewEX
             Exit Sub
         End If
         '編集不可セルなら何もしない
-        If CurrentCell.GetType IsNot GetType(DataGridViewTextBoxCell) And CurrentCell.GetType IsNot GetType(CalendarCell) Then
+        If Not TypeOf CurrentCell Is DataGridViewTextBoxCell And CurrentCell.GetType IsNot GetType(CalendarCell) Then
             Exit Sub
         End If
         'DataGridView1のキーが押された時に起こる処理

@@ -7,12 +7,29 @@
 '   CurrentCell);
 ' - a grid hidden while it holds the focus (the view changes, as after 除外) has its row validated as .NET does when
 '   the focus moves on; Mono moves no focus, tells a hidden panel's children nothing and validates nothing.
+' - a check box committed at once by a CurrentCellDirtyStateChanged handler (dgvWinNew 認定不可) is no longer dirty,
+'   as in .NET, so the next click is reported (and committed) again; Mono kept the cell dirty, and its EndEdit, when
+'   the row is left or the grid rebuilt (すべて認定), committed the unchanged box again, raising CellValueChanged;
+' - only the left button toggles a check box (Mono toggled it on a right-click too).
 ' Only under Mono.
 Partial Public Class DataGridViewEX
 
     Private _CellValueChanging As Boolean = False
 
+    Private _MouseButton As MouseButtons = MouseButtons.Left
+    Private _CheckBoxCommitted As Boolean = False
+
+    Protected Overrides Sub OnMouseClick(e As MouseEventArgs)
+        _MouseButton = e.Button
+        Try
+            MyBase.OnMouseClick(e)
+        Finally
+            _MouseButton = MouseButtons.Left
+        End Try
+    End Sub
+
     Protected Overrides Sub OnCellContentClick(e As DataGridViewCellEventArgs)
+        If MONO_RUNTIME AndAlso _MouseButton <> MouseButtons.Left AndAlso e.ColumnIndex >= 0 AndAlso TypeOf Columns(e.ColumnIndex) Is DataGridViewCheckBoxColumn Then Return
         MyBase.OnCellContentClick(e)
         If Type.GetType("Mono.Runtime") IsNot Nothing AndAlso IsCurrentCellInEditMode AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell Then NotifyCurrentCellDirty(True)
     End Sub
@@ -30,11 +47,19 @@ Partial Public Class DataGridViewEX
 
     Protected Overrides Sub OnCurrentCellDirtyStateChanged(e As EventArgs)
         If CurrentCell Is Nothing AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then Return
+        _CheckBoxCommitted = False
         MyBase.OnCurrentCellDirtyStateChanged(e)
+        ' 画面がすぐ確定したチェックボックスは、.NET と同じく汚れていない（追加中の行は、行を離れるまで汚れたまま）
+        If _CheckBoxCommitted AndAlso Not _RowLeaving AndAlso IsCurrentCellDirty AndAlso IsCurrentCellInEditMode AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell AndAlso
+            Not IsAddedRow(CurrentRow) Then NotifyCurrentCellDirty(False)
     End Sub
 
     Protected Overrides Sub OnCellValueChanged(e As DataGridViewCellEventArgs)
         If _CellValueChanging AndAlso Type.GetType("Mono.Runtime") IsNot Nothing Then Return
+        Dim checkBox As Boolean = MONO_RUNTIME AndAlso IsCurrentCellInEditMode AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell AndAlso e.RowIndex = CurrentCellAddress.Y AndAlso e.ColumnIndex = CurrentCellAddress.X
+        ' Mono の EndEdit が変わっていないチェックボックスを確定し直したもの
+        If checkBox AndAlso Not IsCurrentCellDirty Then Return
+        _CheckBoxCommitted = checkBox
         _CellValueChanging = True
         Try
             MyBase.OnCellValueChanged(e)

@@ -3,11 +3,41 @@
 ' UserDeletedRow; Mono removes the selected rows from the list without either event, so the project's handlers
 ' (which ask first and delete from the database) never ran and the row came back at the next rebuild.
 ' Only under Mono; the KeyDown handlers still run first, as in .NET.
+' Also Rows.Remove on a bound grid (view 0's 所属の削除 menu): .NET removes the row from the bound list; Mono's
+' removed only the grid row, and the list's row came back at the next click. The edit of the removed row is dropped.
 Imports System.Reflection
 
 Partial Public Class DataGridViewEX
 
     Private Shared ReadOnly FIELD_ALLOW_DELETE As FieldInfo = GetType(DataGridView).GetField("allowUserToDeleteRows", BindingFlags.Instance Or BindingFlags.NonPublic)
+
+    Protected Overrides Function CreateRowsInstance() As DataGridViewRowCollection
+        If Not MONO_RUNTIME Then Return MyBase.CreateRowsInstance()
+        Return New BoundRowCollection(Me)
+    End Function
+
+    Private Class BoundRowCollection
+        Inherits DataGridViewRowCollection
+
+        Public Sub New(grid As DataGridView)
+            MyBase.New(grid)
+        End Sub
+
+        Public Overrides Sub Remove(dataGridViewRow As DataGridViewRow)
+            Dim grid As DataGridView = DataGridView
+            Dim manager As CurrencyManager = If(grid.DataSource Is Nothing OrElse grid.BindingContext Is Nothing, Nothing, TryCast(grid.BindingContext(grid.DataSource, grid.DataMember), CurrencyManager))
+            If manager Is Nothing OrElse dataGridViewRow.IsNewRow OrElse dataGridViewRow.Index >= manager.Count Then
+                MyBase.Remove(dataGridViewRow)
+            Else
+                ' 編集中の行の入力は、消す行といっしょに捨てる（Mono は消しながら現在のセルを動かし、消した行へ確定しようとした）
+                If dataGridViewRow.Index = grid.CurrentCellAddress.Y Then
+                    grid.CancelEdit()
+                    grid.NotifyCurrentCellDirty(False)
+                End If
+                manager.RemoveAt(dataGridViewRow.Index)
+            End If
+        End Sub
+    End Class
 
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
         If Not MONO_RUNTIME OrElse FIELD_ALLOW_DELETE Is Nothing OrElse e.KeyData <> Keys.Delete OrElse Not AllowUserToDeleteRows OrElse IsCurrentCellInEditMode Then

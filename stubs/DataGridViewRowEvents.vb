@@ -11,6 +11,9 @@
 ' - a row being added that is left untouched is cancelled before the move, as in .NET; Mono cancels it in the
 '   middle of the move, moving the current cell (and raising CurrentCellChanged) as rows go, and when the grids
 '   are rebuilt with such a row (ResetView0 after an import) it read a removed cell and failed;
+' - moving from cell to cell in a row being added that is not yet edited, Mono cancels the row in the middle of the
+'   move and enters a cell of the removed row (the relay grid's new row closed the program); .NET keeps the row
+'   until it is left;
 ' - Mono keeps the index of the first displayed column when the columns are cleared, and the next paint then
 '   fails (the application closes);
 ' - Mono's DataGridViewComboBoxCell shows its value (an ID) instead of the matching DisplayMember text, and its
@@ -39,6 +42,7 @@ Partial Public Class DataGridViewEX
     Private _BeginningEdit As Boolean = False
     Private _AddingRow As Boolean = False
     Private _CancellingAdd As Boolean = False
+    Private _KeepAddedRow As Boolean = False
     Private _Manager As CurrencyManager
 
     Public Overrides Sub NotifyCurrentCellDirty(dirty As Boolean)
@@ -89,11 +93,17 @@ Partial Public Class DataGridViewEX
         Dim intRow As Integer = CurrentCellAddress.Y
         If intRow >= 0 AndAlso rowIndex >= 0 AndAlso rowIndex <> intRow AndAlso Not LeaveRow() Then Return False
         _InCore = True
+        ' 同じ追加途中の行の中の移動では、Mono に行を取り消させない（OnCellLeave で戻す）
+        _KeepAddedRow = rowIndex = intRow AndAlso columnIndex >= 0 AndAlso Not IsCurrentCellInEditMode AndAlso FIELD_NEW_ROW_EDITING IsNot Nothing AndAlso
+            CBool(FIELD_NEW_ROW_EDITING.GetValue(Me)) AndAlso CurrentRow IsNot Nothing AndAlso IsAddedRow(CurrentRow)
+        If _KeepAddedRow Then FIELD_NEW_ROW_EDITING.SetValue(Me, False)
         Try
             If intRow >= 0 AndAlso rowIndex <> intRow AndAlso CurrentRow IsNot Nothing AndAlso FIELD_NEW_ROW_EDITING IsNot Nothing AndAlso FIELD_EDITING_ROW IsNot Nothing AndAlso CBool(FIELD_NEW_ROW_EDITING.GetValue(Me)) Then CancelAddedRow()
             If Not MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick) Then Return False
         Finally
             _InCore = False
+            If _KeepAddedRow Then FIELD_NEW_ROW_EDITING.SetValue(Me, True)
+            _KeepAddedRow = False
         End Try
         If CurrentCellAddress.Y <> intRow Then
             NotifyCurrentCellDirty(False)
@@ -187,8 +197,15 @@ Partial Public Class DataGridViewEX
         Next
     End Sub
 
+    Protected Overrides Sub OnCellLeave(e As DataGridViewCellEventArgs)
+        If _KeepAddedRow Then FIELD_NEW_ROW_EDITING.SetValue(Me, True)
+        _KeepAddedRow = False
+        MyBase.OnCellLeave(e)
+    End Sub
+
     Protected Overrides Sub OnPaint(e As PaintEventArgs)
         If MONO_RUNTIME AndAlso FIELD_FIRST_COLUMN IsNot Nothing AndAlso CInt(FIELD_FIRST_COLUMN.GetValue(Me)) >= Columns.Count Then FIELD_FIRST_COLUMN.SetValue(Me, 0)
+        FillColumns()   ' DataGridViewFill.vb
         MyBase.OnPaint(e)
     End Sub
 
@@ -209,7 +226,8 @@ Partial Public Class DataGridViewEX
             CurrentRow IsNot Nothing AndAlso IsAddedRow(CurrentRow) AndAlso Not IsCurrentCellDirty Then
             ' 何も入力されなかった追加行は、表を離れるときにも取り消す
             _RowLeaving = True
-            CancelEdit()
+            ' Mono の CancelEdit は取り消した行のセルへ移ろうとして落ちる（団体の新しい行から所属の表へ）ので、移る前の取消と同じにする
+            If FIELD_NEW_ROW_EDITING IsNot Nothing AndAlso CBool(FIELD_NEW_ROW_EDITING.GetValue(Me)) Then CancelAddedRow() Else CancelEdit()
             _RowLeaving = False
             If CurrentCell IsNot Nothing AndAlso CurrentCell.DataGridView IsNot Me Then FIELD_CURRENT_CELL.SetValue(Me, Nothing)
         End If

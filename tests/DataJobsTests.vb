@@ -1,3 +1,5 @@
+Imports System.Reflection
+
 ''' <summary>
 ''' データの仕事（8 切り取り・コピー・貼り付け、9 CSV インポート）と表の入力の確定（stubs/DataGridViewCommit.vb）：
 ''' 試験用の大会（tests/Meet.sql）をメイン画面で開き、ボタンの処理・表の操作・インポート画面から確かめる
@@ -44,6 +46,16 @@ Public Class DataJobsTests
         Assert.Equal("38.5", Clipboard.GetText())
         CallPrivate(main, "btnPaste_Click", main, EventArgs.Empty)
         Assert.Equal(38.5, CDbl(grid.CurrentCell.Value))
+        main.Close()
+    End Sub
+
+    ''' <summary>セルで Delete：表の KeyDown の処理がセルを空にする（行を選んだときは行の削除）</summary>
+    <Fact>
+    Public Sub DeleteKeyOnACell_EmptiesIt()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim grid As Swimmy.DataGridViewEX = SelectEntryTime(main)
+        CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+        Assert.Equal(DBNull.Value, grid.CurrentCell.Value)
         main.Close()
     End Sub
 
@@ -283,6 +295,125 @@ Public Class DataJobsTests
         CallPrivate(main, "btnImport_Click", main, EventArgs.Empty)
         Assert.Equal(1, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 選手マスタ WHERE 氏名 = '試験 花子'")))
         Assert.Equal(3, main.dgvOrderGroup.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        main.Close()
+    End Sub
+
+    ''' <summary>セルの中ほどをマウスで押して離す（Mono の表はクリックでチェックボックスを切り替える）</summary>
+    Private Shared Sub ClickCell(grid As DataGridView, row As Integer, column As String, Optional button As MouseButtons = MouseButtons.Left)
+        Dim r As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns(column).Index, row, False)
+        Dim e As New MouseEventArgs(button, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
+        OnModal()
+        For Each name As String In {"OnMouseDown", "OnClick", "OnMouseClick", "OnMouseUp"}
+            CallPrivate(grid, name, e)
+        Next
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>
+    ''' 表彰の新記録の認定不可（すぐ確定するチェックボックス）：もう一度押すと外れ、右クリックでは変わらず、
+    ''' すべて認定の後に最後に入れた記録が無効に戻らない（Mono は確定したセルを汚れたままにし、行を離れるとき確定し直した）
+    ''' </summary>
+    <Fact>
+    Public Sub WinNewCheckBox_ClickedAgainUnticks_AndAllValidStays()
+        Dim main As Swimmy.frmMain = CType(GetType(ViewJobsBTests).GetMethod("OpenView", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {6}), Swimmy.frmMain)
+        Dim grid As Swimmy.DataGridViewEX = main.dgvWinNew
+        Dim invalid As Func(Of Integer) = Function() CInt(GetValuefromSQL("SELECT COUNT(*) FROM 記録DB WHERE 無効 = TRUE"))
+        main.Activate()
+        grid.Focus()
+        ClickCell(grid, 6, "無効")
+        ClickCell(grid, 6, "無効")
+        Assert.Equal(1, invalid())
+        ClickCell(grid, 6, "無効")
+        Assert.Equal(0, invalid())
+        ClickCell(grid, 6, "無効", MouseButtons.Right)
+        Assert.Equal(0, invalid())
+        ClickCell(grid, 6, "無効")
+        OnModal()
+        CType(main.GetType().GetProperty("tsmiWinValid", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main), ToolStripMenuItem).PerformClick()
+        Assert.Equal(0, invalid())
+        main.Close()
+    End Sub
+
+    ''' <summary>所属の右クリックの「所属の削除」：消した所属が一覧から消えたままになる（Mono の Rows.Remove は一覧に残した）</summary>
+    <Fact>
+    Public Sub DeleteClubFromTheMenu_LeavesItOutOfTheList()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
+        groups.Focus()
+        groups.CurrentCell = groups.Rows(2).Cells("所属")
+        groups.BeginEdit(True)
+        Dim menu As ContextMenuStrip = groups.ContextMenuStrip
+        ' 右クリックで開いたときと同じく、開いた表を SourceControl にする（Mono の Show(control, point) は入れない）
+        GetType(ContextMenuStrip).GetField("source_control", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(menu, groups)
+        menu.Show(groups, New Drawing.Point(10, 10))
+        OnModal(Sub(box) box.DialogResult = DialogResult.OK)
+        menu.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "所属の削除(&R)").PerformClick()
+        menu.Close()
+        groups.CurrentCell = groups.Rows(0).Cells("所属")
+        Assert.Equal({"さくらSC", "みなとスイミング"}, groups.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) CStr(r.Cells("所属").Value)).ToArray())
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 団体の新しい行でセルからセルへ移り、所属の表へ移って所属を選び直す（Mono は入力のない追加行を移る途中や表を離れる
+    ''' ときに取り消し、消えた行のセルに入ろうとして落ちた）
+    ''' </summary>
+    <Fact>
+    Public Sub RelayNewRow_MovingFromCellToCell_KeepsTheRow()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        main.dgvOrderGroup.CurrentCell = main.dgvOrderGroup.Rows(1).Cells("所属")
+        Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
+        team.Focus()
+        team.CurrentCell = team.Rows(team.NewRowIndex).Cells("エントリー")
+        Dim row As Integer = team.CurrentCellAddress.Y
+        team.CurrentCell = team.Rows(row).Cells("備考")
+        Assert.Equal(New Drawing.Point(team.Columns("備考").Index, row), team.CurrentCellAddress)
+        main.dgvOrderGroup.Focus()
+        main.dgvOrderGroup.CurrentCell = main.dgvOrderGroup.Rows(2).Cells("所属")
+        Assert.Equal(2, main.dgvOrderGroup.CurrentCellAddress.Y)
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 新しい選手の生年月日（日付の選択のセル）に "2015/03/04" と打つと、その日付が入り、年齢・クラスの確認は打った日付で
+    ''' 行われる（Mono の日付の選択は欄を押さないと数字を受け取らず、既定の日付のまま「クラスがありません」と聞いた）
+    ''' </summary>
+    <Fact>
+    Public Sub BirthDateTypedIntoTheNewSwimmer_IsTaken()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim swimmers As Swimmy.DataGridViewEX = main.dgvOrderIndividual
+        swimmers.Focus()
+        swimmers.CurrentCell = swimmers.Rows(swimmers.NewRowIndex).Cells("氏名")
+        swimmers.BeginEdit(True)
+        swimmers.EditingControl.Text = "試験 花子"
+        Dim row As Integer = swimmers.CurrentCellAddress.Y
+        swimmers.CurrentCell = swimmers.Rows(row).Cells("生年月日")
+        swimmers.BeginEdit(True)
+        For Each c As Char In "2015/03/04"
+            CallPrivate(swimmers.EditingControl, "OnKeyPress", New KeyPressEventArgs(c))
+        Next
+        ModalTitles.Clear()
+        OnModal()
+        swimmers.CurrentCell = swimmers.Rows(row).Cells("性別")
+        Assert.Empty(ModalTitles)
+        Assert.Equal(New Date(2015, 3, 4), CDate(swimmers.Rows(row).Cells("生年月日").Value))
+        main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 競技の結果の途中記録（dgvProgramLap）：表を作り直した後も、距離の列（Fill）が空いた幅を埋める（Mono は後から列を隠しても
+    ''' 幅を配り直さず、距離の列は最小の幅のままだった）
+    ''' </summary>
+    <Fact>
+    Public Sub SplitTimeGrid_DistanceColumnFillsTheWidth()
+        Dim main As Swimmy.frmMain = CType(GetType(ViewJobsBTests).GetMethod("OpenView", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, New Object() {Swimmy.ModuleMain.VIEW_LIST_INDEX.IndexOf(1)}), Swimmy.frmMain)
+        Dim races As Swimmy.DataGridViewEX = main.dgvProgramRace
+        races.Focus()
+        races.CurrentCell = races.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("記録ID").Value IsNot DBNull.Value AndAlso r.Cells("団体").Value IsNot DBNull.Value AndAlso Not CBool(r.Cells("団体").Value)).Cells("氏名")
+        Application.DoEvents()
+        Dim lap As Swimmy.DataGridViewEX = main.dgvProgramLap
+        Dim shown As Integer = lap.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width) + If(lap.RowHeadersVisible, lap.RowHeadersWidth, 0)
+        Assert.InRange(lap.ClientSize.Width - shown, 0, 4)
         main.Close()
     End Sub
 
