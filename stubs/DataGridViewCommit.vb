@@ -7,7 +7,9 @@
 ' text, then CellParsing, the value stored, CellValidated, CellEndEdit. Mono's CommitEdit is then not reached.
 ' A choice from a combo box cell's list is committed the same way, its text turned into the list's ValueMember
 ' value as .NET's DataGridViewComboBoxCell.ParseFormattedValue does (Mono's parses the shown text as the cell's
-' String type, so the ID column got the text and the choice never reached the database).
+' String type, so the ID column got the text and the choice never reached the database). In the row being added
+' the edit is ended without Mono's CancelEdit (which drops the row) and the row becomes an ordinary row with a new
+' row below it, as in .NET (before, Mono's CommitEdit parsed the shown text as the ID: DataError, the choice lost).
 ' A click on a row header makes the row's leftmost cell the current cell, as in .NET (Mono only selects the row).
 ' Also: as in .NET, no edit begins on a key release or on a key held with Ctrl or Alt (the shortcuts Ctrl+X / C / V).
 Imports System.ComponentModel
@@ -17,13 +19,14 @@ Imports System.Reflection
 Partial Public Class DataGridViewEX
 
     Private _Committing As Boolean = False
+    Private Shared ReadOnly METHOD_SET_IN_EDIT_MODE As MethodInfo = GetType(DataGridViewCell).GetMethod("SetIsInEditMode", BindingFlags.Instance Or BindingFlags.NonPublic)
 
     ''' <summary>
     ''' 編集中の文字列を Windows と同じ順に確定する。CellValidating で取り消されたとき、変換できないときは False。
     ''' </summary>
     Friend Function CommitTextEdit() As Boolean
         If Type.GetType("Mono.Runtime") Is Nothing OrElse Not IsCurrentCellInEditMode OrElse TypeOf EditingControl IsNot TextBox AndAlso TypeOf EditingControl IsNot ComboBox _
-            OrElse CurrentCell.RowIndex = NewRowIndex Then Return True
+            OrElse CurrentCell.RowIndex = NewRowIndex AndAlso CurrentRow.DataBoundItem Is Nothing Then Return True
         ' A handler that moves the cell or opens a window while the commit runs must not start Mono's commit.
         If _Committing Then Return False
 
@@ -74,8 +77,20 @@ Partial Public Class DataGridViewEX
                     End Try
                 End If
             End If
-            CancelEdit()
+            ' 追加途中の行では Mono の CancelEdit は行ごと取り消すので、編集の終了（CancelEdit の前半）だけにする
+            If cell.RowIndex = NewRowIndex AndAlso METHOD_SET_IN_EDIT_MODE IsNot Nothing Then
+                METHOD_SET_IN_EDIT_MODE.Invoke(cell, New Object() {False})
+                cell.DetachEditingControl()
+            Else
+                CancelEdit()
+            End If
             If dirty Then cell.Value = value
+            ' .NET では編集された追加行は通常の行になり、その下に新しい行が出る（現在のセルは動かない）
+            If dirty AndAlso cell.RowIndex = NewRowIndex AndAlso METHOD_SET_IN_EDIT_MODE IsNot Nothing Then
+                FIELD_NEW_ROW_EDITING.SetValue(Me, False)
+                FIELD_EDITING_ROW.SetValue(Me, Nothing)
+                METHOD_PREPARE_EDITING_ROW.Invoke(Me, New Object() {True, False})
+            End If
         Finally
             _Committing = False
         End Try

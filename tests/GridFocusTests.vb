@@ -66,4 +66,59 @@ Public Class GridFocusTests
         End Try
     End Sub
 
+    ''' <summary>リレーの泳者の表（詳細）：新しい行で一覧から選んだ種目が、2人目以降も確定して保存される</summary>
+    <Fact>
+    Public Sub RelayLegsChosenInTheNewRow_AreSaved()
+        NewMeet()
+        Dim d As New Swimmy.dlgSetupStyleDetail(90, 50)
+        Try
+            d.Show()
+            Dim grid As Swimmy.DataGridViewEX = CType(d.Controls.Find("dgvStyleDetail", True)(0), Swimmy.DataGridViewEX)
+            grid.Focus()
+            For Each style As String In {"自由形25m", "背泳ぎ25m"}
+                grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
+                grid.BeginEdit(True)
+                Dim box As ComboBox = CType(grid.EditingControl, ComboBox)
+                box.SelectedIndex = box.FindStringExact(style)
+                ' 一覧を閉じて表を押す（.NET では選んだ行が確定前の行になり、下に新しい行が出る）
+                Dim r As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns("種目").Index, grid.CurrentCellAddress.Y, False)
+                CallPrivate(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0))
+            Next
+            OnModal()
+            CType(d.Controls.Find("btnOK", True)(0), Button).Focus()
+            CType(d.Controls.Find("btnOK", True)(0), Button).PerformClick()
+            Assert.Equal(2, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 団体種目DB WHERE 種目ID = 90")))
+        Finally
+            d.Close()
+        End Try
+    End Sub
+
+    ''' <summary>種目の表：新しい行に種目名を打って同じ行の泳法を押すと、行は確定せずにそのセルへ移る</summary>
+    <Fact>
+    Public Sub SetupEventNameTypedThenStrokeClicked_StaysInTheRow()
+        NewMeet()
+        Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
+        Try
+            Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
+            tc.SelectedIndex = 1
+            CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
+            CType(dlg.Controls.Find("cmbEvent", True)(0), ComboBox).SelectedIndex = 2
+            Dim grid As Swimmy.DataGridViewEX = CType(dlg.Controls.Find("dgvEvent", True)(0), Swimmy.DataGridViewEX)
+            grid.Focus()
+            Dim intRow As Integer = grid.NewRowIndex
+            grid.CurrentCell = grid.Rows(intRow).Cells("種目")
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "潜水50m"
+            OnModal()
+            Dim r As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns("泳法").Index, intRow, False)
+            CallPrivate(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0))
+            Application.DoEvents()
+            Assert.Equal(New Drawing.Point(grid.Columns("泳法").Index, intRow), grid.CurrentCellAddress)
+            Assert.Equal(0, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 種目マスタ WHERE 種目 = '潜水50m'")))
+        Finally
+            OnModal()
+            dlg.Close()
+        End Try
+    End Sub
+
 End Class
