@@ -48,15 +48,6 @@ Public Class ExportJobsTests
         CallPrivate(main, name & "_Click", main, EventArgs.Empty)
     End Sub
 
-    Private Shared Sub PressOK(box As Form)
-        box.DialogResult = DialogResult.OK
-    End Sub
-
-    ''' <summary>画面の操作はその画面のメッセージループで（中で開く画面も OnModal が拾える）</summary>
-    Private Shared Function Later(action As Action(Of Form)) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub() action(f)))
-    End Function
-
     ''' <summary>ライセンスキーの画面（出るときにモニタリング募集のメッセージを出す）をキーを入れずに閉じる</summary>
     Private Shared Sub CloseLicence()
         OnModal(Later(Sub(licence)

@@ -36,18 +36,6 @@ Public Class FileJobsTests
         Return main
     End Function
 
-    ''' <summary>画面の操作を OnModal のタイマーの外で行う：操作の中で開く画面も OnModal が拾える</summary>
-    Private Shared Function Later(action As Action(Of Form)) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
-                                                          Try
-                                                              action(f)
-                                                          Catch ex As Exception
-                                                              Console.Error.WriteLine(ex)
-                                                              f.Close()
-                                                          End Try
-                                                      End Sub))
-    End Function
-
     Private Shared Function Controls(parent As Control) As IEnumerable(Of Control)
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(Controls(c)))
     End Function

@@ -46,15 +46,6 @@ Public Class RunJobsTests
         Return Enumerable.Range(0, count).Select(Function(i) sex & "," & cls & "," & competition & "," & (start + i)).ToArray()
     End Function
 
-    Private Shared Sub PressOK(box As Form)
-        box.DialogResult = DialogResult.OK
-    End Sub
-
-    ''' <summary>画面の操作はその画面のメッセージループで（中で開くメッセージボックスも OnModal が拾える）</summary>
-    Private Shared Function Later(action As Action(Of Form)) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub() action(f)))
-    End Function
-
     ''' <summary>組・レーンの作成（確認は OK）を最後まで待つ</summary>
     Private Shared Sub RunProgram(order As Integer, lane As Integer)
         Dim dlg As New Swimmy.dlgExeProgram

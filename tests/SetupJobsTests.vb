@@ -21,22 +21,6 @@ Public Class SetupJobsTests
         Return CType(parent.Controls.Find(name, True)(0), T)
     End Function
 
-    ''' <summary>
-    ''' 画面の操作を OnModal のタイマーの外（その画面のメッセージループ）で行う：操作の中で開く
-    ''' メッセージボックスも OnModal が拾える。
-    ''' </summary>
-    Private Shared Function Later(action As Action(Of Form)) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
-                                                          Try
-                                                              action(f)
-                                                          Catch ex As Exception
-                                                              ' 試験が止まらないよう画面を閉じる（結果の確かめで落ちる）
-                                                              Console.Error.WriteLine(ex)
-                                                              f.Close()
-                                                          End Try
-                                                      End Sub))
-    End Function
-
     Private Shared Sub Click(f As Form, name As String)
         Find(Of Button)(f, name).PerformClick()
     End Sub

@@ -72,6 +72,26 @@ Friend Module TestSupport
         Next
     End Sub
 
+    ''' <summary>
+    ''' 画面の操作を OnModal のタイマーの外（その画面のメッセージループ）で行う：操作の中で開く画面も OnModal が拾える。
+    ''' 操作が失敗したときは試験が止まらないよう画面を閉じる（結果の確かめで落ちる）。
+    ''' </summary>
+    Function Later(action As Action(Of Form)) As Action(Of Form)
+        Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub()
+                                                          Try
+                                                              action(f)
+                                                          Catch ex As Exception
+                                                              Console.Error.WriteLine(ex)
+                                                              f.Close()
+                                                          End Try
+                                                      End Sub))
+    End Function
+
+    ''' <summary>メッセージボックスなどを OK で閉じる</summary>
+    Sub PressOK(box As Form)
+        box.DialogResult = DialogResult.OK
+    End Sub
+
     ''' <summary>画面の Private なイベント処理などを呼ぶ</summary>
     Function CallPrivate(target As Object, name As String, ParamArray args() As Object) As Object
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)

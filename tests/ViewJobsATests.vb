@@ -25,15 +25,6 @@ Public Class ViewJobsATests
         CallPrivate(main, "btnExeProgram_Click", main, EventArgs.Empty)
     End Sub
 
-    Private Shared Sub PressOK(box As Form)
-        box.DialogResult = DialogResult.OK
-    End Sub
-
-    ''' <summary>画面の操作はその画面のメッセージループで（中で開くメッセージボックスも OnModal が拾える）</summary>
-    Private Shared Function Later(action As Action(Of Form)) As Action(Of Form)
-        Return Sub(f) f.BeginInvoke(New MethodInvoker(Sub() action(f)))
-    End Function
-
     ''' <summary>セルに入力して同じ行の次のセルへ移る（入力して Tab を押したときと同じ確定）</summary>
     Private Shared Sub Type(grid As DataGridView, row As DataGridViewRow, column As String, text As String, nextColumn As String)
         grid.CurrentCell = row.Cells(column)
