@@ -269,8 +269,16 @@ Partial Public Class frmMain
         strF.LineAlignment = StringAlignment.Center
         Dim rect As Rectangle = e.CellBounds
         rect.Inflate(-2, -2)
+        If Type.GetType("Mono.Runtime") IsNot Nothing Then
+            ' Mono（libgdiplus）は縦書きを矩形の外に描くので、座標を90度回して横書きで描く
+            strF.FormatFlags = StringFormatFlags.NoWrap
+            e.Graphics.TranslateTransform(rect.Right, rect.Top)
+            e.Graphics.RotateTransform(90)
+            rect = New Rectangle(0, 0, rect.Height, rect.Width)
+        End If
         e.Graphics.DrawString(dgvEntry.Columns(e.ColumnIndex).HeaderText,
             dgvEntry.ColumnHeadersDefaultCellStyle.Font, New SolidBrush(dgvEntry.ColumnHeadersDefaultCellStyle.ForeColor), rect, strF)
+        e.Graphics.ResetTransform()
         ' Handled stops the grid painting the cell again over the vertical text.
         e.Handled = True
     End Sub

@@ -270,4 +270,38 @@ Public Class ExportJobsTests
         End Using
     End Sub
 
+    ' 16 プログラム：左の一覧で種目や組を押すと、レースの表はその組の1レーン目を一番上に出す（Mono は動かさなかった）
+    <Fact>
+    Public Sub Program_ListClickBringsTheHeatToTheTop()
+        OpenSampleMeet()
+        SwimProgramOne()
+        StartMain(strFilePath)
+        ShowView(1)
+        Dim top As Func(Of Integer) = Function() main.dgvProgramRace.HitTest(5, main.dgvProgramRace.ColumnHeadersHeight + 5).RowIndex
+        main.dgvProgramEvent.CurrentCell = main.dgvProgramEvent.Rows(5).Cells("プログラムNO")
+        Assert.Equal(main.dgvProgramRace.CurrentRow.Index, top())
+        main.dgvProgramSet.CurrentCell = main.dgvProgramSet.Rows(1).Cells("組")
+        Assert.Equal(main.dgvProgramRace.CurrentRow.Index, top())
+    End Sub
+
+    ' 16 賞状：2行目の氏名を押しても表は横にずれず、チェックの列が左端に見えたまま（Mono は隠れた列も数えてずらした）
+    <Fact>
+    Public Sub Award_ClickOnANameKeepsTheTickColumnInView()
+        OpenSampleMeet()
+        SwimProgramOne()
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "テンプレート.xls"), Path.Combine(DATABASE_PATH, "テンプレート.xls"))
+        StartMain(strFilePath)
+        Dim first As String = ""
+        OnModal(Later(Sub(f)
+                          Dim dlg As Swimmy.dlgPrintPreviewAward = CType(f, Swimmy.dlgPrintPreviewAward)
+                          WaitFor(Function() dlg.dgvAwardTarget1.Rows.Count > 1)
+                          dlg.dgvAwardTarget1.CurrentCell = dlg.dgvAwardTarget1.Rows(1).Cells("氏名")
+                          first = dlg.dgvAwardTarget1.Columns(dlg.dgvAwardTarget1.HitTest(5, 5).ColumnIndex).Name
+                          WaitFor(Function() dlg.pdfPreview.BackgroundImage IsNot Nothing)
+                          dlg.btnExit.PerformClick()
+                      End Sub))
+        Click("btnPrintAward")
+        Assert.Equal("C", first)
+    End Sub
+
 End Class
