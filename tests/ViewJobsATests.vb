@@ -49,6 +49,12 @@ Public Class ViewJobsATests
             Function(r) r.Cells("プログラムNO").Value = program AndAlso r.Cells("選手ID").Value IsNot DBNull.Value AndAlso r.Cells("選手ID").Value > 0).ToList()
     End Function
 
+    ''' <summary>編集中のセルで Enter を押す（キーは編集中のテキストボックスから表の ProcessCmdKey・ProcessDialogKey へ渡る）</summary>
+    Private Shared Sub PressEnter(grid As DataGridView)
+        Dim key As Message = Message.Create(grid.EditingControl.Handle, &H100, New IntPtr(Keys.Enter), IntPtr.Zero)
+        grid.EditingControl.PreProcessMessage(key)
+    End Sub
+
     Private Shared Function Value(sql As String) As Object
         Return GetValuefromSQL(sql)
     End Function
@@ -265,6 +271,24 @@ Public Class ViewJobsATests
     End Sub
 
     <Fact>
+    Public Sub View1_RelayFinalTimeEndedWithEnterIsSaved()
+        ' みなとスイミングの女子リレー200m（プログラム9）：途中記録の最後の行（200m）に入れた記録は、Enter で次の選手へ移っても記録DBへ
+        Dim main As Swimmy.frmMain = OpenMain()
+        CreateProgram(main)
+        Dim relay As DataGridViewRow = Entrants(main, 9)(0)
+        Dim recordID As Integer = relay.Cells("記録ID").Value
+        main.dgvProgramRace.CurrentCell = relay.Cells("記録")
+        Dim lap As DataGridView = main.dgvProgramLap
+        lap.Focus()
+        lap.CurrentCell = lap.Rows(lap.Rows.Count - 1).Cells("記録")
+        lap.BeginEdit(True)
+        lap.EditingControl.Text = "2:08.00"
+        PressEnter(lap)
+        Assert.Equal({208.0, recordID}, {CDbl(Value("SELECT 記録 FROM 記録DB WHERE 記録ID = " & recordID)), CDbl(Value("SELECT 親記録ID FROM 記録DB WHERE 記録ID = " & recordID))})
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub LongCourse_SplitsAreEvery50m()
         Dim main As Swimmy.frmMain = OpenMain("UPDATE 大会マスタ SET 水路ID = 2")
         CreateProgram(main)
@@ -331,6 +355,31 @@ Public Class ViewJobsATests
         Type(ranking, first, "備考", "同着", "得点")
         ranking.CurrentCell = ranking.Rows(1).Cells("得点")
         Assert.Equal(5.0, CDbl(Value("SELECT 得点 FROM 記録DB WHERE 記録ID = " & recordID)))
+        Assert.Equal("同着", Value("SELECT 備考 FROM 記録DB WHERE 記録ID = " & recordID))
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub View2_RemarkEndedWithEnterIsSaved()
+        Dim main As Swimmy.frmMain = OpenMain()
+        CreateProgram(main)
+        Assert.True(UpdateDatabase("UPDATE 記録DB SET 記録 = 30 + 記録ID / 100 WHERE プログラムNO = 1 AND 選手ID > 0"))
+        OnModal(Later(Sub(f)
+                          Dim dlg = CType(f, Swimmy.dlgExeRanking)
+                          dlg.chkAll.Checked = False
+                          dlg.cmbExeRanking.SelectedValue = 1
+                          dlg.btnOK.PerformClick()
+                      End Sub), AddressOf PressOK)
+        CallPrivate(main, "btnExeRanking_Click", main, EventArgs.Empty)
+        ' 備考（右端の列）に入れて Enter：次の行の先頭へ移り、行を離れる
+        Dim ranking As DataGridView = main.dgvRankingView
+        Dim first As DataGridViewRow = ranking.Rows(0)
+        Dim recordID As Integer = first.Cells("記録ID").Value
+        ranking.Focus()
+        ranking.CurrentCell = first.Cells("備考")
+        ranking.BeginEdit(True)
+        ranking.EditingControl.Text = "同着"
+        PressEnter(ranking)
         Assert.Equal("同着", Value("SELECT 備考 FROM 記録DB WHERE 記録ID = " & recordID))
         main.Close()
     End Sub
