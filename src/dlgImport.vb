@@ -326,7 +326,8 @@ Public Class dlgImport
 
     Public Delegate Sub SetdgvImportDelegate()
     Private Sub SetdgvImport()
-        dgvImport.DataSource = xTable
+        'インポート中のスレッドが xTable に書き込むので、グリッドにはその写しを表示する
+        dgvImport.DataSource = xTable.Copy
 
         If intViewIndex = 0 Then        'エントリーデータ
             If xTable.Columns.Item(1).ColumnName = "氏名" Then

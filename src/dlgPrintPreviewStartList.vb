@@ -329,6 +329,8 @@ Public Class dlgPrintPreviewStartList
         ' Tag alternates between zooming in and out. For example, 0.5 becomes 1.0, and the next
         ' click returns it to 0.5. Setting Zoom turns AutoZoom off until page setup or Load turns
         ' it back on.
+        ' Mono の PrintPreviewControl は AutoZoom 中の倍率を Zoom に入れない（0 のまま）ので、そのときは等倍から
+        If ppcPreview.Zoom <= 0 Then ppcPreview.Zoom = 1
         If CBool(ppcPreview.Tag) Then
             ppcPreview.Zoom *= 2
         Else

@@ -76,7 +76,7 @@ Partial Public Class frmMain
                     dr("記録ID") = CInt(eventstr) : dr("選手ID") = CInt(group) : dr("氏名") = f.cmbGroup.Text
                     dr("性別ID") = dr1(0)("性別ID") : dr("性別") = dr1(0)("性別")
                     dr("クラスID") = dr1(0)("クラスID") : dr("クラス") = dr1(0)("クラス")
-                    dr("種目") = dr1(0)("種目") : dr("競技ID") = dr1(0)("競技ID")
+                    dr("種目") = dr1(0)("種目") : dr("競技ID") = dr1(0)("競技ID") : dr("団体") = True
                     ' プログラムNO2 is the program number of the competition the record belongs to.
                     dr("プログラムNO2") = GetValuefromSQL("SELECT プログラムNO FROM 競技DB WHERE 競技ID = " & dr1(0)("競技ID"))
                     dr("特別資格") = dr1(0)("特別資格") : dr("備考") = dr1(0)("備考")

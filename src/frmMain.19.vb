@@ -438,7 +438,7 @@ Partial Public Class frmMain
 
         If Not chkResultLap.Checked AndAlso intLapUnit = 25 Then
             ' ラップタイムの表示を切り替えている場合は不要なのを削除します
-            For idx As Integer = 25 To CInt(dtResult.Rows(0)("競技距離")) Step 50
+            For idx As Integer = 25 To CInt(dgvResultRace.Rows(e.RowIndex).Cells("距離").Value) Step 50
                 dtResult.Select("距離 = " & idx)(0).Delete()
             Next
         End If

@@ -463,7 +463,7 @@ Partial Public Class frmMain
 
     Private Sub cmsMenuWin_Opening(sender As Object, e As System.ComponentModel.CancelEventArgs) Handles cmsMenuWin.Opening
         ' The menu opens only when the current cell is in the 無効 column.
-        If dgvWinNew.CurrentCell.OwningColumn.Name <> "無効" Then
+        If dgvWinNew.CurrentCell Is Nothing OrElse dgvWinNew.CurrentCell.OwningColumn.Name <> "無効" Then
             e.Cancel = True
         End If
     End Sub

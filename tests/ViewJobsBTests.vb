@@ -343,4 +343,76 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 33 表彰：新記録がない（すべて除外）とき、大会新記録の一覧で右クリックしてもメニューは開かず、落ちない
+    <Fact>
+    Public Sub View9_RightClickOnEmptyNewRecords_OpensNoMenu()
+        Dim main As Swimmy.frmMain = OpenView(9)
+        OnModal()
+        Menu(main, "tsmiRecordInvalid").PerformClick()
+        Ctl(Of Button)(main, "btnMenu06").PerformClick()
+        Dim dgv As DataGridView = Ctl(Of DataGridView)(main, "dgvWinNew")
+        Assert.Equal(0, dgv.Rows.Count)
+        dgv.ContextMenuStrip.Show(dgv, New Drawing.Point(10, 10))
+        Assert.False(dgv.ContextMenuStrip.Visible)
+        main.Close()
+    End Sub
+
+    ' 27 所属別結果：リレーの第1泳者（区間記録あり）の種目で、リレーの行を選ぶとその泳者の 50m が出る
+    <Fact>
+    Public Sub View3_RelayLeadOffWithSplits_ShowsTheLeadOffSplit()
+        Dim main As Swimmy.frmMain = OpenView(3)
+        ' みなとスイミングのﾘﾚｰ200m 女子 13歳以上（記録ID 33、第1泳者 選手ID 5）の 50m の区間
+        UpdateDatabase("INSERT INTO 記録DB (選手ID, 競技ID, 距離, 記録, 親記録ID) VALUES (2, 40, 50, 29, 33)")
+        Dim groups As DataGridView = Ctl(Of DataGridView)(main, "dgvResultGroup")
+        groups.CurrentCell = groups.Rows(Column(groups, "所属ID").ToList().IndexOf("2")).Cells("所属")
+        Dim swimmers As DataGridView = Ctl(Of DataGridView)(main, "dgvResultIndividual")
+        swimmers.CurrentCell = swimmers.Rows(Column(swimmers, "選手ID").ToList().IndexOf("5")).Cells("2")
+        Dim races As DataGridView = Ctl(Of DataGridView)(main, "dgvResultRace")
+        races.CurrentCell = races.Rows(Column(races, "記録ID").ToList().IndexOf("33")).Cells("プログラムNO")
+        Dim laps As DataGridView = Ctl(Of DataGridView)(main, "dgvResultLap")
+        Assert.Equal({"50,29"}, laps.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("距離").Value & "," & r.Cells("記録").Value).ToArray())
+        main.Close()
+    End Sub
+
+    ' 25 スタートリスト：プレビューのクリックで拡大、もう一度で戻る
+    <Fact>
+    Public Sub View1_StartListPreviewClick_ZoomsInAndBack()
+        Dim main As Swimmy.frmMain = OpenView(1)
+        Dim dlg As New Swimmy.dlgPrintPreviewStartList(main)
+        dlg.Show()
+        Application.DoEvents()
+        CallPrivate(dlg, "ppcPreview_Click", dlg.ppcPreview, EventArgs.Empty)
+        CallPrivate(dlg, "ppcPreview_Click", dlg.ppcPreview, EventArgs.Empty)
+        Assert.True(dlg.ppcPreview.Zoom > 0)
+        dlg.Close()
+        main.Close()
+    End Sub
+
+    ' 25 選手の追加：空きレーンに入れたリレーのチームも、行を選ぶと泳者の表が出て泳者を入れられる
+    <Fact>
+    Public Sub View1_RelayTeamAddedToEmptyLane_ShowsItsLegs()
+        Dim main As Swimmy.frmMain = OpenView(0)
+        ' さくらSC のﾘﾚｰ200m 女子 12歳以下（競技ID 39、プログラム 9）：組に入っていないチーム
+        Dim id As Integer = InsertAndGetIdentity("INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー) VALUES (1, 39, 200, 160)")
+        Ctl(Of Button)(main, "btnMenu01").PerformClick()
+        Dim dgv As DataGridView = Ctl(Of DataGridView)(main, "dgvProgramRace")
+        Dim lanes As List(Of DataGridViewRow) = dgv.Rows.Cast(Of DataGridViewRow).Where(Function(r) r.Cells("プログラムNO").Value = 9).ToList()
+        Dim team As DataGridViewRow = lanes.First(Function(r) r.Cells("記録ID").Value IsNot DBNull.Value)
+        Dim empty As DataGridViewRow = lanes.First(Function(r) r.Cells("記録ID").Value Is DBNull.Value)
+        dgv.CurrentCell = empty.Cells("氏名")
+        OnModal(Later(Sub(f)
+                          Dim add As Swimmy.dlgAddMember1 = CType(f, Swimmy.dlgAddMember1)
+                          add.cmbGroup.SelectedValue = 1
+                          add.cmbEvent.SelectedValue = id
+                          add.btnOK.PerformClick()
+                      End Sub))
+        CallPrivate(main, "btnAddMember_Click", main, EventArgs.Empty)
+        Assert.Equal(id, CInt(empty.Cells("記録ID").Value))
+        dgv.CurrentCell = team.Cells("氏名")
+        dgv.CurrentCell = empty.Cells("氏名")
+        Assert.False(Ctl(Of SplitContainer)(main, "scProgramView4").Panel2Collapsed)
+        Assert.Equal(4, Ctl(Of DataGridView)(main, "dgvProgramTeam").Rows.Count)
+        main.Close()
+    End Sub
+
 End Class
