@@ -226,7 +226,7 @@ Module ModuleMain
 #Region "値の変換・チェック"
 
     ''' <summary>
-    ''' 表示値をデータベースの値にする。タイムは "1:05.32" → "105.32"（空や読み取れないときは ""）。
+    ''' 表示値をデータベースの値にする。タイムは "1:05.32" → "105.32"（空は ""、読み取れないときは Nothing：= "" は真）。
     ''' </summary>
     Public Function GetDatabaseValue(ByVal Value As Object, ByVal ColumnName As String, ByVal TimeFlag As Boolean) As String
         Dim strValue As String = Convert.ToString(Value, CultureInfo.InvariantCulture).Trim
@@ -234,7 +234,8 @@ Module ModuleMain
         If Not TimeFlag Then Return strValue
 
         Dim decTime As Decimal
-        If strValue = "" OrElse Not ParseTime(strValue, decTime) Then Return ""
+        If strValue = "" Then Return ""
+        If Not ParseTime(strValue, decTime) Then Return Nothing
 
         Return decTime.ToString(CultureInfo.InvariantCulture)
     End Function
@@ -258,7 +259,8 @@ Module ModuleMain
     ''' </summary>
     Public Function CheckError(ByVal ColumnName As String, ByVal Value As String, ByVal TimeFlag As Boolean) As String
         If TimeFlag Then
-            If Value = "" Then Return ""
+            ' 読み取れなかったタイム（Nothing）は下の TryParse で弾く
+            If Value IsNot Nothing AndAlso Value = "" Then Return ""
 
             Dim decTime As Decimal
             If Not Decimal.TryParse(Value, NumberStyles.AllowDecimalPoint, CultureInfo.InvariantCulture, decTime) Then
@@ -283,6 +285,8 @@ Module ModuleMain
                 If Not Decimal.TryParse(Value, NumberStyles.AllowDecimalPoint, CultureInfo.InvariantCulture, decDistance) OrElse decDistance <= 0 Then
                     Return "距離は数値で入力してください。"
                 End If
+            Case "得点"
+                If Not IsInteger(Value) Then Return "得点は数値で入力してください。"
         End Select
 
         Return ""

@@ -223,7 +223,7 @@ Public Class dlgAddMember1
 
     'エントリータイムを変更
     Private Sub txtEntry_Validating(sender As Object, e As CancelEventArgs) Handles txtEntry.Validating
-        Dim strEntry As String = GetDatabaseValue(txtEntry.Text, "エントリー", True).ToString
+        Dim strEntry As String = GetDatabaseValue(txtEntry.Text, "エントリー", True)
 
         If strEntry = "" Then
             MessageBox.Show("入力された値は記録として読み取れません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

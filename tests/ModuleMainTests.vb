@@ -15,7 +15,7 @@ Public Class ModuleMainTests
         Try
             Assert.Equal("105.32", GetDatabaseValue("1:05.32", "記録", True))
             Assert.Equal("10203.45", GetDatabaseValue(" 1:02:03.45 ", "記録", True))
-            Assert.Equal("", GetDatabaseValue("1:0x.32", "記録", True))
+            Assert.Null(GetDatabaseValue("1:0x.32", "記録", True))
             Assert.Equal("山田", GetDatabaseValue(" 山田 ", "氏名", False))
             Assert.Equal("1:05.32", GetViewValue("105.32"))
             Assert.Equal("0:05.30", GetViewValue("5.3"))
@@ -35,6 +35,22 @@ Public Class ModuleMainTests
         Assert.Equal("", CheckError("日付", "", False))
         Assert.NotEqual("", CheckError("日付", "6月10日頃", False))
         Assert.NotEqual("", CheckError("距離", "0", False))
+    End Sub
+
+    <Fact>
+    Public Sub TextThatIsNotATime_IsRefusedByCheckErrorAndReadsAsEmpty()
+        ' 画面（CellValidating・貼り付け）は CheckError のメッセージで断る
+        Assert.Equal("タイムは 1:05.32 のように入力してください。", CheckError("記録", GetDatabaseValue("abc", "記録", True), True))
+        Assert.Equal("", CheckError("記録", GetDatabaseValue(" ", "記録", True), True))
+        ' 選手の追加・取り込みは = "" で断る（今までどおり）
+        Assert.True(GetDatabaseValue("abc", "エントリー", True) = "")
+    End Sub
+
+    <Fact>
+    Public Sub CheckError_PointsMustBeANumber()
+        ' 貼り付けは CheckError だけに聞く（ランキング画面で入力したときと同じメッセージ）
+        Assert.Equal("得点は数値で入力してください。", CheckError("得点", "abc", False))
+        Assert.Equal("", CheckError("得点", "5", False))
     End Sub
 
     <Fact>
