@@ -49,6 +49,7 @@ Partial Public Class DataGridViewEX
         MyBase.NotifyCurrentCellDirty(dirty)
         If Not MONO_RUNTIME OrElse FIELD_CELL_DIRTY Is Nothing OrElse IsCurrentCellDirty = dirty Then Return
         FIELD_CELL_DIRTY.SetValue(Me, dirty)
+        If dirty Then ShowNewRowBelow()   ' DataGridViewEscape.vb
         OnCurrentCellDirtyStateChanged(EventArgs.Empty)
     End Sub
 

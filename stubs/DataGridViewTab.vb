@@ -17,6 +17,8 @@ Partial Public Class DataGridViewEX
 
     Protected Shadows Function ProcessTabKey(keyData As Keys) As Boolean
         If Not MONO_RUNTIME OrElse StandardTab OrElse CurrentCell Is Nothing OrElse (keyData And Keys.Control) = Keys.Control Then Return MyBase.ProcessTabKey(keyData)
+        ' the edit is committed first; refused by validation, the cell stays (DataGridViewEscape.vb)
+        If Not CommitTextEdit() Then Return True
         Dim back As Boolean = (keyData And Keys.Shift) = Keys.Shift
         Dim visible As List(Of DataGridViewColumn) = Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).ToList()
         Dim intColumn As Integer = visible.IndexOf(Columns(CurrentCellAddress.X)) + If(back, -1, 1)
@@ -32,6 +34,7 @@ Partial Public Class DataGridViewEX
     End Function
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
+        If MONO_RUNTIME AndAlso keyData = Keys.Escape AndAlso CancelNewRowEdit() Then Return True
         ' Enter in the last row of a grid that moves down: .NET only commits the edit (here the .NET way, not Mono's EndEdit)
         If MONO_RUNTIME AndAlso _CellMoveVertical AndAlso keyData = Keys.Enter AndAlso IsCurrentCellInEditMode AndAlso TypeOf EditingControl Is TextBox AndAlso
             Rows.GetNextRow(CurrentCellAddress.Y, DataGridViewElementStates.Visible) < 0 Then

@@ -33,37 +33,102 @@ Public Class GridFocusTests
 
     <Fact>
     Public Sub NewMeetWizard_EnteringTheProgramGridsNewRow_NumbersIt()
-        OpenSampleMeet()   ' 過去の大会（大会名・会場の一覧）
-        Dim startupData As String = Path.Combine(Application.StartupPath, "Data.mdb")
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data.mdb"), startupData, True)
-        Dim d As New Swimmy.dlgNew(True)
+        Dim d As Swimmy.dlgNew = NewMeetWizard()
         Try
-            d.Show()
-            d.cmbRaceName.Text = "新しい大会"
-            d.cmbRacePlace.Text = "市民プール"
-            OnModal(Sub(f) CType(f, Swimmy.dlgClassSample).btnOK.PerformClick())
-            d.btnClassSample.PerformClick()
-            d.btnNext1.PerformClick()
-            d.btnNext2.PerformClick()
-            ' 開催競技：自由形50m（女子・男子、タイム決勝、全クラス）
-            Dim dt As DataTable = CType(d.dgvRace1Individual.DataSource, DataTable)
-            Dim classes As List(Of DataColumn) = dt.Columns.Cast(Of DataColumn).Where(Function(c) IsInteger(c.ColumnName)).ToList()
-            Dim row As DataRow = dt.NewRow()
-            row("種目ID") = 2 : row("性別ID") = 1 : row("レースID") = 1
-            For Each c In classes : row(c) = True : Next
-            row("クラス") = String.Join(",", classes.Select(Function(c) c.ColumnName))
-            dt.Rows.Add(row)
-            For Each blank In dt.Select("種目ID IS NULL") : blank.Delete() : Next
-            d.btnNext3.PerformClick()
+            ToProgramPage(d)
             ' 競技方法の表の新しい行に入る（DefaultValuesNeeded は新しい行と他の行のプログラムNOを比べる）
             Dim grid As Swimmy.DataGridViewEX = d.dgvRace2Individual
             grid.Focus()
             grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
             Assert.Equal(1, CInt(grid.Rows(0).Cells("プログラムNO").Value))
         Finally
-            d.Close()
-            File.Delete(startupData)
+            CloseWizard(d)
         End Try
+    End Sub
+
+    ''' <summary>競技方法の表：新しい行でプログラムNOを打ち、ESC を押すと入力だけが取り消され、行は新しい行に戻る（画面は閉じない）</summary>
+    <Fact>
+    Public Sub NewMeetWizard_EscInTheProgramGridsNewRow_CancelsTheEdit()
+        Dim d As Swimmy.dlgNew = NewMeetWizard()
+        Try
+            ToProgramPage(d)
+            Dim grid As Swimmy.DataGridViewEX = d.dgvRace2Individual
+            grid.Focus()
+            grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("プログラムNO")
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "5"
+            PressKey(grid.EditingControl, Keys.Escape)
+            Assert.False(grid.IsCurrentCellInEditMode)
+            Assert.Equal(1, grid.Rows.Count)
+            Assert.Equal(1, CInt(grid.CurrentCell.Value))
+        Finally
+            CloseWizard(d)
+        End Try
+    End Sub
+
+    ''' <summary>新規作成1ページ目のクラスの表：打ったクラス名が Enter ごとに確定して保存され、カンマ入りはメッセージのあと ESC で取り消せる</summary>
+    <Fact>
+    Public Sub NewMeetWizard_ClassesTypedWithEnter_AreSaved()
+        Dim d As Swimmy.dlgNew = NewMeetWizard()
+        Try
+            Dim grid As Swimmy.DataGridViewEX = d.dgvClass1Individual
+            grid.Focus()
+            ModalTitles.Clear()
+            OnModal(AddressOf PressOK)
+            For Each name As String In {"A,B", "OpenA", "OpenB"}
+                grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("クラス")
+                grid.BeginEdit(True)
+                grid.EditingControl.Text = name
+                PressKey(grid.EditingControl, Keys.Enter)
+                If name = "A,B" Then PressKey(grid.EditingControl, Keys.Escape)
+            Next
+            Assert.Equal({"エラー"}, ModalTitles)
+            d.btnNext1.PerformClick()
+            Assert.Equal("OpenA,OpenB", String.Join(",", GetTableFromSQL("SELECT クラス FROM クラスマスタ ORDER BY クラスID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString())))
+        Finally
+            CloseWizard(d)
+        End Try
+    End Sub
+
+    ''' <summary>過去の大会のある状態で新規作成の画面を開き、大会名と会場を入れる</summary>
+    Private Function NewMeetWizard() As Swimmy.dlgNew
+        OpenSampleMeet()   ' 過去の大会（大会名・会場の一覧）
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Data.mdb"), Path.Combine(Application.StartupPath, "Data.mdb"), True)
+        Dim d As New Swimmy.dlgNew(True)
+        d.Show()
+        d.cmbRaceName.Text = "新しい大会"
+        d.cmbRacePlace.Text = "市民プール"
+        Return d
+    End Function
+
+    Private Sub CloseWizard(d As Swimmy.dlgNew)
+        d.Close()
+        File.Delete(Path.Combine(Application.StartupPath, "Data.mdb"))
+    End Sub
+
+    ''' <summary>キーを押したときと同じに、編集中のテキストボックスからキーを処理させる</summary>
+    Private Sub PressKey(box As Control, key As Keys)
+        Dim msg As Message = Message.Create(box.Handle, &H100, New IntPtr(key), IntPtr.Zero)   ' WM_KEYDOWN
+        box.PreProcessMessage(msg)
+        Application.DoEvents()
+    End Sub
+
+    ''' <summary>クラスのサンプルを読み、競技（自由形50m）を入れて競技方法のページへ進む</summary>
+    Private Sub ToProgramPage(d As Swimmy.dlgNew)
+        OnModal(Sub(f) CType(f, Swimmy.dlgClassSample).btnOK.PerformClick())
+        d.btnClassSample.PerformClick()
+        d.btnNext1.PerformClick()
+        d.btnNext2.PerformClick()
+        ' 開催競技：自由形50m（女子・男子、タイム決勝、全クラス）
+        Dim dt As DataTable = CType(d.dgvRace1Individual.DataSource, DataTable)
+        Dim classes As List(Of DataColumn) = dt.Columns.Cast(Of DataColumn).Where(Function(c) IsInteger(c.ColumnName)).ToList()
+        Dim row As DataRow = dt.NewRow()
+        row("種目ID") = 2 : row("性別ID") = 1 : row("レースID") = 1
+        For Each c In classes : row(c) = True : Next
+        row("クラス") = String.Join(",", classes.Select(Function(c) c.ColumnName))
+        dt.Rows.Add(row)
+        For Each blank In dt.Select("種目ID IS NULL") : blank.Delete() : Next
+        d.btnNext3.PerformClick()
     End Sub
 
     ''' <summary>リレーの泳者の表（詳細）：新しい行で一覧から選んだ種目が、2人目以降も確定して保存される</summary>

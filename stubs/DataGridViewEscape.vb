@@ -1,0 +1,53 @@
+' Stands in for ESC and typing of the .NET Framework's DataGridView in the row being added, where Mono's fail:
+' - typing into the row being added shows the new row below it at once, as in .NET, so the row is no longer the new
+'   row when its text is validated (the wizard's class names were not checked);
+' - ESC while a cell of that row is edited: Mono's CancelEdit drops the row being added, loses the current cell
+'   and then reads it (NullReferenceException, the application closed); it also raised UserDeletedRow. As in .NET
+'   the edit is cancelled and the row is the untouched new row again, dropped when it is left (DataGridViewRowEvents.vb);
+' - Tab (DataGridViewTab.vb) commits the edit first and stays in the cell when validation refuses it; with the new
+'   row shown below, Enter in the row being added goes on to it (the row is validated and stored).
+' Only under Mono.
+Imports System.Reflection
+
+Partial Public Class DataGridViewEX
+
+    Private Shared ReadOnly METHOD_REMOVE_EDITING_ROW As MethodInfo = GetType(DataGridView).GetMethod("RemoveEditingRow", BindingFlags.Instance Or BindingFlags.NonPublic)
+    Private _TypedAddedRow As DataGridViewRow
+
+    ''' <summary>追加途中の行に入力を始めたとき、.NET のようにその下に新しい行を出す（NotifyCurrentCellDirty から）</summary>
+    Private Sub ShowNewRowBelow()
+        If FIELD_NEW_ROW_EDITING Is Nothing OrElse Not IsCurrentCellInEditMode OrElse Not CBool(FIELD_NEW_ROW_EDITING.GetValue(Me)) OrElse CurrentRow Is Nothing _
+            OrElse Not IsAddedRow(CurrentRow) OrElse CurrentCellAddress.Y <> NewRowIndex Then Return
+        FIELD_NEW_ROW_EDITING.SetValue(Me, False)
+        FIELD_EDITING_ROW.SetValue(Me, Nothing)
+        METHOD_PREPARE_EDITING_ROW.Invoke(Me, New Object() {True, False})
+        _TypedAddedRow = CurrentRow
+    End Sub
+
+    Protected Overrides Sub OnCellEndEdit(e As DataGridViewCellEventArgs)
+        _TypedAddedRow = Nothing
+        MyBase.OnCellEndEdit(e)
+    End Sub
+
+    ''' <summary>追加途中の行の編集中の ESC（DataGridViewTab.vb の ProcessCmdKey から）。処理したときは True</summary>
+    Private Function CancelNewRowEdit() As Boolean
+        If IsCurrentCellInEditMode AndAlso (CurrentCellAddress.Y = NewRowIndex OrElse CurrentRow Is _TypedAddedRow) AndAlso METHOD_SET_IN_EDIT_MODE IsNot Nothing Then
+            ' Mono の CancelEdit（行ごと取り消して落ちる）は通さず、編集だけを取り消す
+            Dim focused As Boolean = EditingControl.ContainsFocus
+            METHOD_SET_IN_EDIT_MODE.Invoke(CurrentCell, New Object() {False})
+            CurrentCell.DetachEditingControl()
+            ' 入力で出た新しい行を除き、未入力の追加途中の行に戻す
+            If CurrentRow Is _TypedAddedRow AndAlso METHOD_REMOVE_EDITING_ROW IsNot Nothing Then
+                METHOD_REMOVE_EDITING_ROW.Invoke(Me, Nothing)
+                FIELD_NEW_ROW_EDITING.SetValue(Me, True)
+            End If
+            _TypedAddedRow = Nothing
+            NotifyCurrentCellDirty(False)
+            InvalidateRow(CurrentCellAddress.Y)
+            If focused Then Focus()
+            Return True
+        End If
+        Return False
+    End Function
+
+End Class
