@@ -230,14 +230,14 @@ Partial Public Class frmMain
         If cmsMenuOrder.SourceControl.Name = "dgvOrderGroup" Then
             ' The database delete runs first, then the row is removed from the grid without a
             ' reload.
-            DeleteGroup(CStr(Me.dgvOrderGroup.CurrentRow.Cells("所属").Value), CInt(dgvOrderGroup.CurrentRow.Cells("所属ID").Value))
+            If DeleteGroup(CStr(Me.dgvOrderGroup.CurrentRow.Cells("所属").Value), CInt(dgvOrderGroup.CurrentRow.Cells("所属ID").Value)) Then Exit Sub
             dgvOrderGroup.Rows.Remove(dgvOrderGroup.CurrentRow)
         ElseIf cmsMenuOrder.SourceControl.Name = "dgvOrderIndividual" Then
-            DeleteIndividual(CStr(dgvOrderIndividual.CurrentRow.Cells("氏名").Value), CInt(dgvOrderIndividual.CurrentRow.Cells("選手ID").Value))
+            If DeleteIndividual(CStr(dgvOrderIndividual.CurrentRow.Cells("氏名").Value), CInt(dgvOrderIndividual.CurrentRow.Cells("選手ID").Value)) Then Exit Sub
             dgvOrderIndividual.Rows.Remove(Me.dgvOrderIndividual.CurrentRow)
         ElseIf cmsMenuOrder.SourceControl.Name = "dgvOrderTeam" Then
 
-            DeleteTeam(CStr(Me.dgvOrderTeam.CurrentRow.Cells("競技").FormattedValue), CInt(Me.dgvOrderTeam.CurrentRow.Cells("記録ID").Value))
+            If DeleteTeam(CStr(Me.dgvOrderTeam.CurrentRow.Cells("競技").FormattedValue), CInt(Me.dgvOrderTeam.CurrentRow.Cells("記録ID").Value)) Then Exit Sub
             dgvOrderTeam.Rows.Remove(Me.dgvOrderTeam.CurrentRow)
         End If
     End Sub

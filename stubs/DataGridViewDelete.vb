@@ -5,6 +5,10 @@
 ' Only under Mono; the KeyDown handlers still run first, as in .NET.
 ' Also Rows.Remove on a bound grid (view 0's 所属の削除 menu): .NET removes the row from the bound list; Mono's
 ' removed only the grid row, and the list's row came back at the next click. The edit of the removed row is dropped.
+' When the current row is removed and the new row becomes current, .NET enters it (the row is added and DefaultValuesNeeded
+' raised); Mono moves there while the row is still listed and adds nothing, so the new row is entered again after the removal.
+' A row the list dropped on Delete (a row being added, e.g. one rejected in dlgSetup; the last relay leg) stayed in Mono's grid
+' as a blank row, validated at the next move; it is removed from the grid too.
 Imports System.Reflection
 
 Partial Public Class DataGridViewEX
@@ -35,9 +39,20 @@ Partial Public Class DataGridViewEX
                     grid.NotifyCurrentCellDirty(False)
                 End If
                 manager.RemoveAt(dataGridViewRow.Index)
+                CType(grid, DataGridViewEX).EnterNewRowAfterRemove()
             End If
         End Sub
     End Class
+
+    ''' <summary>
+    ''' Enters again the new row that the removal made current, as .NET does (Mono moved there before the removal and added no row).
+    ''' </summary>
+    Private Sub EnterNewRowAfterRemove()
+        If DataSource Is Nothing OrElse CurrentRow Is Nothing OrElse Not CurrentRow.IsNewRow OrElse CurrentRow.DataBoundItem IsNot Nothing Then Return
+        Dim intColumn As Integer = CurrentCellAddress.X
+        CurrentCell = Nothing
+        CurrentCell = Rows(NewRowIndex).Cells(intColumn)
+    End Sub
 
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
         If Not MONO_RUNTIME OrElse FIELD_ALLOW_DELETE Is Nothing OrElse e.KeyData <> Keys.Delete OrElse Not AllowUserToDeleteRows OrElse IsCurrentCellInEditMode Then
@@ -59,6 +74,16 @@ Partial Public Class DataGridViewEX
             If args.Cancel OrElse row.DataGridView IsNot Me OrElse row.Index < 0 Then Continue For
             Dim manager As CurrencyManager = If(DataSource Is Nothing OrElse BindingContext Is Nothing, Nothing, TryCast(BindingContext(DataSource, DataMember), CurrencyManager))
             If manager IsNot Nothing Then manager.RemoveAt(row.Index) Else Rows.RemoveAt(row.Index)
+            ' A row the list dropped that Mono's grid kept (a blank row) is removed from the grid too
+            If row.DataGridView Is Me AndAlso row.Index >= 0 AndAlso Not row.IsNewRow AndAlso row.DataBoundItem Is Nothing AndAlso METHOD_REMOVE_ROW IsNot Nothing Then
+                Dim intColumn As Integer = CurrentCellAddress.X
+                Dim intRow As Integer = row.Index
+                NotifyCurrentCellDirty(False)
+                If intRow = CurrentCellAddress.Y Then CurrentCell = Nothing
+                METHOD_REMOVE_ROW.Invoke(Rows, New Object() {intRow})
+                If CurrentCell Is Nothing AndAlso intRow < Rows.Count AndAlso intColumn >= 0 Then CurrentCell = Rows(intRow).Cells(intColumn)
+            End If
+            EnterNewRowAfterRemove()
             OnUserDeletedRow(New DataGridViewRowEventArgs(row))
             e.Handled = True
         Next

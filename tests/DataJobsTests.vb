@@ -417,4 +417,112 @@ Public Class DataJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' 所属の右クリックの「所属の削除」：キャンセルでは所属が表に残り、OK で消した後に新しい行へ打った所属は所属マスタに足される
+    ''' （削除の答えが捨てられていた。Mono は消した行から移った新しい行に DefaultValuesNeeded を起こさず、行の検証で落ちた）
+    ''' </summary>
+    <Fact>
+    Public Sub DeleteClubFromTheMenu_CancelKeepsIt_AndANewClubTypedAfterIsAdded()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
+        groups.Focus()
+        groups.CurrentCell = groups.Rows(2).Cells("所属")
+        Dim menu As ContextMenuStrip = groups.ContextMenuStrip
+        GetType(ContextMenuStrip).GetField("source_control", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(menu, groups)
+        For Each answer As DialogResult In {DialogResult.Cancel, DialogResult.OK}
+            menu.Show(groups, New Drawing.Point(10, 10))
+            OnModal(Sub(box) box.DialogResult = answer)
+            menu.Items.OfType(Of ToolStripMenuItem).First(Function(i) i.Text = "所属の削除(&R)").PerformClick()
+            menu.Close()
+            If answer = DialogResult.Cancel Then Assert.Equal(3, groups.Rows.Cast(Of DataGridViewRow).Count(Function(r) Not r.IsNewRow))
+        Next
+        groups.BeginEdit(True)
+        groups.EditingControl.Text = "にしSC"
+        OnModal()
+        groups.CurrentCell = groups.Rows(0).Cells("所属")
+        Assert.Equal(1, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 所属マスタ WHERE 所属 = 'にしSC'")))
+        main.Close()
+    End Sub
+
+    ''' <summary>行見出しをマウスで押して離す（行を選ぶ）</summary>
+    Private Shared Sub ClickRowHeader(grid As DataGridView, row As Integer)
+        Dim r As Drawing.Rectangle = grid.GetCellDisplayRectangle(-1, row, False)
+        Dim e As New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0)
+        CallPrivate(grid, "OnMouseDown", e)
+        CallPrivate(grid, "OnMouseUp", e)
+    End Sub
+
+    ''' <summary>
+    ''' 設定の泳法：重複で断られた新しい行を選んで Delete（OK）すると行が消え、空の行は残らず、別の行へ移っても落ちない
+    ''' （Mono は追加途中の行を一覧から消しても表に残し、次の移動でその空の行を検証して落ちた）
+    ''' </summary>
+    <Fact>
+    Public Sub SetupDuplicateStrokeDeleted_LeavesNoBlankRow()
+        NewMeet()
+        Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
+        Try
+            Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
+            tc.SelectedIndex = 1
+            CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
+            Dim grid As DataGridView = CType(dlg.Controls.Find("dgvEvent", True)(0), DataGridView)
+            grid.Focus()
+            For i As Integer = 1 To 2
+                grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("泳法")
+                grid.BeginEdit(True)
+                grid.EditingControl.Text = "潜水"
+                ' 2 度目は「既に登録があります」で断られ、その行に留まる
+                If i = 2 Then OnModal(AddressOf PressOK)
+                grid.CurrentCell = grid.Rows(0).Cells("泳法")
+            Next
+            Dim row As Integer = grid.CurrentCellAddress.Y
+            grid.Rows(row).Selected = True
+            OnModal(AddressOf PressOK)
+            CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+            grid.CurrentCell = grid.Rows(0).Cells("泳法")
+            Assert.Equal(row, grid.NewRowIndex)
+            Assert.Equal(1, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 泳法マスタ WHERE 泳法 = '潜水'")))
+        Finally
+            OnModal()
+            dlg.Close()
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' リレーの泳者（詳細）：保存済みの最後の泳者と、まだ保存していない泳者を Delete で消し、行見出しを押して OK すると残りが
+    ''' 保存される（Mono は消した行を空の行として表に残し、行見出しの押下や OK の検証でその行の距離を引いて落ちた）
+    ''' </summary>
+    <Fact>
+    Public Sub RelayLegsDeleted_SavedAndNotYetSaved_LeaveNoBlankRow()
+        NewMeet()
+        For intLeg As Integer = 1 To 4
+            UpdateDatabase("INSERT INTO 団体種目DB (種目ID, 順序, 個人種目ID) VALUES (90, " & intLeg & ", 1)")
+        Next
+        Dim d As New Swimmy.dlgSetupStyleDetail(90, 100)
+        Try
+            d.Show()
+            Dim grid As Swimmy.DataGridViewEX = CType(d.Controls.Find("dgvStyleDetail", True)(0), Swimmy.DataGridViewEX)
+            grid.Focus()
+            ClickRowHeader(grid, 3)
+            CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+            ClickRowHeader(grid, 0)
+            grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
+            grid.BeginEdit(True)
+            Dim box As ComboBox = CType(grid.EditingControl, ComboBox)
+            box.SelectedIndex = box.FindStringExact("背泳ぎ25m")
+            Dim row As Integer = grid.CurrentCellAddress.Y
+            Dim r As Drawing.Rectangle = grid.GetCellDisplayRectangle(grid.Columns("種目").Index, row, False)
+            CallPrivate(grid, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, r.X + 5, r.Y + 5, 0))
+            ClickRowHeader(grid, row)
+            CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
+            ' 距離の合計（75m）が種目の距離と違う確認には OK
+            OnModal(AddressOf PressOK)
+            CType(d.Controls.Find("btnOK", True)(0), Button).Focus()
+            CType(d.Controls.Find("btnOK", True)(0), Button).PerformClick()
+            Assert.Equal(3, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 団体種目DB WHERE 種目ID = 90 AND 個人種目ID = 1")))
+            Assert.Equal(3, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 団体種目DB WHERE 種目ID = 90")))
+        Finally
+            d.Close()
+        End Try
+    End Sub
+
 End Class
