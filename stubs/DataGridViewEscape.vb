@@ -4,6 +4,9 @@
 ' - ESC while a cell of that row is edited: Mono's CancelEdit drops the row being added, loses the current cell
 '   and then reads it (NullReferenceException, the application closed); it also raised UserDeletedRow. As in .NET
 '   the edit is cancelled and the row is the untouched new row again, dropped when it is left (DataGridViewRowEvents.vb);
+' - ESC in a row being added that is not in edit mode but dirty (e.g. refused by RowValidating, whose message asks for
+'   ESC): as in .NET the whole added row is cancelled in the list and the grid is back to its new row (Mono did nothing);
+'   ESC while such a row is edited cancels only the edit, keeping the focus (Mono's CancelEdit lost it);
 ' - Tab (DataGridViewTab.vb) commits the edit first and stays in the cell when validation refuses it; with the new
 '   row shown below, Enter in the row being added goes on to it (the row is validated and stored).
 ' Only under Mono.
@@ -29,11 +32,13 @@ Partial Public Class DataGridViewEX
         MyBase.OnCellEndEdit(e)
     End Sub
 
-    ''' <summary>追加途中の行の編集中の ESC（DataGridViewTab.vb の ProcessCmdKey から）。処理したときは True</summary>
+    ''' <summary>追加途中の行の ESC（DataGridViewTab.vb の ProcessCmdKey から）。処理したときは True</summary>
     Private Function CancelNewRowEdit() As Boolean
-        If IsCurrentCellInEditMode AndAlso (CurrentCellAddress.Y = NewRowIndex OrElse CurrentRow Is _TypedAddedRow) AndAlso METHOD_SET_IN_EDIT_MODE IsNot Nothing Then
+        If IsCurrentCellInEditMode AndAlso (CurrentCellAddress.Y = NewRowIndex OrElse IsAddedRow(CurrentRow)) AndAlso METHOD_SET_IN_EDIT_MODE IsNot Nothing Then
             ' Mono の CancelEdit（行ごと取り消して落ちる）は通さず、編集だけを取り消す
             Dim focused As Boolean = EditingControl.ContainsFocus
+            ' 検証で断られた行は入力済みのまま（次の ESC で行ごと取り消す）
+            Dim refused As Boolean = CurrentCellAddress.Y <> NewRowIndex AndAlso CurrentRow IsNot _TypedAddedRow
             METHOD_SET_IN_EDIT_MODE.Invoke(CurrentCell, New Object() {False})
             CurrentCell.DetachEditingControl()
             ' 入力で出た新しい行を除き、未入力の追加途中の行に戻す
@@ -42,9 +47,18 @@ Partial Public Class DataGridViewEX
                 FIELD_NEW_ROW_EDITING.SetValue(Me, True)
             End If
             _TypedAddedRow = Nothing
-            NotifyCurrentCellDirty(False)
+            If Not refused Then NotifyCurrentCellDirty(False)
             InvalidateRow(CurrentCellAddress.Y)
             If focused Then Focus()
+            Return True
+        ElseIf Not IsCurrentCellInEditMode AndAlso IsCurrentCellDirty AndAlso CurrentRow IsNot Nothing AndAlso IsAddedRow(CurrentRow) Then
+            ' 編集を終えた追加途中の行（検証で断られた行）は、.NET のように行ごと取り消して新しい行に戻す
+            Dim intColumn As Integer = CurrentCellAddress.X
+            NotifyCurrentCellDirty(False)
+            CType(CurrentRow.DataBoundItem, DataRowView).CancelEdit()
+            ' Mono は消した行のセル（または Nothing）を現在のセルに残すので、新しい行に入り直す
+            CurrentCell = Nothing
+            CurrentCell = Rows(NewRowIndex).Cells(intColumn)
             Return True
         End If
         Return False

@@ -3,7 +3,8 @@
 '   so the flag stays False. Here an edit sets it, and it stays set until the row is left (in Mono
 '   IsCurrentRowDirty reads the same flag);
 ' - DefaultValuesNeeded when the new row is entered, and RowValidating / RowValidated when a row or the grid is
-'   left, with the bound row's edit committed in between;
+'   left, with the bound row's edit committed in between; a row refused there keeps the focus in the grid (Mono gave it
+'   to the SplitContainer after the handler's message, so ESC did not reach view 0's club grid);
 ' - after ending or cancelling an edit in the row being added, Mono moves on to the next new row, which adds
 '   another row and commits the first; .NET stays in the row;
 ' - Mono adds a row (AddNew) whenever the current cell reaches the new row, also while it rebuilds its rows
@@ -247,7 +248,10 @@ Partial Public Class DataGridViewEX
             ' 何も入力されなかった追加行は移る前に取り消す（CancelAddedRow）
             If IsAddedRow(row) AndAlso Not IsCurrentCellDirty Then Return True
             Dim args As New DataGridViewCellCancelEventArgs(CurrentCellAddress.X, row.Index)
+            Dim focused As Boolean = ContainsFocus
             OnRowValidating(args)
+            ' 断られた行に留まるとき、.NET はフォーカスを表に戻す（Mono は処理のメッセージのあと、分割コンテナに返した）
+            If args.Cancel AndAlso focused Then Focus()
             If args.Cancel Then Return False
             If TypeOf row.DataBoundItem Is DataRowView Then CType(row.DataBoundItem, DataRowView).EndEdit()
             OnRowValidated(New DataGridViewCellEventArgs(CurrentCellAddress.X, row.Index))

@@ -186,4 +186,33 @@ Public Class GridFocusTests
         End Try
     End Sub
 
+    ''' <summary>泳法の表：新しい行に登録済みの泳法を打って離れ、「既に登録があります（ESCキーでキャンセル）」のあと ESC を押すと、追加した行が取り消されて新しい行に戻る</summary>
+    <Fact>
+    Public Sub SetupDuplicateStrokeThenEsc_CancelsTheAddedRow()
+        NewMeet()
+        Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
+        Try
+            Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
+            tc.SelectedIndex = 1
+            CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
+            Dim grid As Swimmy.DataGridViewEX = CType(dlg.Controls.Find("dgvEvent", True)(0), Swimmy.DataGridViewEX)
+            CallPrivate(grid, "CreateHandle")
+            grid.Focus()
+            Dim intRow As Integer = grid.NewRowIndex
+            grid.CurrentCell = grid.Rows(intRow).Cells("泳法")
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "自由形"
+            OnModal(AddressOf PressOK)
+            grid.CurrentCell = grid.Rows(0).Cells("泳法")
+            PressKey(grid, Keys.Escape)
+            ' 別の行へ移れ、追加した行は新しい行に戻っている
+            grid.CurrentCell = grid.Rows(0).Cells("泳法")
+            Assert.Equal(intRow, grid.NewRowIndex)
+            Assert.Equal(1, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 泳法マスタ WHERE 泳法 = '自由形'")))
+        Finally
+            OnModal()
+            dlg.Close()
+        End Try
+    End Sub
+
 End Class
