@@ -9,6 +9,8 @@
 ' raised); Mono moves there while the row is still listed and adds nothing, so the new row is entered again after the removal.
 ' A row the list dropped on Delete (a row being added, e.g. one rejected in dlgSetup; the last relay leg) stayed in Mono's grid
 ' as a blank row, validated at the next move; it is removed from the grid too.
+' A key on a current cell that Mono left in a hidden column (dlgSetupStyleDetail's 種目ID: Delete emptied it and leaving
+' the row closed the program) goes to the row's first visible cell, where .NET keeps the current cell.
 Imports System.Reflection
 
 Partial Public Class DataGridViewEX
@@ -55,6 +57,11 @@ Partial Public Class DataGridViewEX
     End Sub
 
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+        ' .NET never keeps the current cell in a hidden column; Mono leaves it where the grid was bound (the first column)
+        If MONO_RUNTIME AndAlso CurrentCell IsNot Nothing AndAlso Not CurrentCell.OwningColumn.Visible Then
+            Dim first As DataGridViewColumn = Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).OrderBy(Function(c) c.DisplayIndex).FirstOrDefault()
+            If first IsNot Nothing Then CurrentCell = CurrentRow.Cells(first.Index)
+        End If
         If Not MONO_RUNTIME OrElse FIELD_ALLOW_DELETE Is Nothing OrElse e.KeyData <> Keys.Delete OrElse Not AllowUserToDeleteRows OrElse IsCurrentCellInEditMode Then
             MyBase.OnKeyDown(e)
             Return

@@ -502,6 +502,8 @@ Public Class DataJobsTests
             d.Show()
             Dim grid As Swimmy.DataGridViewEX = CType(d.Controls.Find("dgvStyleDetail", True)(0), Swimmy.DataGridViewEX)
             grid.Focus()
+            ' 行を選ばずに Delete：何も消えない（隠れた種目ID が空になり、行を移ると落ちていた）
+            CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
             ClickRowHeader(grid, 3)
             CallPrivate(grid, "OnKeyDown", New KeyEventArgs(Keys.Delete))
             ClickRowHeader(grid, 0)
