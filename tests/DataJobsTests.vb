@@ -265,10 +265,7 @@ Public Class DataJobsTests
     Public Sub SetupMasterTypedInTheNewRow_IsAdded()
         NewMeet()
         Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
-        Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
-        tc.SelectedIndex = 1
-        CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
-        Dim dgv As DataGridView = CType(dlg.Controls.Find("dgvEvent", True)(0), DataGridView)
+        Dim dgv As DataGridView = OpenSetupGrid(dlg)
         ModalTitles.Clear()
         OnModal()
         dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells("泳法")
@@ -461,10 +458,7 @@ Public Class DataJobsTests
         NewMeet()
         Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
         Try
-            Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
-            tc.SelectedIndex = 1
-            CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
-            Dim grid As DataGridView = CType(dlg.Controls.Find("dgvEvent", True)(0), DataGridView)
+            Dim grid As DataGridView = OpenSetupGrid(dlg)
             grid.Focus()
             For i As Integer = 1 To 2
                 grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("泳法")

@@ -164,11 +164,7 @@ Public Class GridFocusTests
         NewMeet()
         Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
         Try
-            Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
-            tc.SelectedIndex = 1
-            CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
-            CType(dlg.Controls.Find("cmbEvent", True)(0), ComboBox).SelectedIndex = 2
-            Dim grid As Swimmy.DataGridViewEX = CType(dlg.Controls.Find("dgvEvent", True)(0), Swimmy.DataGridViewEX)
+            Dim grid As Swimmy.DataGridViewEX = OpenSetupGrid(dlg, 2)
             grid.Focus()
             Dim intRow As Integer = grid.NewRowIndex
             grid.CurrentCell = grid.Rows(intRow).Cells("種目")
@@ -192,10 +188,7 @@ Public Class GridFocusTests
         NewMeet()
         Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
         Try
-            Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
-            tc.SelectedIndex = 1
-            CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
-            Dim grid As Swimmy.DataGridViewEX = CType(dlg.Controls.Find("dgvEvent", True)(0), Swimmy.DataGridViewEX)
+            Dim grid As Swimmy.DataGridViewEX = OpenSetupGrid(dlg)
             CallPrivate(grid, "CreateHandle")
             grid.Focus()
             Dim intRow As Integer = grid.NewRowIndex

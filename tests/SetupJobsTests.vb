@@ -49,10 +49,7 @@ Public Class SetupJobsTests
         NewMeet()
         UpdateDatabase("INSERT INTO 泳法マスタ (泳法ID, 泳法, 団体) VALUES (8, '潜水', FALSE)")
         Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
-        Dim tc As TabControl = Find(Of TabControl)(dlg, "tcSetup")
-        tc.SelectedIndex = 1
-        CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
-        Dim dgv As DataGridView = Find(Of DataGridView)(dlg, "dgvEvent")
+        Dim dgv As DataGridView = OpenSetupGrid(dlg)
         For Each i As Integer In {0, 7}
             dgv.CurrentCell = dgv.Rows(i).Cells("泳法")
             Dim e As New DataGridViewRowCancelEventArgs(dgv.Rows(i))

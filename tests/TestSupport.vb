@@ -97,6 +97,15 @@ Friend Module TestSupport
         Return target.GetType().GetMethod(name, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public).Invoke(target, args)
     End Function
 
+    ''' <summary>設定の画面の競技のページを開き、その表を返す（list：泳法・距離・種目の一覧の何番目か）</summary>
+    Function OpenSetupGrid(dlg As Swimmy.dlgSetup, Optional list As Integer = 0) As Swimmy.DataGridViewEX
+        Dim tc As TabControl = CType(dlg.Controls.Find("tcSetup", True)(0), TabControl)
+        tc.SelectedIndex = 1
+        CallPrivate(dlg, "tcSetup_SelectedIndexChanged", tc, EventArgs.Empty)
+        If list > 0 Then CType(dlg.Controls.Find("cmbEvent", True)(0), ComboBox).SelectedIndex = list
+        Return CType(dlg.Controls.Find("dgvEvent", True)(0), Swimmy.DataGridViewEX)
+    End Function
+
     ''' <summary>条件が満たされるまでメッセージを回して待つ（作業スレッドを使う画面用）</summary>
     Sub WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 30)
         Dim limit As Date = Now.AddSeconds(seconds)

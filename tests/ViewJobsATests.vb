@@ -25,6 +25,19 @@ Public Class ViewJobsATests
         CallPrivate(main, "btnExeProgram_Click", main, EventArgs.Empty)
     End Sub
 
+    ''' <summary>プログラムを作り、プログラム1に記録を入れて、実行 → ランキング作成（プログラム1）で種目別ランキングを出す</summary>
+    Private Shared Sub RankProgram1(main As Swimmy.frmMain)
+        CreateProgram(main)
+        Assert.True(UpdateDatabase("UPDATE 記録DB SET 記録 = 30 + 記録ID / 100 WHERE プログラムNO = 1 AND 選手ID > 0"))
+        OnModal(Later(Sub(f)
+                          Dim dlg = CType(f, Swimmy.dlgExeRanking)
+                          dlg.chkAll.Checked = False
+                          dlg.cmbExeRanking.SelectedValue = 1
+                          dlg.btnOK.PerformClick()
+                      End Sub), AddressOf PressOK)
+        CallPrivate(main, "btnExeRanking_Click", main, EventArgs.Empty)
+    End Sub
+
     ''' <summary>セルに入力して同じ行の次のセルへ移る（入力して Tab を押したときと同じ確定）</summary>
     Private Shared Sub Type(grid As DataGridView, row As DataGridViewRow, column As String, text As String, nextColumn As String)
         grid.CurrentCell = row.Cells(column)
@@ -337,16 +350,7 @@ Public Class ViewJobsATests
     <Fact>
     Public Sub View2_PointsAndRemarksAreSaved()
         Dim main As Swimmy.frmMain = OpenMain()
-        CreateProgram(main)
-        Assert.True(UpdateDatabase("UPDATE 記録DB SET 記録 = 30 + 記録ID / 100 WHERE プログラムNO = 1 AND 選手ID > 0"))
-        ' 実行 → ランキング作成（プログラム1）のあと、種目別ランキングが出る
-        OnModal(Later(Sub(f)
-                          Dim dlg = CType(f, Swimmy.dlgExeRanking)
-                          dlg.chkAll.Checked = False
-                          dlg.cmbExeRanking.SelectedValue = 1
-                          dlg.btnOK.PerformClick()
-                      End Sub), AddressOf PressOK)
-        CallPrivate(main, "btnExeRanking_Click", main, EventArgs.Empty)
+        RankProgram1(main)
         Dim ranking As DataGridView = main.dgvRankingView
         Dim first As DataGridViewRow = ranking.Rows(0)
         Dim recordID As Integer = first.Cells("記録ID").Value
@@ -362,15 +366,7 @@ Public Class ViewJobsATests
     <Fact>
     Public Sub View2_RemarkEndedWithEnterIsSaved()
         Dim main As Swimmy.frmMain = OpenMain()
-        CreateProgram(main)
-        Assert.True(UpdateDatabase("UPDATE 記録DB SET 記録 = 30 + 記録ID / 100 WHERE プログラムNO = 1 AND 選手ID > 0"))
-        OnModal(Later(Sub(f)
-                          Dim dlg = CType(f, Swimmy.dlgExeRanking)
-                          dlg.chkAll.Checked = False
-                          dlg.cmbExeRanking.SelectedValue = 1
-                          dlg.btnOK.PerformClick()
-                      End Sub), AddressOf PressOK)
-        CallPrivate(main, "btnExeRanking_Click", main, EventArgs.Empty)
+        RankProgram1(main)
         ' 備考（右端の列）に入れて Enter：次の行の先頭へ移り、行を離れる
         Dim ranking As DataGridView = main.dgvRankingView
         Dim first As DataGridViewRow = ranking.Rows(0)
