@@ -483,7 +483,7 @@ Module ModuleSQL
         strSQL &= "UNION ALL "
         ' Adds the relay legs where this swimmer swam first and the first leg's individual event
         ' is the one requested; the time comes from the split at that event's distance.
-        strSQL &= "SELECT O.記録ID, E.プログラムNO, RA.レース, R2.記録, R.違反, R2.距離 FROM (((((団体オーダーDB O LEFT JOIN 記録DB R ON R.記録ID = O.記録ID) "
+        strSQL &= "SELECT O.記録ID, E.プログラムNO, RA.レース, R2.記録, R.違反, (SELECT D.距離 FROM 種目マスタ S, 距離マスタ D WHERE D.距離ID = S.距離ID AND S.種目ID = T.個人種目ID) AS 距離 FROM (((((団体オーダーDB O LEFT JOIN 記録DB R ON R.記録ID = O.記録ID) "
         strSQL &= "LEFT JOIN 競技DB E ON E.競技ID = R.競技ID) LEFT JOIN 団体種目DB T ON T.種目ID = E.種目ID) LEFT JOIN レースマスタ RA ON RA.レースID = E.レースID) "
         strSQL &= "LEFT JOIN ("
         strSQL &= "SELECT R.親記録ID, T.個人種目ID, R.記録, R.距離 FROM ((((記録DB R LEFT JOIN 競技DB E ON E.競技ID = R.競技ID) LEFT JOIN 団体種目DB T ON T.種目ID = E.種目ID) "

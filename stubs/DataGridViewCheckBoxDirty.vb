@@ -10,7 +10,10 @@
 ' - a check box committed at once by a CurrentCellDirtyStateChanged handler (dgvWinNew 認定不可) is no longer dirty,
 '   as in .NET, so the next click is reported (and committed) again; Mono kept the cell dirty, and its EndEdit, when
 '   the row is left or the grid rebuilt (すべて認定), committed the unchanged box again, raising CellValueChanged;
-' - only the left button toggles a check box (Mono toggled it on a right-click too).
+' - only the left button toggles a check box (Mono toggled it on a right-click too);
+' - a check box only entered, not changed, is not committed when the cell or row is left: Mono begins its edit on a
+'   mouse press (the right-click for 除外's menu) and its EndEdit commits any cell in edit mode, so the 除外 cell's Null
+'   became False and the row Modified, and dgvRecord_RowValidated stored that event again (すべて除外 gave 43 rows).
 ' Only under Mono.
 Partial Public Class DataGridViewEX
 
@@ -43,6 +46,12 @@ Partial Public Class DataGridViewEX
 
     Private Sub Parent_VisibleChanged(sender As Object, e As EventArgs)
         If Not Parent.Visible AndAlso FindForm() IsNot Nothing AndAlso FindForm().ActiveControl Is Me AndAlso CurrentCellAddress.Y >= 0 AndAlso Not _RowLeaving Then LeaveRow()
+    End Sub
+
+    ''' <summary>変えていないチェックボックスの編集は、.NET のように値を確定せずに終える（行を離れる・セルを移る前に）</summary>
+    Private Sub EndUnchangedCheckBoxEdit()
+        If MONO_RUNTIME AndAlso IsCurrentCellInEditMode AndAlso TypeOf CurrentCell Is DataGridViewCheckBoxCell AndAlso METHOD_SET_IN_EDIT_MODE IsNot Nothing AndAlso
+            Not CType(CurrentCell, DataGridViewCheckBoxCell).EditingCellValueChanged Then METHOD_SET_IN_EDIT_MODE.Invoke(CurrentCell, New Object() {False})
     End Sub
 
     Protected Overrides Sub OnCurrentCellDirtyStateChanged(e As EventArgs)

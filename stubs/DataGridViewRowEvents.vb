@@ -2,9 +2,10 @@
 ' - IsCurrentCellDirty / CurrentCellDirtyStateChanged: Mono's editing controls never call NotifyCurrentCellDirty,
 '   so the flag stays False. Here an edit sets it, and it stays set until the row is left (in Mono
 '   IsCurrentRowDirty reads the same flag);
-' - DefaultValuesNeeded when the new row is entered, and RowValidating / RowValidated when a row or the grid is
-'   left, with the bound row's edit committed in between; a row refused there keeps the focus in the grid (Mono gave it
-'   to the SplitContainer after the handler's message, so ESC did not reach view 0's club grid);
+' - DefaultValuesNeeded when the new row is entered, and RowValidating / RowValidated when a row is left or the grid
+'   is validated (Validating, after Leave), with the bound row's edit committed in between; a row refused there keeps
+'   the focus in the grid (Mono gave it to the SplitContainer after the handler's message, so ESC did not reach view
+'   0's club grid), and the grid clicked does not move (DataGridViewFocus.vb);
 ' - after ending or cancelling an edit in the row being added, Mono moves on to the next new row, which adds
 '   another row and commits the first; .NET stays in the row;
 ' - Mono adds a row (AddNew) whenever the current cell reaches the new row, also while it rebuilds its rows
@@ -91,6 +92,7 @@ Partial Public Class DataGridViewEX
             Return MyBase.SetCurrentCellAddressCore(columnIndex, rowIndex, setAnchorCellAddress, validateCurrentCell, throughMouseClick)
         End If
 
+        If columnIndex <> CurrentCellAddress.X OrElse rowIndex <> CurrentCellAddress.Y Then EndUnchangedCheckBoxEdit()   ' DataGridViewCheckBoxDirty.vb
         If (columnIndex <> CurrentCellAddress.X OrElse rowIndex <> CurrentCellAddress.Y) AndAlso Not CommitTextEdit() Then Return False
         Dim intRow As Integer = CurrentCellAddress.Y
         If intRow >= 0 AndAlso rowIndex >= 0 AndAlso rowIndex <> intRow AndAlso Not LeaveRow() Then Return False
@@ -224,7 +226,7 @@ Partial Public Class DataGridViewEX
     End Sub
 
     Protected Overrides Sub OnLeave(e As EventArgs)
-        If MONO_RUNTIME AndAlso Not _InCore AndAlso Not _RowLeaving AndAlso CurrentCellAddress.Y >= 0 AndAlso LeaveRow() AndAlso
+        If MONO_RUNTIME AndAlso Not _InCore AndAlso Not _RowLeaving AndAlso CurrentCellAddress.Y >= 0 AndAlso LeaveRow(False) AndAlso
             CurrentRow IsNot Nothing AndAlso IsAddedRow(CurrentRow) AndAlso Not IsCurrentCellDirty Then
             ' 何も入力されなかった追加行は、表を離れるときにも取り消す
             _RowLeaving = True
@@ -236,13 +238,21 @@ Partial Public Class DataGridViewEX
         MyBase.OnLeave(e)
     End Sub
 
+    ' .NET は表を離れる行を Leave のあとの Validating で検証し、断られるとフォーカスは表に残り、押された表は動かない（DataGridViewFocus.vb）
+    Protected Overrides Sub OnValidating(e As CancelEventArgs)
+        If MONO_RUNTIME AndAlso ContainsFocus AndAlso Not _InCore AndAlso Not _RowLeaving AndAlso CurrentCellAddress.Y >= 0 AndAlso Not LeaveRow() Then e.Cancel = True
+        MyBase.OnValidating(e)
+    End Sub
+
     ''' <summary>
-    ''' 現在の行を離れるときの検証と確定。False のときは行に留まる。
+    ''' 現在の行を離れるときの検証と確定。False のときは行に留まる。validate が False のときは編集の確定だけ（表を離れる Leave）
     ''' </summary>
-    Private Function LeaveRow() As Boolean
+    Private Function LeaveRow(Optional validate As Boolean = True) As Boolean
         _RowLeaving = True
         Try
+            EndUnchangedCheckBoxEdit()
             If Not CommitTextEdit() OrElse IsCurrentCellInEditMode AndAlso Not EndEdit() Then Return False
+            If Not validate Then Return True
             Dim row As DataGridViewRow = CurrentRow
             If row Is Nothing OrElse row.DataBoundItem Is Nothing AndAlso row.IsNewRow Then Return True
             ' 何も入力されなかった追加行は移る前に取り消す（CancelAddedRow）

@@ -372,6 +372,45 @@ Public Class DataJobsTests
     End Sub
 
     ''' <summary>
+    ''' 団体の新しい行で競技だけ選び、所属の表の別の所属を押す：「エントリータイムが入力されていません」で断られた行は団体の表に
+    ''' 残り、所属の表は動かない（Mono の表は表を離れた後で行を検証し、断られても押した所属へ移った）
+    ''' </summary>
+    <Fact>
+    Public Sub RelayRowRefusedWhenAnotherClubIsClicked_KeepsTheClub()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
+        team.Focus()
+        team.CurrentCell = team.Rows(team.NewRowIndex).Cells("競技")
+        team.BeginEdit(True)
+        CType(team.EditingControl, ComboBox).SelectedIndex = 0
+        Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
+        Dim r As Drawing.Rectangle = groups.GetCellDisplayRectangle(groups.Columns("所属").Index, 1, False)
+        OnModal()
+        CallPrivate(groups, "WndProc", Message.Create(groups.Handle, &H201, New IntPtr(1), New IntPtr((r.Y + 5) << 16 Or (r.X + 5))))
+        Assert.Equal(0, groups.CurrentCellAddress.Y)
+        ' 断られた行のまま閉じると、.NET と同じく検証で閉じられない
+        main.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' 大会記録：記録のない種目（女子 自由形50m 13-14歳）の除外のセルを右クリックして「すべて除外」：どの種目も除外の行ひとつだけ
+    ''' （Mono は押しただけのチェックボックスを行を離れるとき確定し、Null が False になった行をもう一度、除外なしで保存した）
+    ''' </summary>
+    <Fact>
+    Public Sub ExcludeAllAfterARightClickOnAnEventWithoutRecord_AddsNoSecondRow()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        main.tscbSelectView.SelectedIndex = Swimmy.ModuleMain.VIEW_LIST_INDEX.IndexOf(8)
+        Dim grid As Swimmy.DataGridViewEX = main.dgvRecord
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(2).Cells("無効")
+        ClickCell(grid, 2, "無効", MouseButtons.Right)
+        OnModal()
+        CType(main.GetType().GetProperty("tsmiRecordInvalid", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main), ToolStripMenuItem).PerformClick()
+        Assert.Equal(0, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 大会記録DB WHERE 無効 = FALSE")))
+        main.Close()
+    End Sub
+
+    ''' <summary>
     ''' 新しい選手の生年月日（日付の選択のセル）に "2015/03/04" と打つと、その日付が入り、年齢・クラスの確認は打った日付で
     ''' 行われる（Mono の日付の選択は欄を押さないと数字を受け取らず、既定の日付のまま「クラスがありません」と聞いた）
     ''' </summary>

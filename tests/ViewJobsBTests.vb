@@ -374,6 +374,20 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 27 所属別結果：第1泳者の距離に区間記録のないリレー（みなとスイミングのﾘﾚｰ200m、記録ID 33）も、その泳者の種目でリレーの行を選べる
+    <Fact>
+    Public Sub View3_RelayLeadOffWithoutSplit_ChoosesTheRelayRow()
+        Dim main As Swimmy.frmMain = OpenView(3)
+        Dim groups As DataGridView = Ctl(Of DataGridView)(main, "dgvResultGroup")
+        groups.CurrentCell = groups.Rows(Column(groups, "所属ID").ToList().IndexOf("2")).Cells("所属")
+        Dim swimmers As DataGridView = Ctl(Of DataGridView)(main, "dgvResultIndividual")
+        swimmers.CurrentCell = swimmers.Rows(Column(swimmers, "選手ID").ToList().IndexOf("5")).Cells("2")
+        Dim races As DataGridView = Ctl(Of DataGridView)(main, "dgvResultRace")
+        races.CurrentCell = races.Rows(Column(races, "記録ID").ToList().IndexOf("33")).Cells("プログラムNO")
+        Assert.Equal("33", CStr(races.CurrentRow.Cells("記録ID").Value))
+        main.Close()
+    End Sub
+
     ' 25 スタートリスト：プレビューのクリックで拡大、もう一度で戻る
     <Fact>
     Public Sub View1_StartListPreviewClick_ZoomsInAndBack()
