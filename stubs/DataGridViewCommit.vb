@@ -84,7 +84,13 @@ Partial Public Class DataGridViewEX
             Else
                 CancelEdit()
             End If
-            If dirty Then cell.Value = value
+            ' A CellValueChanged handler may bind the grid anew (view 1's split times: the race grid moves on to the next
+            ' race's laps); Mono then repaints the removed cell and fails. The commit ends there, the move is not made.
+            Try
+                If dirty Then cell.Value = value
+            Catch ex As ArgumentOutOfRangeException When Not Rows.Contains(cell.OwningRow)
+                Return False
+            End Try
             ' .NET では編集された追加行は通常の行になり、その下に新しい行が出る（現在のセルは動かない）
             If dirty AndAlso cell.RowIndex = NewRowIndex AndAlso METHOD_SET_IN_EDIT_MODE IsNot Nothing Then
                 FIELD_NEW_ROW_EDITING.SetValue(Me, False)

@@ -5,8 +5,8 @@
 ' Only under Mono; the KeyDown handlers still run first, as in .NET.
 ' Also Rows.Remove on a bound grid (view 0's 所属の削除 menu): .NET removes the row from the bound list; Mono's
 ' removed only the grid row, and the list's row came back at the next click. The edit of the removed row is dropped.
-' When the current row is removed and the new row becomes current, .NET enters it (the row is added and DefaultValuesNeeded
-' raised); Mono moves there while the row is still listed and adds nothing, so the new row is entered again after the removal.
+' When the current row is removed, .NET enters the row that becomes current (a new row is added, DefaultValuesNeeded raised);
+' Mono moves there while the row is still listed, leaves the address a row off and adds nothing: it is entered again after.
 ' A row the list dropped on Delete (a row being added, e.g. one rejected in dlgSetup; the last relay leg) stayed in Mono's grid
 ' as a blank row, validated at the next move; it is removed from the grid too.
 ' A key on a current cell that Mono left in a hidden column (dlgSetupStyleDetail's 種目ID: Delete emptied it and leaving
@@ -47,13 +47,13 @@ Partial Public Class DataGridViewEX
     End Class
 
     ''' <summary>
-    ''' Enters again the new row that the removal made current, as .NET does (Mono moved there before the removal and added no row).
+    ''' Enters again the row that the removal made current, as .NET does (Mono moved there before the removal and added no row).
     ''' </summary>
     Private Sub EnterNewRowAfterRemove()
-        If DataSource Is Nothing OrElse CurrentRow Is Nothing OrElse Not CurrentRow.IsNewRow OrElse CurrentRow.DataBoundItem IsNot Nothing Then Return
-        Dim intColumn As Integer = CurrentCellAddress.X
+        If DataSource Is Nothing OrElse CurrentRow Is Nothing OrElse CurrentCellAddress.Y = CurrentRow.Index Then Return
+        Dim cell As DataGridViewCell = CurrentRow.Cells(CurrentCellAddress.X)
         CurrentCell = Nothing
-        CurrentCell = Rows(NewRowIndex).Cells(intColumn)
+        CurrentCell = cell
     End Sub
 
     Protected Overrides Sub OnKeyDown(e As KeyEventArgs)

@@ -254,7 +254,8 @@ Partial Public Class DataGridViewEX
             If Not CommitTextEdit() OrElse IsCurrentCellInEditMode AndAlso Not EndEdit() Then Return False
             If Not validate Then Return True
             Dim row As DataGridViewRow = CurrentRow
-            If row Is Nothing OrElse row.DataBoundItem Is Nothing AndAlso row.IsNewRow Then Return True
+            ' a row the list has dropped (Mono leaves it while removing it: Delete, ESC) is not validated, as in .NET
+            If row Is Nothing OrElse row.DataBoundItem Is Nothing AndAlso (row.IsNewRow OrElse DataSource IsNot Nothing) Then Return True
             ' 何も入力されなかった追加行は移る前に取り消す（CancelAddedRow）
             If IsAddedRow(row) AndAlso Not IsCurrentCellDirty Then Return True
             Dim args As New DataGridViewCellCancelEventArgs(CurrentCellAddress.X, row.Index)

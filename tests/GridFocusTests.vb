@@ -208,4 +208,82 @@ Public Class GridFocusTests
         End Try
     End Sub
 
+    ''' <summary>メイン画面を出して試験用の大会を開く</summary>
+    Private Function OpenMain() As Swimmy.frmMain
+        OpenSampleMeet()
+        Dim main As New Swimmy.frmMain
+        Dim provider As String = Swimmy.ModuleMain.PROVIDER
+        AddHandler main.Load, Sub() Swimmy.ModuleMain.PROVIDER = provider
+        OnModal()
+        main.Show()
+        Application.DoEvents()
+        CallPrivate(main, "OpenFile", Swimmy.ModuleMain.strFilePath)
+        Return main
+    End Function
+
+    ''' <summary>プログラム12（メドレーリレー200m 男子）の途中記録の200mに打った記録は、Enter で途中記録の表が次の競技（2行）に替わっても記録DBへ入る</summary>
+    <Fact>
+    Public Sub RelayFinalTimeBeforeARaceWithFewerLaps_IsSavedWithEnter()
+        Dim main As Swimmy.frmMain = OpenMain()
+        OnModal(Later(Sub(f) CType(f, Swimmy.dlgExeProgram).btnOK.PerformClick()), AddressOf PressOK, AddressOf PressOK)
+        CallPrivate(main, "btnExeProgram_Click", main, EventArgs.Empty)
+        Dim relay As DataGridViewRow = main.dgvProgramRace.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("プログラムNO").Value = 12 AndAlso r.Cells("選手ID").Value IsNot DBNull.Value)
+        main.dgvProgramRace.CurrentCell = relay.Cells("記録")
+        Dim lap As DataGridView = main.dgvProgramLap
+        lap.Focus()
+        lap.CurrentCell = lap.Rows(lap.Rows.Count - 1).Cells("記録")
+        lap.BeginEdit(True)
+        lap.EditingControl.Text = "2:02.50"
+        PressKey(lap.EditingControl, Keys.Enter)
+        Assert.Equal(202.5, CDbl(GetValuefromSQL("SELECT 記録 FROM 記録DB WHERE 記録ID = " & relay.Cells("記録ID").Value)))
+        Assert.Equal(2, lap.Rows.Count)
+        main.Close()
+    End Sub
+
+    ''' <summary>申込一覧：途中の所属（みなとスイミング）を所属の削除で消したあと、新しい行に打った所属が保存される</summary>
+    <Fact>
+    Public Sub ClubTypedAfterDeletingAMiddleClub_IsSaved()
+        Dim main As Swimmy.frmMain = OpenMain()
+        Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
+        groups.Focus()
+        groups.CurrentCell = groups.Rows(1).Cells("所属")
+        GetType(ContextMenuStrip).GetField("source_control", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(main.cmsMenuOrder, groups)
+        OnModal(AddressOf PressOK)
+        CallPrivate(main, "tsmiOrderDelete_Click", main, EventArgs.Empty)
+        groups.CurrentCell = groups.Rows(groups.NewRowIndex).Cells("所属")
+        groups.BeginEdit(True)
+        groups.EditingControl.Text = "HigashiSC"
+        groups.CurrentCell = groups.Rows(0).Cells("所属")
+        Assert.NotNull(GetValuefromSQL("SELECT 所属ID FROM 所属マスタ WHERE 所属 = 'HigashiSC'"))
+        main.Close()
+    End Sub
+
+    ''' <summary>競技方法の表：新しい行に No. だけ入れて1行目へ移ろうとし、「性別が設定されていません。（ESCキーでキャンセル）」のあと ESC を押すと、行が取り消されて新しい行に戻る</summary>
+    <Fact>
+    Public Sub NewMeetWizard_ProgramRowRefusedThenEsc_CancelsTheRow()
+        Dim d As Swimmy.dlgNew = NewMeetWizard()
+        Try
+            ToProgramPage(d)
+            Dim grid As Swimmy.DataGridViewEX = d.dgvRace2Individual
+            grid.Focus()
+            ' 1行目：自由形50m 女子 タイム決勝
+            grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
+            For Each choice As String() In {({"種目", "自由形50m"}), ({"性別", "女子"}), ({"レース", "タイム決勝"})}
+                grid.CurrentCell = grid.CurrentRow.Cells(choice(0))
+                grid.BeginEdit(True)
+                CType(grid.EditingControl, ComboBox).SelectedIndex = CType(grid.EditingControl, ComboBox).FindStringExact(choice(1))
+            Next
+            grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("プログラムNO")
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = "5"
+            OnModal(AddressOf PressOK)
+            grid.CurrentCell = grid.Rows(0).Cells("プログラムNO")
+            PressKey(grid, Keys.Escape)
+            Assert.Equal(1, CType(grid.DataSource, DataTable).Rows.Count)
+            Assert.Equal(1, grid.NewRowIndex)
+        Finally
+            CloseWizard(d)
+        End Try
+    End Sub
+
 End Class
