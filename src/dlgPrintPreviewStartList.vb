@@ -229,7 +229,7 @@ Public Class dlgPrintPreviewStartList
     ''' <param name="sender">イベント発生オブジェクト</param>
     ''' <param name="e">イベントパラメータ</param>
     Private Sub dlgPrintPreview_Move(sender As Object, e As EventArgs) Handles Me.Move
-        If _frm Is Nothing Then
+        If _frm Is Nothing OrElse ppcPreview.Document Is Nothing Then
             Return
         End If
         If Me.Visible AndAlso

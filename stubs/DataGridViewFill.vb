@@ -3,7 +3,8 @@
 ' Fill and on a layout (a resize) only. The project's grids set a column to Fill and then hide the columns after it
 ' (距離 of the split-time grid in view 1), so the Fill column kept the width left beside the not yet hidden columns,
 ' i.e. none, until the window was resized. Here the Fill columns are sized again before a paint when the shown
-' columns or the width changed since they were last sized (OnPaint in DataGridViewRowEvents.vb). Only under Mono.
+' columns or the width changed since they were last sized (OnPaint in DataGridViewRowEvents.vb), or the grid was bound
+' again (its new columns: 組 of view 1's heat list stayed 5 wide after ランキング作成). Only under Mono.
 Imports System.Reflection
 
 Partial Public Class DataGridViewEX
@@ -17,6 +18,11 @@ Partial Public Class DataGridViewEX
         If layout = _FillLayout Then Return
         _FillLayout = layout
         METHOD_AUTO_FILL.Invoke(Me, Nothing)
+    End Sub
+
+    Protected Overrides Sub OnDataSourceChanged(e As EventArgs)
+        _FillLayout = ""
+        MyBase.OnDataSourceChanged(e)
     End Sub
 
 End Class

@@ -8,7 +8,12 @@
 ' - a new DataSource first clears the current cell with validation (.NET: CurrentCell = Nothing), so the row's edit is
 '   validated (RowValidated) instead of dropped (view 1's race grid unbinds the split-time grid in RowEnter);
 ' - RowEnter is raised with CurrentCell / CurrentRow still the ones left, as .NET raises it before the move (Mono moved
-'   them first, so the split time was written for the next race row).
+'   them first, so the split time was written for the next race row); when a list is reset (a new filter), Mono enters
+'   the list's position in its old rows before it rebuilds them: that RowEnter is not raised (the award dialog's preview
+'   worker read a dropped row: "Object reference not set"), only the one in the new rows, as .NET raises it once;
+' - a column given a DisplayIndex goes there and the columns between its old and new place move by one, as in .NET;
+'   Mono's sorts the columns by DisplayIndex, the moved one and the one already there in either order (of 特別資格 and
+'   備考 put last in turn, view 6's last program stood after them).
 ' Only under Mono.
 Partial Public Class DataGridViewEX
 
@@ -32,6 +37,31 @@ Partial Public Class DataGridViewEX
         CurrentCell = Rows(intRow).Cells(visible(intColumn).Index)
         Return True
     End Function
+
+    Private Shared ReadOnly FIELD_DISPLAY_INDEX As Reflection.FieldInfo = GetType(DataGridViewColumn).GetField("displayIndex", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    Private Shared ReadOnly METHOD_SORT_COLUMNS As Reflection.MethodInfo = GetType(DataGridViewColumnCollection).GetMethod("RegenerateSortedList", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic)
+    Private _DisplayIndexes As New Dictionary(Of DataGridViewColumn, Integer)
+
+    Protected Overrides Sub OnColumnDisplayIndexChanged(e As DataGridViewColumnEventArgs)
+        If MONO_RUNTIME AndAlso FIELD_DISPLAY_INDEX IsNot Nothing AndAlso METHOD_SORT_COLUMNS IsNot Nothing Then
+            ' the order before (columns added since by their index), and the place asked for: one whose sorting gives Mono's
+            ' order, the one beside rather than the one reached (Mono sorts the column last of two in a tie as often as not)
+            Dim before As List(Of DataGridViewColumn) = Columns.Cast(Of DataGridViewColumn).OrderBy(Function(c) If(_DisplayIndexes.ContainsKey(c), _DisplayIndexes(c), c.Index)).ToList()
+            Dim seen As List(Of DataGridViewColumn) = Columns.Cast(Of DataGridViewColumn).OrderBy(Function(c) c.DisplayIndex).ToList()
+            For Each asked As Integer In {e.Column.DisplayIndex + 1, Math.Max(e.Column.DisplayIndex - 1, 0), e.Column.DisplayIndex}
+                Dim sorted As List(Of DataGridViewColumn) = Columns.Cast(Of DataGridViewColumn).ToList()
+                sorted.Sort(Function(a, b) If(a Is e.Column, asked, before.IndexOf(a)) - If(b Is e.Column, asked, before.IndexOf(b)))
+                If Not sorted.SequenceEqual(seen) Then Continue For
+                before.Remove(e.Column)
+                before.Insert(Math.Min(asked, before.Count), e.Column)
+                before.ForEach(Sub(c) FIELD_DISPLAY_INDEX.SetValue(c, before.IndexOf(c)))
+                METHOD_SORT_COLUMNS.Invoke(Columns, Nothing)
+                Exit For
+            Next
+            _DisplayIndexes = Columns.Cast(Of DataGridViewColumn).ToDictionary(Function(c) c, Function(c) c.DisplayIndex)
+        End If
+        MyBase.OnColumnDisplayIndexChanged(e)
+    End Sub
 
     Protected Overrides Function ProcessCmdKey(ByRef msg As Message, keyData As Keys) As Boolean
         If MONO_RUNTIME AndAlso keyData = Keys.Escape AndAlso CancelNewRowEdit() Then Return True
@@ -64,6 +94,9 @@ Partial Public Class DataGridViewEX
     Protected Overrides Sub OnRowEnter(e As DataGridViewCellEventArgs)
         Dim left As DataGridViewCell = _RowLeft
         _RowLeft = Nothing
+        ' a list reset (a new filter): Mono enters the list's position in its old rows first, then again in the new ones
+        Dim manager As CurrencyManager = If(MONO_RUNTIME AndAlso NewRowIndex < 0 AndAlso DataSource IsNot Nothing AndAlso BindingContext IsNot Nothing, TryCast(BindingContext(DataSource, DataMember), CurrencyManager), Nothing)
+        If manager IsNot Nothing AndAlso manager.Count <> Rows.Count Then Return
         If left Is Nothing OrElse left.DataGridView IsNot Me OrElse left.RowIndex < 0 OrElse FIELD_CURRENT_CELL Is Nothing OrElse FIELD_CURRENT_ADDRESS Is Nothing Then
             MyBase.OnRowEnter(e)
             Return

@@ -429,4 +429,60 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 30 エントリー：最後のプログラムの列も 特別資格・備考 の前に並ぶ（.NET では DisplayIndex を変えると他の列がずれる）
+    <Fact>
+    Public Sub View6_LastProgramColumn_StandsBeforeSpecialAndRemarks()
+        Dim main As Swimmy.frmMain = OpenView(5)
+        Dim dgv As DataGridView = Ctl(Of DataGridView)(main, "dgvEntry")
+        Assert.Equal({"14", "特別資格", "備考"}, dgv.Columns.Cast(Of DataGridViewColumn).OrderBy(Function(c) c.DisplayIndex).Select(Function(c) c.Name).Skip(dgv.Columns.Count - 3).ToArray())
+        main.Close()
+    End Sub
+
+    ' 25 ランキング作成のあと画面1に戻っても、組の一覧の 組（Fill の列）は残りの幅に広がる
+    <Fact>
+    Public Sub View1_AfterRanking_HeatColumnKeepsItsWidth()
+        Dim main As Swimmy.frmMain = OpenView(1)
+        main.Size = New Drawing.Size(1600, 1000)
+        Dim heats As DataGridView = Ctl(Of DataGridView)(main, "dgvProgramSet")
+        WaitFor(Function() False, 1)
+        Dim before As Integer = heats.Columns("組").Width
+        OnModal(Later(Sub(f) CType(f, Swimmy.dlgExeRanking).btnOK.PerformClick()), AddressOf PressOK)
+        CallPrivate(main, "btnExeRanking_Click", main, EventArgs.Empty)
+        Ctl(Of Button)(main, "btnMenu01").PerformClick()
+        WaitFor(Function() False, 1)
+        Assert.Equal(before, heats.Columns("組").Width)
+        main.Close()
+    End Sub
+
+    ' 25 スタートリストを閉じても、メイン画面は元の大きさと位置のまま
+    <Fact>
+    Public Sub View1_StartListClosed_MainKeepsItsBounds()
+        Dim main As Swimmy.frmMain = OpenView(1)
+        main.Bounds = New Drawing.Rectangle(22, 22, 1600, 1000)
+        Application.DoEvents()
+        Dim dlg As New Swimmy.dlgPrintPreviewStartList(main)
+        dlg.Show()
+        Application.DoEvents()
+        dlg.Close()
+        Assert.Equal(New Drawing.Rectangle(22, 22, 1600, 1000), main.Bounds)
+        main.Close()
+    End Sub
+
+    ' 33 賞状：対象順位を変えると一覧は絞り直され、プレビューを作る行の入り直し（RowEnter）は一度だけ
+    <Fact>
+    Public Sub Award_RankChanged_EntersTheFirstRowOnce()
+        Dim main As Swimmy.frmMain = OpenView(6)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "テンプレート.xls"), Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "テンプレート.xls"))
+        Dim dlg As New Swimmy.dlgPrintPreviewAward(main)
+        dlg.Show()
+        WaitFor(Function() dlg.cmbAwardType.DataSource IsNot Nothing)
+        dlg.cmbAwardType.SelectedValue = 1
+        Dim entered As Integer = 0
+        AddHandler dlg.dgvAwardTarget1.RowEnter, Sub() entered += 1
+        dlg.udAwardRank1.Value = 20
+        Assert.Equal(1, entered)
+        dlg.Close()
+        main.Close()
+    End Sub
+
 End Class
