@@ -85,10 +85,11 @@ Partial Public Class DataGridViewEX
                 CancelEdit()
             End If
             ' A CellValueChanged handler may bind the grid anew (view 1's split times: the race grid moves on to the next
-            ' race's laps); Mono then repaints the removed cell and fails. The commit ends there, the move is not made.
+            ' race's laps); Mono then repaints the removed cell and fails. The commit ends there, the move is not made (the grid keeps the focus).
             Try
                 If dirty Then cell.Value = value
             Catch ex As ArgumentOutOfRangeException When Not Rows.Contains(cell.OwningRow)
+                If focused Then Focus()
                 Return False
             End Try
             ' .NET では編集された追加行は通常の行になり、その下に新しい行が出る（現在のセルは動かない）

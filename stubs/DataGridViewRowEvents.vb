@@ -45,6 +45,7 @@ Partial Public Class DataGridViewEX
     Private _AddingRow As Boolean = False
     Private _CancellingAdd As Boolean = False
     Private _KeepAddedRow As Boolean = False
+    Private _Refused As Boolean = False
     Private _Manager As CurrencyManager
 
     Public Overrides Sub NotifyCurrentCellDirty(dirty As Boolean)
@@ -239,8 +240,12 @@ Partial Public Class DataGridViewEX
     End Sub
 
     ' .NET は表を離れる行を Leave のあとの Validating で検証し、断られるとフォーカスは表に残り、押された表は動かない（DataGridViewFocus.vb）
+    ' Mono の TextBox は一度の押下で二度フォーカスを取る（FocusInternal、WmLButtonDown）：断った行はその押下の中では検証し直さない
     Protected Overrides Sub OnValidating(e As CancelEventArgs)
-        If MONO_RUNTIME AndAlso ContainsFocus AndAlso Not _InCore AndAlso Not _RowLeaving AndAlso CurrentCellAddress.Y >= 0 AndAlso Not LeaveRow() Then e.Cancel = True
+        If MONO_RUNTIME AndAlso ContainsFocus AndAlso Not _InCore AndAlso Not _RowLeaving AndAlso CurrentCellAddress.Y >= 0 AndAlso (_Refused OrElse Not LeaveRow()) Then
+            If Not _Refused Then _Refused = True : BeginInvoke(New MethodInvoker(Sub() _Refused = False))
+            e.Cancel = True
+        End If
         MyBase.OnValidating(e)
     End Sub
 
