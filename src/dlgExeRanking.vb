@@ -725,10 +725,10 @@ NEXTInsert2:
             End If
 
             If showAlertMsg Then
-                MessageBox.Show("同着のため、上位競技進出者を確定することができませんでした。" & vbCrLf & "対象確定後、選手の追加ボタンより手動にて選手を配置してください。", "上位競技進出者出力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
+                Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("同着のため、上位競技進出者を確定することができませんでした。" & vbCrLf & "対象確定後、選手の追加ボタンより手動にて選手を配置してください。", "上位競技進出者出力", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)))
             Else
                 If Sql.Count > 3 Then
-                    MessageBox.Show("上位競技進出者の出力に成功しました。" & vbCrLf & "変更については、選手の削除および選手の追加ボタンより行ってください。", "上位競技進出者出力")
+                    Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("上位競技進出者の出力に成功しました。" & vbCrLf & "変更については、選手の削除および選手の追加ボタンより行ってください。", "上位競技進出者出力")))
                 End If
             End If
 

@@ -196,7 +196,7 @@ Public Class dlgImport
                 End Using
             End Using
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
             Me.Invoke(FormCloseThread, DialogResult.Cancel)
             Exit Sub
         Finally
@@ -676,9 +676,9 @@ Public Class dlgImport
         Next
 
         If CBool(UpdateDatabase(alstrSQL)) = True Then
-            MessageBox.Show(xTable.Rows.Count.ToString & " 件のエントリーをインポートしました。", "完了")
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(xTable.Rows.Count.ToString & " 件のエントリーをインポートしました。", "完了")))
         Else
-            MessageBox.Show("エントリーのインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("エントリーのインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         End If
 
         Me.Invoke(FormCloseThread, DialogResult.OK)
@@ -802,9 +802,9 @@ Public Class dlgImport
         Next
 
         If CBool(UpdateDatabase(alstrSQL)) = True Then
-            MessageBox.Show(xTable.Rows.Count.ToString & " 件のエントリーをインポートしました。", "完了")
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(xTable.Rows.Count.ToString & " 件のエントリーをインポートしました。", "完了")))
         Else
-            MessageBox.Show("エントリーのインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("エントリーのインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         End If
 
         Me.Invoke(FormCloseThread, DialogResult.OK)
@@ -991,9 +991,9 @@ Public Class dlgImport
         Next
 
         If CBool(UpdateDatabase(alstrSQL)) = True Then
-            MessageBox.Show(xTable.Rows.Count.ToString & " 件の標準記録をインポートしました。", "完了")
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(xTable.Rows.Count.ToString & " 件の標準記録をインポートしました。", "完了")))
         Else
-            MessageBox.Show("標準記録のインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("標準記録のインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         End If
 
         Me.Invoke(FormCloseThread, DialogResult.OK)
@@ -1154,9 +1154,9 @@ Public Class dlgImport
         Next
 
         If CBool(UpdateDatabase(alstrSQL)) = True Then
-            MessageBox.Show(xTable.Rows.Count.ToString & " 件の大会記録をインポートしました。", "完了")
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(xTable.Rows.Count.ToString & " 件の大会記録をインポートしました。", "完了")))
         Else
-            MessageBox.Show("大会記録のインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("大会記録のインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         End If
 
         Me.Invoke(FormCloseThread, DialogResult.OK)

@@ -1,7 +1,9 @@
 ' Stands in for the .NET Framework's DataGridView scrolling where Mono's goes wrong:
 ' - FirstDisplayedScrollingRowIndex: Mono's only stores the value (the grid does not scroll, and the getter returns the
 '   stored value, not the first displayed row), so a click in view 1's program or heat list left the race grid where
-'   it was. Here the setter scrolls the grid as the wheel does, and the getter reads the first displayed row;
+'   it was. Here the setter scrolls the grid as the wheel does, no further than the scroll bar goes (beyond it, Mono's
+'   scrolling up to a new current cell fell short: view 1's search from the last heat), and the getter reads the first
+'   displayed row;
 ' - Mono counts hidden columns as shown when it scrolls a clicked cell into view, so in a grid whose columns all fit
 '   (no horizontal scroll bar) it scrolled the first columns out of sight with no way back (the award dialog's tick
 '   column); .NET never scrolls such a grid sideways. Here it is kept at its left edge.
@@ -20,7 +22,7 @@ Partial Public Class DataGridViewEX
         Set(value As Integer)
             MyBase.FirstDisplayedScrollingRowIndex = value
             If Not MONO_RUNTIME OrElse METHOD_VSCROLL Is Nothing Then Return
-            Dim offset As Integer = Math.Min(Rows.Cast(Of DataGridViewRow).Take(value).Where(Function(r) r.Visible).Sum(Function(r) r.Height), VerticalScrollBar.Maximum)
+            Dim offset As Integer = Math.Max(Math.Min(Rows.Cast(Of DataGridViewRow).Take(value).Where(Function(r) r.Visible).Sum(Function(r) r.Height), VerticalScrollBar.Maximum - VerticalScrollBar.LargeChange + 1), 0)
             VerticalScrollBar.Value = offset
             METHOD_VSCROLL.Invoke(Me, New Object() {VerticalScrollBar, New ScrollEventArgs(ScrollEventType.ThumbPosition, offset)})
         End Set

@@ -152,6 +152,20 @@ Public Class DataJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>完了のメッセージは画面のスレッドで出る（取り込みのスレッドで出すと、Mono では二つのスレッドが同時に描き、試験ホストが落ちる）</summary>
+    <Fact>
+    Public Sub Import_DoneMessageIsShownOnTheWindowThread()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim otherThread As Boolean = True
+        Import(0, "所属,氏名,ﾌﾘｶﾞﾅ,生年月日,性別,自由形50m" & vbCrLf & "さくらSC,試験 花子,ｼｹﾝ ﾊﾅｺ,2016/04/02,女子,0:40.10" & vbCrLf,
+               Sub(box)
+                   otherThread = box.InvokeRequired
+                   box.Close()
+               End Sub)
+        Assert.False(otherThread)
+        main.Close()
+    End Sub
+
     <Fact>
     Public Sub Import_RelayEntry_AddsTheTeamAndItsSwimmers()
         Dim main As Swimmy.frmMain = OpenSampleInMain()

@@ -485,4 +485,25 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 25 検索：最後のプログラムの最後の組まで送った表で、表示より上の選手を探すと、表はその選手まで戻る
+    <Fact>
+    Public Sub View1_SearchFromTheLastHeat_ScrollsBackToTheSwimmer()
+        Dim main As Swimmy.frmMain = OpenView(1)
+        main.Size = New Drawing.Size(1600, 1000)
+        Application.DoEvents()
+        Dim race As Swimmy.DataGridViewEX = Ctl(Of Swimmy.DataGridViewEX)(main, "dgvProgramRace")
+        Dim events As DataGridView = Ctl(Of DataGridView)(main, "dgvProgramEvent")
+        events.CurrentCell = events.Rows(events.Rows.Count - 1).Cells("プログラムNO")
+        Dim heats As DataGridView = Ctl(Of DataGridView)(main, "dgvProgramSet")
+        heats.CurrentCell = heats.Rows(heats.Rows.Count - 1).Cells("組")
+        ' 表示より上で、その名前が初めて出る行（今の行より後には出ない名前）
+        Dim names As List(Of String) = Column(race, "氏名").ToList()
+        Dim found As Integer = Enumerable.Range(0, race.FirstDisplayedScrollingRowIndex).Last(Function(i) names(i) <> "" AndAlso names.IndexOf(names(i)) = i AndAlso names.LastIndexOf(names(i)) < race.CurrentCell.RowIndex)
+        Ctl(Of TextBox)(main, "txtProgramSearch").Text = names(found)
+        CallPrivate(main, "GetSearchTarget")
+        Assert.Equal(found, race.CurrentCell.RowIndex)
+        Assert.Equal(found, race.FirstDisplayedScrollingRowIndex)
+        main.Close()
+    End Sub
+
 End Class
