@@ -35,7 +35,11 @@ Public Class ExportJobsTests
         OnModal()
         main = New Swimmy.frmMain
         AddHandler main.Load, Sub() PROVIDER = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & file
+        ' Mono raises Shown later (posted): its box (ヒント, 新しい版) must come before the test's own handlers are queued
+        Dim shown As Boolean = False
+        AddHandler main.Shown, Sub() shown = True
         main.Show()
+        WaitFor(Function() shown)
         CallPrivate(main, "OpenFile", file)
     End Sub
 

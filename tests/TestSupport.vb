@@ -64,7 +64,12 @@ Friend Module TestSupport
                 seen.Add(f)
                 ModalTitles.Add(f.Text)
                 If handlers.Count > 0 Then
-                    handlers.Dequeue()(f)
+                    ' 操作が失敗した（順番の違う画面など）ときは閉じる：開いたままだと ShowDialog が戻らず、試験が止まる
+                    Try
+                        handlers.Dequeue()(f)
+                    Catch
+                        f.Close()
+                    End Try
                 Else
                     f.Close()
                 End If
