@@ -392,11 +392,7 @@ Public Class DataJobsTests
     <Fact>
     Public Sub RelayRowRefusedWhenAnotherClubIsClicked_KeepsTheClub()
         Dim main As Swimmy.frmMain = OpenSampleInMain()
-        Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
-        team.Focus()
-        team.CurrentCell = team.Rows(team.NewRowIndex).Cells("競技")
-        team.BeginEdit(True)
-        CType(team.EditingControl, ComboBox).SelectedIndex = 0
+        TeamRowWithoutTime(main)
         Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
         Dim r As Drawing.Rectangle = groups.GetCellDisplayRectangle(groups.Columns("所属").Index, 1, False)
         OnModal()
@@ -405,6 +401,29 @@ Public Class DataJobsTests
         ' 断られた行のまま閉じると、.NET と同じく検証で閉じられない
         main.Dispose()
     End Sub
+
+    ''' <summary>団体の新しい行で競技だけ選び、フィルタの氏名の欄を押す：「エントリータイムが入力されていません」は一度だけ出て、フォーカスは団体の表に残る</summary>
+    <Fact>
+    Public Sub RelayRowRefusedWhenATextBoxIsClicked_AsksOnce()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim team As Swimmy.DataGridViewEX = TeamRowWithoutTime(main)
+        Dim count As Integer = ModalTitles.Count
+        OnModal()
+        CallPrivate(main.txtOrderFilterName, "WndProc", Message.Create(main.txtOrderFilterName.Handle, &H201, New IntPtr(1), IntPtr.Zero))
+        Assert.Equal(count + 1, ModalTitles.Count)
+        Assert.True(team.ContainsFocus)
+        main.Dispose()
+    End Sub
+
+    ''' <summary>団体の表の新しい行で競技だけ選ぶ（エントリータイムなし：行を離れると断られる）</summary>
+    Private Shared Function TeamRowWithoutTime(main As Swimmy.frmMain) As Swimmy.DataGridViewEX
+        Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
+        team.Focus()
+        team.CurrentCell = team.Rows(team.NewRowIndex).Cells("競技")
+        team.BeginEdit(True)
+        CType(team.EditingControl, ComboBox).SelectedIndex = 0
+        Return team
+    End Function
 
     ''' <summary>
     ''' 大会記録：記録のない種目（女子 自由形50m 13-14歳）の除外のセルを右クリックして「すべて除外」：どの種目も除外の行ひとつだけ

@@ -208,19 +208,6 @@ Public Class GridFocusTests
         End Try
     End Sub
 
-    ''' <summary>メイン画面を出して試験用の大会を開く</summary>
-    Private Function OpenMain() As Swimmy.frmMain
-        OpenSampleMeet()
-        Dim main As New Swimmy.frmMain
-        Dim provider As String = Swimmy.ModuleMain.PROVIDER
-        AddHandler main.Load, Sub() Swimmy.ModuleMain.PROVIDER = provider
-        OnModal()
-        main.Show()
-        Application.DoEvents()
-        CallPrivate(main, "OpenFile", Swimmy.ModuleMain.strFilePath)
-        Return main
-    End Function
-
     ''' <summary>プログラム12（メドレーリレー200m 男子）の途中記録の200mに打った記録は、Enter で途中記録の表が次の競技（2行）に替わっても記録DBへ入り、表はフォーカスを保つ</summary>
     <Fact>
     Public Sub RelayFinalTimeBeforeARaceWithFewerLaps_IsSavedWithEnter()
@@ -239,23 +226,6 @@ Public Class GridFocusTests
         Assert.Equal(2, lap.Rows.Count)
         Assert.True(lap.ContainsFocus)
         main.Close()
-    End Sub
-
-    ''' <summary>団体の新しい行で競技だけ選び、フィルタの氏名の欄を押す：「エントリータイムが入力されていません」は一度だけ出て、フォーカスは団体の表に残る</summary>
-    <Fact>
-    Public Sub RelayRowRefusedWhenATextBoxIsClicked_AsksOnce()
-        Dim main As Swimmy.frmMain = OpenMain()
-        Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
-        team.Focus()
-        team.CurrentCell = team.Rows(team.NewRowIndex).Cells("競技")
-        team.BeginEdit(True)
-        CType(team.EditingControl, ComboBox).SelectedIndex = 0
-        Dim count As Integer = ModalTitles.Count
-        OnModal()
-        CallPrivate(main.txtOrderFilterName, "WndProc", Message.Create(main.txtOrderFilterName.Handle, &H201, New IntPtr(1), IntPtr.Zero))
-        Assert.Equal(count + 1, ModalTitles.Count)
-        Assert.True(team.ContainsFocus)
-        main.Dispose()
     End Sub
 
     ''' <summary>申込一覧：途中の所属（みなとスイミング）を所属の削除で消したあと、新しい行に打った所属が保存される</summary>

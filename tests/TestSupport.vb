@@ -33,6 +33,21 @@ Friend Module TestSupport
         Return file
     End Function
 
+    ''' <summary>メイン画面を出して試験用の大会を開く（ヒントなどのモーダル画面は閉じる）</summary>
+    Function OpenMain(Optional setup As String = "") As Swimmy.frmMain
+        OpenSampleMeet()
+        If setup <> "" Then Assert.True(UpdateDatabase(setup))
+        Dim main As New Swimmy.frmMain
+        ' frmMain_Load points PROVIDER at Data.mdb beside the exe (here the test host's folder); Shown reads it
+        Dim provider As String = Swimmy.ModuleMain.PROVIDER
+        AddHandler main.Load, Sub() Swimmy.ModuleMain.PROVIDER = provider
+        OnModal()
+        main.Show()
+        Application.DoEvents()
+        CallPrivate(main, "OpenFile", Swimmy.ModuleMain.strFilePath)
+        Return main
+    End Function
+
     Private ReadOnly handlers As New Queue(Of Action(Of Form))
     Private ReadOnly seen As New HashSet(Of Form)
     Private timer As Timer

@@ -4,21 +4,6 @@
 ''' </summary>
 Public Class ViewJobsATests
 
-    ''' <summary>メイン画面を出して試験用の大会を開く（ヒントなどのモーダル画面は閉じる）</summary>
-    Private Shared Function OpenMain(Optional setup As String = "") As Swimmy.frmMain
-        OpenSampleMeet()
-        If setup <> "" Then Assert.True(UpdateDatabase(setup))
-        Dim main As New Swimmy.frmMain
-        ' frmMain_Load points PROVIDER at Data.mdb beside the exe (here the test host's folder); Shown reads it
-        Dim provider As String = Swimmy.ModuleMain.PROVIDER
-        AddHandler main.Load, Sub() Swimmy.ModuleMain.PROVIDER = provider
-        OnModal()
-        main.Show()
-        Application.DoEvents()
-        CallPrivate(main, "OpenFile", Swimmy.ModuleMain.strFilePath)
-        Return main
-    End Function
-
     ''' <summary>実行 → プログラム作成（確認とお知らせは OK）。終わるとプログラム画面が出る</summary>
     Private Shared Sub CreateProgram(main As Swimmy.frmMain)
         OnModal(Later(Sub(f) CType(f, Swimmy.dlgExeProgram).btnOK.PerformClick()), AddressOf PressOK, AddressOf PressOK)

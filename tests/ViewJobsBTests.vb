@@ -363,27 +363,28 @@ Public Class ViewJobsBTests
         Dim main As Swimmy.frmMain = OpenView(3)
         ' みなとスイミングのﾘﾚｰ200m 女子 13歳以上（記録ID 33、第1泳者 選手ID 5）の 50m の区間
         UpdateDatabase("INSERT INTO 記録DB (選手ID, 競技ID, 距離, 記録, 親記録ID) VALUES (2, 40, 50, 29, 33)")
-        Dim groups As DataGridView = Ctl(Of DataGridView)(main, "dgvResultGroup")
-        groups.CurrentCell = groups.Rows(Column(groups, "所属ID").ToList().IndexOf("2")).Cells("所属")
-        Dim swimmers As DataGridView = Ctl(Of DataGridView)(main, "dgvResultIndividual")
-        swimmers.CurrentCell = swimmers.Rows(Column(swimmers, "選手ID").ToList().IndexOf("5")).Cells("2")
-        Dim races As DataGridView = Ctl(Of DataGridView)(main, "dgvResultRace")
-        races.CurrentCell = races.Rows(Column(races, "記録ID").ToList().IndexOf("33")).Cells("プログラムNO")
+        ChooseLeadOffRelay(main)
         Dim laps As DataGridView = Ctl(Of DataGridView)(main, "dgvResultLap")
         Assert.Equal({"50,29"}, laps.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells("距離").Value & "," & r.Cells("記録").Value).ToArray())
         main.Close()
     End Sub
 
-    ' 27 所属別結果：第1泳者の距離に区間記録のないリレー（みなとスイミングのﾘﾚｰ200m、記録ID 33）も、その泳者の種目でリレーの行を選べる
-    <Fact>
-    Public Sub View3_RelayLeadOffWithoutSplit_ChoosesTheRelayRow()
-        Dim main As Swimmy.frmMain = OpenView(3)
+    ''' <summary>所属別結果：みなとスイミングの第1泳者（選手ID 5）の種目で、ﾘﾚｰ200m（記録ID 33）の行を選ぶ</summary>
+    Private Shared Function ChooseLeadOffRelay(main As Swimmy.frmMain) As DataGridView
         Dim groups As DataGridView = Ctl(Of DataGridView)(main, "dgvResultGroup")
         groups.CurrentCell = groups.Rows(Column(groups, "所属ID").ToList().IndexOf("2")).Cells("所属")
         Dim swimmers As DataGridView = Ctl(Of DataGridView)(main, "dgvResultIndividual")
         swimmers.CurrentCell = swimmers.Rows(Column(swimmers, "選手ID").ToList().IndexOf("5")).Cells("2")
         Dim races As DataGridView = Ctl(Of DataGridView)(main, "dgvResultRace")
         races.CurrentCell = races.Rows(Column(races, "記録ID").ToList().IndexOf("33")).Cells("プログラムNO")
+        Return races
+    End Function
+
+    ' 27 所属別結果：第1泳者の距離に区間記録のないリレー（みなとスイミングのﾘﾚｰ200m、記録ID 33）も、その泳者の種目でリレーの行を選べる
+    <Fact>
+    Public Sub View3_RelayLeadOffWithoutSplit_ChoosesTheRelayRow()
+        Dim main As Swimmy.frmMain = OpenView(3)
+        Dim races As DataGridView = ChooseLeadOffRelay(main)
         Assert.Equal("33", CStr(races.CurrentRow.Cells("記録ID").Value))
         main.Close()
     End Sub
