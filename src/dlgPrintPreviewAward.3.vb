@@ -378,7 +378,9 @@ Partial Public Class dlgPrintPreviewAward
             ' e.Result is set only when the scan finishes without an exception.
             e.Result = table
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            ' This worker starts in Load, before Mono gives the dialog its thread (Me.Invoke would run here),
+            ' so the box goes to the main window's thread.
+            _frm.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         Finally
             ' Child objects are released before their parents, and the application is released
             ' last.

@@ -105,7 +105,7 @@ Partial Public Class dlgPrintPreviewAward
             ' Any non-Nothing Result marks failure for RunWorkerCompleted; on success Result stays
             ' Nothing.
             e.Result = 0
-            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         Finally
             If (Not _cell Is Nothing) Then
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(_cell)
@@ -292,7 +292,7 @@ Partial Public Class dlgPrintPreviewAward
             'warning表示をもとにもどす
             _application.DisplayAlerts = True
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         Finally
             If (Not _cell Is Nothing) Then
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(_cell)

@@ -242,7 +242,7 @@ Partial Public Class dlgPrintPreviewAward
         Catch ex As Exception
             ' The error is shown and the task ends normally, so RunWorkerCompleted still runs and
             ' loads whatever .tmpp file is present.
-            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         Finally
             ' COM objects are released from the innermost to the Excel application, so no
             ' reference keeps the Excel process alive.

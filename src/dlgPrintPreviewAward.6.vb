@@ -134,7 +134,7 @@ Partial Public Class dlgPrintPreviewAward
         Catch ex As Exception
             ' The error is shown and not rethrown, so the completed handler still runs with no
             ' error set.
-            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Hand)))
         Finally
             ' References are released child before parent, the reverse of the order they were
             ' acquired.
@@ -236,7 +236,7 @@ Partial Public Class dlgPrintPreviewAward
             oExcel.DisplayAlerts = True ''問合せを有効化
 
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Hand)
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Hand)))
         Finally
             If oCell IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oCell)
             If oCells IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oCells)

@@ -486,6 +486,24 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 賞状：テンプレートが読めないときの知らせは画面のスレッドに出る（作業スレッドに出すと Mono では画面のスレッドが二つになり、試験が止まった）
+    <Fact>
+    Public Sub Award_TemplateError_IsShownOnTheWindowThread()
+        Dim main As Swimmy.frmMain = OpenView(6)
+        File.WriteAllText(Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "テンプレート.xls"), "not a workbook")
+        Dim onWindowThread As Boolean? = Nothing
+        OnModal(Sub(box)
+                    onWindowThread = Not box.InvokeRequired
+                    box.BeginInvoke(New MethodInvoker(AddressOf box.Close))
+                End Sub)
+        Dim dlg As New Swimmy.dlgPrintPreviewAward(main)
+        dlg.Show()
+        WaitFor(Function() onWindowThread.HasValue)
+        Assert.True(onWindowThread)
+        dlg.Close()
+        main.Close()
+    End Sub
+
     ' 25 検索：最後のプログラムの最後の組まで送った表で、表示より上の選手を探すと、表はその選手まで戻る
     <Fact>
     Public Sub View1_SearchFromTheLastHeat_ScrollsBackToTheSwimmer()
