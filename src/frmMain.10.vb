@@ -165,6 +165,7 @@ Partial Public Class frmMain
                 Exit For
             End If
         Next
+        g.Dispose() ' not left to the finalizer (see frmMain.23.vb)
 
         For Each strTemp As String In SCOREBOARD_LIST
             Dim clmTemp As New DataGridViewColumn

@@ -216,12 +216,16 @@ Partial Public Class frmMain
         Dim maxHeight As Single = 0.0F
         ' Each program name is measured as vertical text. The header grows to the tallest name
         ' plus 5 and never goes below 23.
+        ' A Graphics of a window is disposed here: under Mono one left to the finalizer frees its X surface on the
+        ' finalizer thread, which races the window's own drawing and corrupts the heap.
+        Using g As Graphics = dgvEntry.CreateGraphics()
         For Each sqlRow As DataRow In sqlProgramTable.Rows
-            Dim cHeight As Single = dgvEntry.CreateGraphics().MeasureString(CStr(sqlRow("プログラム")),
+            Dim cHeight As Single = g.MeasureString(CStr(sqlRow("プログラム")),
                                                                             dgvEntry.ColumnHeadersDefaultCellStyle.Font,
                                                                             1000, strF).Height
             If maxHeight < cHeight Then maxHeight = cHeight
         Next
+        End Using
         If dgvEntry.ColumnHeadersHeight < maxHeight Then dgvEntry.ColumnHeadersHeight = maxHeight + 5
     End Sub
 
