@@ -1,4 +1,4 @@
-Imports System.Reflection
+﻿Imports System.Reflection
 
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 
@@ -11,6 +11,10 @@ Friend Module TestSupport
     ''' 一時フォルダを DATABASE_PATH にして Data.mdb を写した大会を開いた状態にする（大会ファイルのパスを返す）。
     ''' </summary>
     Function NewMeet(Optional name As String = "試験大会") As String
+        ' Mono's Form constructor leaves a Graphics of a window to the finalizer, and one freed on the finalizer thread
+        ' while a window paints breaks cairo's list of X surfaces (a heap corruption). The last test's are freed here
+        ' while this thread waits; test.runsettings makes the nursery large, so that few are left to a GC mid-test.
+        GC.Collect(0) : GC.WaitForPendingFinalizers()
         Dim dir As String = Path.Combine(Path.GetTempPath(), "swimmy-" & Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(dir)
         Swimmy.ModuleMain.DATABASE_PATH = dir
