@@ -218,14 +218,14 @@ Partial Public Class frmMain
         ' plus 5 and never goes below 23.
         ' A Graphics of a window is disposed here: under Mono one left to the finalizer frees its X surface on the
         ' finalizer thread, which races the window's own drawing and corrupts the heap.
-        Using g As Graphics = dgvEntry.CreateGraphics()
+        Dim g As Graphics = dgvEntry.CreateGraphics()
         For Each sqlRow As DataRow In sqlProgramTable.Rows
             Dim cHeight As Single = g.MeasureString(CStr(sqlRow("プログラム")),
                                                                             dgvEntry.ColumnHeadersDefaultCellStyle.Font,
                                                                             1000, strF).Height
             If maxHeight < cHeight Then maxHeight = cHeight
         Next
-        End Using
+        g.Dispose()
         If dgvEntry.ColumnHeadersHeight < maxHeight Then dgvEntry.ColumnHeadersHeight = maxHeight + 5
     End Sub
 
