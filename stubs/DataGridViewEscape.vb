@@ -1,4 +1,4 @@
-' Stands in for ESC and typing of the .NET Framework's DataGridView in the row being added, where Mono's fail:
+' Stands in for ESC and typing of the .NET Framework's DataGridView in the row being added (and ESC in a refused row), where Mono's fail:
 ' - typing into the row being added shows the new row below it at once, as in .NET, so the row is no longer the new
 '   row when its text is validated (the wizard's class names were not checked);
 ' - ESC while a cell of that row is edited: Mono's CancelEdit drops the row being added, loses the current cell
@@ -7,6 +7,8 @@
 ' - ESC in a row being added that is not in edit mode but dirty (e.g. refused by RowValidating, whose message asks for
 '   ESC): as in .NET the whole added row is cancelled in the list and the grid is back to its new row (Mono did nothing);
 '   ESC while such a row is edited cancels only the edit, keeping the focus (Mono's CancelEdit lost it);
+' - ESC in an existing row that is not in edit mode but dirty (refused by RowValidating): as in .NET the row's edit is
+'   cancelled in the list and its stored values are back (Mono did nothing, so the refused value could not be left);
 ' - Tab (DataGridViewTab.vb) commits the edit first and stays in the cell when validation refuses it; with the new
 '   row shown below, Enter in the row being added goes on to it (the row is validated and stored).
 ' Only under Mono.
@@ -59,6 +61,12 @@ Partial Public Class DataGridViewEX
             ' Mono は消した行のセル（または Nothing）を現在のセルに残すので、新しい行に入り直す
             CurrentCell = Nothing
             CurrentCell = Rows(NewRowIndex).Cells(intColumn)
+            Return True
+        ElseIf Not IsCurrentCellInEditMode AndAlso IsCurrentCellDirty AndAlso CurrentRow IsNot Nothing AndAlso TypeOf CurrentRow.DataBoundItem Is DataRowView Then
+            ' 検証で断られた既存の行は、.NET のように行の編集を取り消して保存済みの値に戻す
+            NotifyCurrentCellDirty(False)
+            CType(CurrentRow.DataBoundItem, DataRowView).CancelEdit()
+            InvalidateRow(CurrentCellAddress.Y)
             Return True
         End If
         Return False

@@ -53,6 +53,8 @@ Partial Public Class DataGridViewEX
         If Not MONO_RUNTIME OrElse FIELD_CELL_DIRTY Is Nothing OrElse IsCurrentCellDirty = dirty Then Return
         FIELD_CELL_DIRTY.SetValue(Me, dirty)
         If dirty Then ShowNewRowBelow()   ' DataGridViewEscape.vb
+        ' as in .NET the bound row's edit begins with its first change, so that ESC can cancel it (DataGridViewEscape.vb)
+        If dirty AndAlso CurrentRow IsNot Nothing AndAlso TypeOf CurrentRow.DataBoundItem Is DataRowView Then CType(CurrentRow.DataBoundItem, DataRowView).BeginEdit()
         OnCurrentCellDirtyStateChanged(EventArgs.Empty)
     End Sub
 
