@@ -415,6 +415,65 @@ Public Class DataJobsTests
         main.Dispose()
     End Sub
 
+    ''' <summary>
+    ''' 所属の表の新しい行に所属を打っている途中：キーはフォームにも届き（KeyPreview、Ctrl+O など）、開くの前に打った所属が
+    ''' 開いていた大会に入る（Mono の Validate は何もせず、所属は次に開いた大会に入った）
+    ''' </summary>
+    <Fact>
+    Public Sub OpenWhileAClubIsTyped_StoresItInThisMeetFirst()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
+        groups.Focus()
+        groups.CurrentCell = groups.Rows(groups.NewRowIndex).Cells("所属")
+        groups.BeginEdit(True)
+        groups.EditingControl.Text = "PendClub"
+        Dim previewed As Keys = Keys.None
+        AddHandler main.KeyDown, Sub(sender, e) previewed = e.KeyCode
+        CallPrivate(groups.EditingControl, "WndProc", Message.Create(groups.EditingControl.Handle, &H100, New IntPtr(Keys.O), IntPtr.Zero))
+        Assert.Equal(Keys.O, previewed)
+        Dim stored As Integer = -1
+        OnModal(Sub(f)
+                    stored = CInt(GetValuefromSQL("SELECT COUNT(*) FROM 所属マスタ WHERE 所属 = 'PendClub'"))
+                    f.Close()
+                End Sub)
+        CallPrivate(main, "btnOpen_Click", main, EventArgs.Empty)
+        Assert.Equal(1, stored)
+        main.Close()
+    End Sub
+
+    ''' <summary>団体の新しい行で競技だけ選んで開く：「エントリータイムが入力されていません」だけが出て、開く画面は出ない</summary>
+    <Fact>
+    Public Sub OpenWithARefusedTeamRow_StopsAfterTheMessage()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        TeamRowWithoutTime(main)
+        Dim count As Integer = ModalTitles.Count
+        OnModal()
+        CallPrivate(main, "btnOpen_Click", main, EventArgs.Empty)
+        Assert.Equal({"エラー"}, ModalTitles.Skip(count).ToArray())
+        main.Dispose()
+    End Sub
+
+    ''' <summary>所属の名前を消して行を離れる：「所属が入力されていません（ESCキーでキャンセル）」のあと ESC で元の名前に戻り、別の行へ移れる</summary>
+    <Fact>
+    Public Sub ClubNameClearedThenEsc_BringsBackTheStoredName()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
+        groups.Focus()
+        groups.CurrentCell = groups.Rows(1).Cells("所属")
+        groups.BeginEdit(True)
+        groups.EditingControl.Text = ""
+        OnModal(AddressOf PressOK)
+        groups.CurrentCell = groups.Rows(2).Cells("所属")
+        Assert.Equal(1, groups.CurrentCellAddress.Y)
+        Dim msg As Message = Message.Create(groups.Handle, &H100, New IntPtr(Keys.Escape), IntPtr.Zero)
+        groups.PreProcessMessage(msg)
+        Assert.Equal("みなとスイミング", groups.Rows(1).Cells("所属").Value)
+        groups.CurrentCell = groups.Rows(2).Cells("所属")
+        Assert.Equal(2, groups.CurrentCellAddress.Y)
+        Assert.Equal("みなとスイミング", GetValuefromSQL("SELECT 所属 FROM 所属マスタ WHERE 所属ID = 2"))
+        main.Close()
+    End Sub
+
     ''' <summary>団体の表の新しい行で競技だけ選ぶ（エントリータイムなし：行を離れると断られる）</summary>
     Private Shared Function TeamRowWithoutTime(main As Swimmy.frmMain) As Swimmy.DataGridViewEX
         Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
