@@ -203,6 +203,8 @@ Public Class dlgPrintPreviewStartList
         End If
 
         'プレビュー用ドキュメント設定
+        ' Mono's preview control keeps the print controller an earlier preview left on pdDocument (see dlgPrintPreview.vb)
+        pdDocument.PrintController = New Printing.StandardPrintController
         ppcPreview.Document = pdDocument
         '拡大率を自動設定
         ppcPreview.AutoZoom = True

@@ -469,6 +469,25 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 25 スタートリストは開くたびにページを出す（Mono のプレビューは前の画面が残した PrintController に描き、二度目からは灰色のままだった）
+    <Fact>
+    Public Sub View1_StartListOpenedTwice_ShowsItsPageAgain()
+        Dim main As Swimmy.frmMain = OpenView(1)
+        Dim pages As Array = Nothing
+        For Each time As Integer In {1, 2}
+            Dim dlg As New Swimmy.dlgPrintPreviewStartList(main)
+            dlg.Show()
+            WaitFor(Function()
+                        Application.DoEvents()
+                        pages = CType(GetType(PrintPreviewControl).GetField("page_infos", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(dlg.ppcPreview), Array)
+                        Return pages IsNot Nothing
+                    End Function, 10)
+            dlg.Close()
+        Next
+        Assert.NotEmpty(pages)
+        main.Close()
+    End Sub
+
     ' 33 賞状：対象順位を変えると一覧は絞り直され、プレビューを作る行の入り直し（RowEnter）は一度だけ
     <Fact>
     Public Sub Award_RankChanged_EntersTheFirstRowOnce()
@@ -482,6 +501,30 @@ Public Class ViewJobsBTests
         AddHandler dlg.dgvAwardTarget1.RowEnter, Sub() entered += 1
         dlg.udAwardRank1.Value = 20
         Assert.Equal(1, entered)
+        dlg.Close()
+        main.Close()
+    End Sub
+
+    ' 33 賞状：対象順位に 3 を打って Tab、続けて 1 を打って Tab：一覧は 1位だけになる（Mono は前の値を入れたあと、一文字の入力を入力と見なさなかった）
+    <Fact>
+    Public Sub Award_RankTypedAndLeftWithTab_IsApplied()
+        Dim main As Swimmy.frmMain = OpenView(6)
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "テンプレート.xls"), Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "テンプレート.xls"))
+        Dim dlg As New Swimmy.dlgPrintPreviewAward(main)
+        dlg.Show()
+        WaitFor(Function() dlg.cmbAwardType.DataSource IsNot Nothing)
+        dlg.cmbAwardType.SelectedValue = 1
+        Dim box As TextBox = dlg.udAwardRank1.Controls.OfType(Of TextBox).First()
+        For Each typed As Char In "31"
+            box.Focus()
+            box.SelectAll()
+            CallPrivate(box, "WndProc", Message.Create(box.Handle, &H102, New IntPtr(AscW(typed)), IntPtr.Zero))   ' WM_CHAR
+            Dim tab As Message = Message.Create(box.Handle, &H100, New IntPtr(Keys.Tab), IntPtr.Zero)
+            box.PreProcessMessage(tab)
+            Application.DoEvents()
+        Next
+        Assert.Equal(1D, dlg.udAwardRank1.Value)
+        Assert.Equal({"1"}, Column(dlg.dgvAwardTarget1, "順位").Distinct().ToArray())
         dlg.Close()
         main.Close()
     End Sub
