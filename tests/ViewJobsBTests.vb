@@ -492,11 +492,7 @@ Public Class ViewJobsBTests
     <Fact>
     Public Sub Award_RankChanged_EntersTheFirstRowOnce()
         Dim main As Swimmy.frmMain = OpenView(6)
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "テンプレート.xls"), Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "テンプレート.xls"))
-        Dim dlg As New Swimmy.dlgPrintPreviewAward(main)
-        dlg.Show()
-        WaitFor(Function() dlg.cmbAwardType.DataSource IsNot Nothing)
-        dlg.cmbAwardType.SelectedValue = 1
+        Dim dlg As Swimmy.dlgPrintPreviewAward = OpenAward(main)
         Dim entered As Integer = 0
         AddHandler dlg.dgvAwardTarget1.RowEnter, Sub() entered += 1
         dlg.udAwardRank1.Value = 20
@@ -509,11 +505,7 @@ Public Class ViewJobsBTests
     <Fact>
     Public Sub Award_RankTypedAndLeftWithTab_IsApplied()
         Dim main As Swimmy.frmMain = OpenView(6)
-        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "テンプレート.xls"), Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "テンプレート.xls"))
-        Dim dlg As New Swimmy.dlgPrintPreviewAward(main)
-        dlg.Show()
-        WaitFor(Function() dlg.cmbAwardType.DataSource IsNot Nothing)
-        dlg.cmbAwardType.SelectedValue = 1
+        Dim dlg As Swimmy.dlgPrintPreviewAward = OpenAward(main)
         Dim box As TextBox = dlg.udAwardRank1.Controls.OfType(Of TextBox).First()
         For Each typed As Char In "31"
             box.Focus()
@@ -528,6 +520,16 @@ Public Class ViewJobsBTests
         dlg.Close()
         main.Close()
     End Sub
+
+    ''' <summary>賞状の画面を開き（テンプレートは大会のフォルダへ）、種類を賞状にする</summary>
+    Private Shared Function OpenAward(main As Swimmy.frmMain) As Swimmy.dlgPrintPreviewAward
+        File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "テンプレート.xls"), Path.Combine(Swimmy.ModuleMain.DATABASE_PATH, "テンプレート.xls"))
+        Dim dlg As New Swimmy.dlgPrintPreviewAward(main)
+        dlg.Show()
+        WaitFor(Function() dlg.cmbAwardType.DataSource IsNot Nothing)
+        dlg.cmbAwardType.SelectedValue = 1
+        Return dlg
+    End Function
 
     ' 賞状：テンプレートが読めないときの知らせは画面のスレッドに出る（作業スレッドに出すと Mono では画面のスレッドが二つになり、試験が止まった）
     <Fact>
