@@ -11,7 +11,8 @@
 ' the edit is ended without Mono's CancelEdit (which drops the row) and the row becomes an ordinary row with a new
 ' row below it, as in .NET (before, Mono's CommitEdit parsed the shown text as the ID: DataError, the choice lost).
 ' A click on a row header makes the row's leftmost cell the current cell, as in .NET (Mono only selects the row).
-' Also: as in .NET, no edit begins on a key release or on a key held with Ctrl or Alt (the shortcuts Ctrl+X / C / V).
+' Also: as in .NET, no edit begins on a key release or on a key held with Ctrl or Alt (the shortcuts Ctrl+X / C / V),
+' and the key that begins an edit begins it once, also when CellBeginEdit shows a message.
 Imports System.ComponentModel
 Imports System.Globalization
 Imports System.Reflection
@@ -142,15 +143,27 @@ Partial Public Class DataGridViewEX
     ' Mono also begins an edit when a letter or digit key is released, or pressed with Ctrl or Alt (.NET does neither),
     ' and hands the key to the editing box, so Ctrl+X / C / V on a cell cut / copy / paste there too, after frmMain's
     ' own handlers.
+    ' And under Mono the character of the key that begins an edit reached the grid inside a message box shown by
+    ' CellBeginEdit, before the edit began, and began it a second time (the message twice, the key lost): while
+    ' BeginEdit runs (DataGridViewRowEvents.vb) it is held, and typed into the cell once the edit has begun, as in
+    ' .NET; dropped when the edit was refused.
     Private _KeyWithModifier As Boolean = False
+    Private _HeldChar As Message? = Nothing
 
     Protected Overrides Function ProcessKeyEventArgs(ByRef m As Message) As Boolean
-        Const WM_KEYUP As Integer = &H101, WM_SYSKEYUP As Integer = &H105
+        Const WM_KEYUP As Integer = &H101, WM_SYSKEYUP As Integer = &H105, WM_CHAR As Integer = &H102
+        If MONO_RUNTIME AndAlso _BeginningEdit AndAlso m.Msg = WM_CHAR Then
+            _HeldChar = m
+            Return True
+        End If
         _KeyWithModifier = Not IsCurrentCellInEditMode AndAlso (m.Msg = WM_KEYUP OrElse m.Msg = WM_SYSKEYUP OrElse (ModifierKeys And (Keys.Control Or Keys.Alt)) <> Keys.None)
         Try
             Return MyBase.ProcessKeyEventArgs(m)
         Finally
             _KeyWithModifier = False
+            Dim held As Message? = _HeldChar
+            _HeldChar = Nothing
+            If held.HasValue AndAlso IsCurrentCellInEditMode Then MyBase.ProcessKeyEventArgs(held.Value)
         End Try
     End Function
 

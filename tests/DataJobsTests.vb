@@ -474,6 +474,27 @@ Public Class DataJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>
+    ''' プログラム作成のあと選手の氏名にキーを1つ打つ：「確認」は1度だけ出て、OK のあとそのキーが入った編集になる
+    ''' （Mono ではそのキーの文字がメッセージボックスの中で表に届き、編集を2度始めて確認が2度出て、キーは消えた）
+    ''' </summary>
+    <Fact>
+    Public Sub KeyTypedAfterTheProgramIsMade_AsksOnceAndTypesTheKey()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Assert.True(UpdateDatabase("UPDATE 記録DB SET 組 = 1"))
+        Dim swimmers As Swimmy.DataGridViewEX = main.dgvOrderIndividual
+        swimmers.Focus()
+        swimmers.CurrentCell = swimmers.Rows(1).Cells("氏名")
+        Dim count As Integer = ModalTitles.Count
+        OnModal(Later(AddressOf PressOK))
+        ' キーの文字は、X が積んだとおり確認のメッセージボックスのループで表に届く
+        swimmers.BeginInvoke(New MethodInvoker(Sub() CallPrivate(swimmers, "WndProc", Message.Create(swimmers.Handle, &H102, New IntPtr(AscW("Z"c)), IntPtr.Zero))))
+        CallPrivate(swimmers, "WndProc", Message.Create(swimmers.Handle, &H100, New IntPtr(Keys.Z), IntPtr.Zero))
+        Assert.Equal({"確認"}, ModalTitles.Skip(count).ToArray())
+        Assert.Equal("Z", swimmers.EditingControl.Text)
+        main.Close()
+    End Sub
+
     ''' <summary>団体の表の新しい行で競技だけ選ぶ（エントリータイムなし：行を離れると断られる）</summary>
     Private Shared Function TeamRowWithoutTime(main As Swimmy.frmMain) As Swimmy.DataGridViewEX
         Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam

@@ -62,6 +62,31 @@ Public Class SetupJobsTests
         Assert.Equal(New Object() {1, 2, 3, 4, 5, 6, 7}, GetTableFromSQL("SELECT 泳法ID FROM 泳法マスタ ORDER BY 泳法ID").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
     End Sub
 
+    ' 初期データの泳法に打ったキーで出る「初期データの編集はできません。」に i を打つ：画面は OK まで残り、
+    ' プログラムは続く（Mono のメッセージボックスは i を3つ目のボタンのキーとして読み、ボタンが2つ以下だと例外で終わった）
+    <Fact>
+    Public Sub Setup_LetterITypedIntoTheRefusalMessage_LeavesItOpen()
+        Dim main As Swimmy.frmMain = OpenMain(OpenSampleMeet())
+        Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
+        Dim dgv As DataGridView = OpenSetupGrid(dlg)
+        dgv.CurrentCell = dgv.Rows(1).Cells("泳法")
+        Dim post As Reflection.MethodInfo = Type.GetType("System.Windows.Forms.XplatUI, System.Windows.Forms").GetMethods(Reflection.BindingFlags.Static Or Reflection.BindingFlags.NonPublic).First(Function(m) m.Name = "PostMessage" AndAlso m.GetParameters()(0).ParameterType Is GetType(IntPtr))
+        Dim openAfterI As Boolean = False
+        OnModal(Later(Sub(box)
+                          ' X が積むのと同じに、押されたキーの文字をメッセージボックスのループに積む
+                          post.Invoke(Nothing, {box.ActiveControl.Handle, [Enum].ToObject(post.GetParameters()(1).ParameterType, &H102), New IntPtr(AscW("i"c)), IntPtr.Zero})
+                          box.BeginInvoke(New MethodInvoker(Sub()
+                                                                openAfterI = box.Visible
+                                                                PressOK(box)
+                                                            End Sub))
+                      End Sub))
+        CallPrivate(dgv, "WndProc", Message.Create(dgv.Handle, &H100, New IntPtr(Keys.F), IntPtr.Zero))
+        Assert.True(openAfterI)
+        Assert.False(dgv.IsCurrentCellInEditMode)
+        dlg.Close()
+        main.Close()
+    End Sub
+
     ' 団体種目の泳者：グリッドで消した行は除き、並びの順に 順序 1.. で保存する
     <Fact>
     Public Sub StyleDetail_SavesRelayLegsInGridOrder()
