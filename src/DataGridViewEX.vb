@@ -14,7 +14,7 @@ Public Class DataGridViewEX
         ' Unless vertical movement is set, Enter and Tab both go to the next cell to the right.
         If _CellMoveVertical = False AndAlso ((keyData And Keys.KeyCode) = Keys.Enter OrElse (keyData And Keys.KeyCode) = Keys.Tab) Then
             '申込入力の場合
-            If Me.Name = "dgvOrderIndividual" AndAlso (Columns(CurrentCell.ColumnIndex).Name = "性別" OrElse Columns(CurrentCell.ColumnIndex).Name = "年齢") Then
+            If Me.Name = "dgvOrderIndividual" AndAlso (Columns(CurrentCell.ColumnIndex).Name = "性別" OrElse Columns(CurrentCell.ColumnIndex).Name = "生年月日") Then
                 '基準日テーブルから大会の基準日を取得
                 Dim dstKijun As Date = GetValuefromSQL("SELECT 基準日 FROM 大会マスタ")
                 If Columns(CurrentCell.ColumnIndex).Name = "性別" AndAlso _FilterOrderSex <> "" AndAlso _FilterOrderSex <> CurrentCell.EditedFormattedValue Then
