@@ -149,13 +149,17 @@ ByVal cIndex As Integer) As Integer
             If tmpFont.Size - 0.1 < 0 Then
                 Exit While
             End If
+            Dim oldFont As Font = tmpFont
             tmpFont = New Font(tmpFont.Name, tmpFont.Size - 0.1)
+            If oldFont IsNot strFont Then oldFont.Dispose()
         End While
         While Rect.Height < e.Graphics.MeasureString(pString, tmpFont).Height
             If tmpFont.Size - 0.1 < 0 Then
                 Exit While
             End If
+            Dim oldFont As Font = tmpFont
             tmpFont = New Font(tmpFont.Name, tmpFont.Size - 0.1)
+            If oldFont IsNot strFont Then oldFont.Dispose()
         End While
         ' If the text already fits, the font passed in is returned unchanged.
         GetFont = tmpFont
@@ -671,7 +675,7 @@ ByVal cIndex As Integer) As Integer
             Next
 
             ' Closing rule under the last block row on the page.
-            e.Graphics.DrawLine(Pens.Black, New PointF(sngX1, sngY1 + CInt(intLaneWidth * (intLaneCount + 3)) * sngCellHeight), New PointF(sngX1 + sngCellLeft * sngTableWidthRate, sngY1 + CInt(intLaneWidth * (intLaneCount + 3)) * sngCellHeight))
+            e.Graphics.DrawLine(Pens.Black, New PointF(sngX1, sngY1 + CInt(intLaneWidth * (intLaneCount + 3)) * sngCellHeight), New PointF(sngX1 + e.MarginBounds.Width, sngY1 + CInt(intLaneWidth * (intLaneCount + 3)) * sngCellHeight))
         End Using
 
         e.HasMorePages = False
@@ -1613,11 +1617,12 @@ ByVal cIndex As Integer) As Integer
             Dim sngClassFirstRow As Integer = 0
             For i As Integer = 0 To dgvInput.Rows.Count - 1
                 If dgvInput.Rows(i).IsNewRow Then Continue For
-                ' A new page starts where クラス1 changes, or once a group runs past a page's rows.
+                ' A new page starts where 性別1 or クラス1 changes, or once a group fills a page's rows.
                 ' Example: 10 rows of class A and 5 of class B give 2 pages, with page 2 starting
                 ' at row 10.
                 If dgvInput.Rows(i).Cells("クラス1").FormattedValue <> dgvInput.Rows(sngClassFirstRow).Cells("クラス1").FormattedValue OrElse
-                    i - sngClassFirstRow > sngRowMaximumCount Then
+                    dgvInput.Rows(i).Cells("性別1").FormattedValue <> dgvInput.Rows(sngClassFirstRow).Cells("性別1").FormattedValue OrElse
+                    i - sngClassFirstRow >= sngRowMaximumCount Then
                     MaximumPage += 1
                     sngClassFirstRow = i
                     If MaximumPage = CurrentPage Then sngPageFirstRow = i
@@ -2088,17 +2093,21 @@ ByVal cIndex As Integer) As Integer
                     End If
                 End If
             Next
+            Dim sngEndLine As Single = sngY2 - (sngCellHeight * intAfterTitleCellCount)
+            If CurrentPage * sngRowMaximumCount >= dgvInput.Rows.Count Then
+                sngEndLine = sngY1 + (dgvInput.Rows.Count - (CurrentPage - 1) * sngRowMaximumCount + intBeforeTitleCellCount + 1) * sngCellHeight
+            End If
             '縦(両サイド)
-            e.Graphics.DrawLine(Pens.Black, New PointF(sngX1, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1, sngY1 + ((CurrentPage - 1) * sngRowMaximumCount) + ((dgvInput.Rows.Count + intBeforeTitleCellCount + 1) * sngCellHeight)))
+            e.Graphics.DrawLine(Pens.Black, New PointF(sngX1, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1, sngEndLine))
             sngCellLeft = 0 * sngTableWidthRate
-            e.Graphics.DrawLine(Pens.Black, New PointF(sngX1 + sngCellLeft, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1 + sngCellLeft, sngY1 + (dgvInput.Rows.Count + intBeforeTitleCellCount + 1) * sngCellHeight))
+            e.Graphics.DrawLine(Pens.Black, New PointF(sngX1 + sngCellLeft, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1 + sngCellLeft, sngEndLine))
             For i As Integer = 0 To dgvInput.Columns.Count - 1 '枠内項目
                 Dim drwColumn As DataGridViewColumn = dgvInput.GetColumnFromDisplayIndex(i)
                 If drwColumn.Visible = False Then '非表示なら飛ばす
                     Continue For
                 End If
                 sngCellLeft += drwColumn.Width * sngTableWidthRate
-                e.Graphics.DrawLine(Pens.Black, New PointF(sngX1 + sngCellLeft, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1 + sngCellLeft, sngY1 + (dgvInput.Rows.Count + intBeforeTitleCellCount + 1) * sngCellHeight))
+                e.Graphics.DrawLine(Pens.Black, New PointF(sngX1 + sngCellLeft, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1 + sngCellLeft, sngEndLine))
             Next
 
             '枠の上に文字描画
@@ -2147,9 +2156,9 @@ ByVal cIndex As Integer) As Integer
                     If intRow >= dgvInput.Rows.Count Then Exit For
                     ' Repeated sex and class values are left blank. The first line of each page
                     ' always shows them.
-                    If dgvInput.Columns(i).Name = "性別" AndAlso j <> 0 AndAlso dgvInput.Rows(intRow).Cells(i).Value = dgvInput.Rows(intRow - 1).Cells(i).Value Then
+                    If drwColumn.Name = "性別" AndAlso j <> 0 AndAlso dgvInput.Rows(intRow).Cells(drwColumn.Index).Value = dgvInput.Rows(intRow - 1).Cells(drwColumn.Index).Value Then
                         '前の行と同じなら表示しない
-                    ElseIf dgvInput.Columns(i).Name = "クラス" AndAlso j <> 0 AndAlso dgvInput.Rows(intRow).Cells(i).Value = dgvInput.Rows(intRow - 1).Cells(i).Value Then
+                    ElseIf drwColumn.Name = "クラス" AndAlso j <> 0 AndAlso dgvInput.Rows(intRow).Cells(drwColumn.Index).Value = dgvInput.Rows(intRow - 1).Cells(drwColumn.Index).Value Then
                         '前の行と同じなら表示しない
                     Else
                         If dgvInput.Columns(drwColumn.Index).ValueType Is GetType(Boolean) Then
@@ -2523,7 +2532,7 @@ ByVal cIndex As Integer) As Integer
             Next
             sngEndLine = sngY2 - (sngCellHeight * intAfterTitleCellCount)
             If CurrentPage * sngRowMaximumCount >= dgvInput.Rows.Count Then
-                sngEndLine = sngY1 + (dgvInput.Rows.Count Mod sngRowMaximumCount + intBeforeTitleCellCount + 1) * sngCellHeight
+                sngEndLine = sngY1 + (dgvInput.Rows.Count - (CurrentPage - 1) * sngRowMaximumCount + intBeforeTitleCellCount + 1) * sngCellHeight
             End If
             '縦(両サイド)
             e.Graphics.DrawLine(Pens.Black, New PointF(sngX1, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1, sngEndLine))
@@ -2542,6 +2551,7 @@ ByVal cIndex As Integer) As Integer
                     pen = New Pen(Color.Black, 1)
                     pen.DashStyle = System.Drawing.Drawing2D.DashStyle.Dash
                     e.Graphics.DrawLine(pen, New PointF(sngX1 + sngCellLeft, sngY1 + sngCellHeight * intBeforeTitleCellCount * 2), New PointF(sngX1 + sngCellLeft, sngEndLine))
+                    pen.Dispose()
                 Else
                     e.Graphics.DrawLine(Pens.Black, New PointF(sngX1 + sngCellLeft, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1 + sngCellLeft, sngEndLine))
                 End If
@@ -2703,9 +2713,11 @@ ByVal cIndex As Integer) As Integer
                 sngTitleCellWidth = sngTeamWidth 'タイトルセルの幅を取得（団体）
             End If
             Dim sngCellHeight As Single = e.MarginBounds.Height / (sngRowMaximumCount + 1 + intBeforeTitleCellCount + intAfterTitleCellCount) '1行の高さを取得
+            ' Team pages count their rows from the first team page.
+            Dim intPage As Integer = If(CurrentPage <= IndividualPage, CurrentPage, CurrentPage - IndividualPage)
             '罫線作成
             For j As Integer = intBeforeTitleCellCount To sngRowMaximumCount + 1 + intBeforeTitleCellCount '枠外行
-                Dim intRow As Integer = (CurrentPage - 1) * sngRowMaximumCount + j - intBeforeTitleCellCount - 1
+                Dim intRow As Integer = (intPage - 1) * sngRowMaximumCount + j - intBeforeTitleCellCount - 1
                 If intRow > dgvInput.Rows.Count Then Continue For
                 ' Full-width rules go at the header, the page ends and where 性別 changes. Other
                 ' rules start after the 性別 column.
@@ -2718,8 +2730,8 @@ ByVal cIndex As Integer) As Integer
             Next
             ' On the last page, vertical lines stop under the last data row.
             Dim sngEndLine As Single = sngY2 - (sngCellHeight * intAfterTitleCellCount)
-            If CurrentPage * sngRowMaximumCount >= dgvInput.Rows.Count Then
-                sngEndLine = sngY1 + (dgvInput.Rows.Count Mod sngRowMaximumCount + intBeforeTitleCellCount + 1) * sngCellHeight
+            If intPage * sngRowMaximumCount >= dgvInput.Rows.Count Then
+                sngEndLine = sngY1 + (dgvInput.Rows.Count - (intPage - 1) * sngRowMaximumCount + intBeforeTitleCellCount + 1) * sngCellHeight
             End If
             '縦(両サイド)
             e.Graphics.DrawLine(Pens.Black, New PointF(sngX1, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1, sngEndLine))
@@ -2877,7 +2889,7 @@ ByVal cIndex As Integer) As Integer
             Next
             sngEndLine = sngY2 - (sngCellHeight * intAfterTitleCellCount)
             If CurrentPage * sngRowMaximumCount >= dgvInput.Rows.Count Then
-                sngEndLine = sngY1 + (dgvInput.Rows.Count Mod sngRowMaximumCount + intBeforeTitleCellCount + 1) * sngCellHeight
+                sngEndLine = sngY1 + (dgvInput.Rows.Count - (CurrentPage - 1) * sngRowMaximumCount + intBeforeTitleCellCount + 1) * sngCellHeight
             End If
             '縦(両サイド)
             e.Graphics.DrawLine(Pens.Black, New PointF(sngX1, sngY1 + sngCellHeight * intBeforeTitleCellCount), New PointF(sngX1, sngEndLine))
