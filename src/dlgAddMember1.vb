@@ -197,6 +197,10 @@ Public Class dlgAddMember1
         Dim dr As DataRow() = dtb.Select(strFilter)
 
         '最後にエントリーされた記録
+        If IsDBNull(dr(0).Item("エントリー")) Then
+            txtEntry.Text = "0:00.00"
+            Exit Sub
+        End If
         Dim strEntry As String = dr(0).Item("エントリー")
 
         '表示
@@ -209,7 +213,8 @@ Public Class dlgAddMember1
         If cmbMember.SelectedValue Is Nothing Then Exit Sub
 
         Dim strEntry As String = GetValuefromSQL("SELECT エントリー FROM 記録DB R LEFT JOIN 競技DB E ON R.競技ID = E.競技ID " _
-                                                 & "WHERE 選手ID = " & cmbMember.SelectedValue & " AND 種目ID = " & cmbStyle.SelectedValue)
+                                                 & "WHERE 選手ID = " & cmbMember.SelectedValue & " AND 種目ID = " & cmbStyle.SelectedValue _
+                                                 & " AND R.プログラムNO IS NULL AND 組 IS NULL AND レーン IS NULL AND エントリー IS NOT NULL")
         strEntry = GetDatabaseValue(strEntry, "エントリー", True)
 
         '表示
