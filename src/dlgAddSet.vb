@@ -76,7 +76,7 @@ Public Class dlgAddSet
 
         If cmbNO.SelectedValue Is Nothing Then Exit Sub
         ' In add mode cmbSet is never bound, so the cast below would give Nothing.
-        If Not cmbSet.Visible Then Exit Sub
+        If cmbSet.DataSource Is Nothing Then Exit Sub
 
         Dim bs = CType(cmbSet.DataSource, BindingSource)
         bs.Filter = "プログラムNO = " & cmbNO.SelectedValue
