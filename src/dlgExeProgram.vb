@@ -449,7 +449,8 @@ Public Class dlgExeProgram
         colSQL.Add("DELETE FROM レーンマスタ")
 
         For i As Integer = 0 To dgvOrderSpeed.Columns.Count - 1
-            colSQL.Add("INSERT INTO レーンマスタ (レーン, 利用, スピード) VALUES (" & dgvOrderSpeed.Columns(i).Name & ", " & dgvOrderSpeed.Rows(0).Cells(i).Value.ToString & ", " & dgvOrderSpeed.Rows(1).Cells(i).Value.ToString & ")")
+            Dim strSpeed As String = Convert.ToString(dgvOrderSpeed.Rows(1).Cells(i).Value).Trim
+            colSQL.Add("INSERT INTO レーンマスタ (レーン, 利用, スピード) VALUES (" & dgvOrderSpeed.Columns(i).Name & ", " & dgvOrderSpeed.Rows(0).Cells(i).Value.ToString & ", " & If(strSpeed = "", "NULL", strSpeed) & ")")
         Next
 
         UpdateDatabase(colSQL)
