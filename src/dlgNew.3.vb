@@ -357,6 +357,7 @@ Partial Public Class dlgNew
         End If
 
         Dim sql As New List(Of String)
+        Dim evtDt As DataTable = Nothing
         sql.Add("DELETE FROM 大会マスタ")
         Dim str As String
         str = "INSERT INTO 大会マスタ (大会, 日付1, 日付2, 基準日, 会場, 水路ID, 制限, ライセンスID, バージョン) VALUES ('"
@@ -384,13 +385,15 @@ Partial Public Class dlgNew
             ' placeholder before AcceptChanges runs.
             If row.RowState = DataRowState.Added Then
                 row("クラスID") = InsertAndGetIdentity("INSERT INTO クラスマスタ (クラス, 団体) VALUES ('" & row("クラス").ToString().Replace("'", "''") & "', FALSE)")
+                row.AcceptChanges()
             ElseIf row.RowState = DataRowState.Deleted Then
                 ' A deleted row's current values cannot be read, so its ID comes from the Original
                 ' version.
                 sql.Add("DELETE FROM クラスマスタ WHERE クラスID = " & row("クラスID", DataRowVersion.Original))
                 sql.Add("DELETE FROM クラスDB WHERE クラスID = " & row("クラスID", DataRowVersion.Original))
 
-                Dim tmp As DataTable = GetTableFromSQL("SELECT * FROM 開催種目DB")
+                If evtDt Is Nothing Then evtDt = GetTableFromSQL("SELECT * FROM 開催種目DB")
+                Dim tmp As DataTable = evtDt
                 Dim newClass As String = ""
                 For Each tmpRow As DataRow In tmp.Rows
                     ' The event's class column holds comma-separated class IDs. The deleted ID is
@@ -408,6 +411,7 @@ Partial Public Class dlgNew
                             newClass = newClass & tmpCls
                         Next
                         sql.Add("UPDATE 開催種目DB SET クラス = '" & newClass & "' WHERE 開催種目ID = " & tmpRow("開催種目ID"))
+                        tmpRow("クラス") = newClass
                     End If
                 Next
 
@@ -416,18 +420,17 @@ Partial Public Class dlgNew
                 sql.Add("UPDATE クラスマスタ SET クラス = '" & row("クラス").ToString().Replace("'", "''") & "' WHERE クラスID = " & row("クラスID"))
             End If
         Next
-        ' Commits row states so the next save does not insert or delete these rows again. It must
-        ' follow the loop, because it removes Deleted rows from the table.
-        tmpDt.AcceptChanges()
         tmpDt = dgvClass1Team.DataSource
         For Each row As DataRow In tmpDt.Rows
             If row.RowState = DataRowState.Added Then
                 row("クラスID") = InsertAndGetIdentity("INSERT INTO クラスマスタ (クラス, 団体) VALUES ('" & row("クラス").ToString().Replace("'", "''") & "', TRUE)")
+                row.AcceptChanges()
             ElseIf row.RowState = DataRowState.Deleted Then
                 sql.Add("DELETE FROM クラスマスタ WHERE クラスID = " & row("クラスID", DataRowVersion.Original))
                 sql.Add("DELETE FROM クラスDB WHERE クラスID = " & row("クラスID", DataRowVersion.Original))
 
-                Dim tmp As DataTable = GetTableFromSQL("SELECT * FROM 開催種目DB")
+                If evtDt Is Nothing Then evtDt = GetTableFromSQL("SELECT * FROM 開催種目DB")
+                Dim tmp As DataTable = evtDt
                 Dim newClass As String = ""
                 For Each tmpRow As DataRow In tmp.Rows
                     Dim tmpA() As String = tmpRow("クラス").ToString().Split(",")
@@ -443,6 +446,7 @@ Partial Public Class dlgNew
                             newClass = newClass & tmpCls
                         Next
                         sql.Add("UPDATE 開催種目DB SET クラス = '" & newClass & "' WHERE 開催種目ID = " & tmpRow("開催種目ID"))
+                        tmpRow("クラス") = newClass
                     End If
                 Next
 
@@ -451,9 +455,13 @@ Partial Public Class dlgNew
                 sql.Add("UPDATE クラスマスタ SET クラス = '" & row("クラス").ToString().Replace("'", "''") & "' WHERE クラスID = " & row("クラスID"))
             End If
         Next
+        If Not UpdateDatabase(sql) Then Return False
+        ' Commits row states so the next save does not insert or delete these rows again. It must
+        ' follow the loop, because it removes Deleted rows from the table.
+        CType(dgvClass1Individual.DataSource, DataTable).AcceptChanges()
         tmpDt.AcceptChanges()
 
-        Return UpdateDatabase(sql)
+        Return True
     End Function
 
     ' データベース最適化
