@@ -261,7 +261,7 @@ Partial Public Class dlgNew
             MessageBox.Show("プログラムNOは数値で入力してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
 
-        ElseIf dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "プログラムNO" AndAlso Not Integer.Parse(e.FormattedValue) > 0 Then
+        ElseIf dgv.Columns(dgv.CurrentCell.ColumnIndex).Name = "プログラムNO" AndAlso Not e.FormattedValue.ToString.Trim = "" AndAlso Not Integer.Parse(e.FormattedValue) > 0 Then
             'プログラムNOの検証
             MessageBox.Show("プログラムNOは1以上の数値で入力してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
