@@ -145,6 +145,7 @@ Partial Public Class dlgNew
                         If tblCheck.Rows(0)("クラス").ToString.Split(",").Contains(col.Name) = False Then
                             MessageBox.Show("開催種目でない競技が含まれています。（ESCキーでキャンセル）", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                             e.Cancel = True
+                            Exit For
                         End If
                     End If
                 Next
