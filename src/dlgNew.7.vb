@@ -299,7 +299,7 @@ Partial Public Class dlgNew
     'データにエラーがあればメッセージを返す：得点
     Private Sub dgvPoint_CellValidating(sender As Object, e As System.Windows.Forms.DataGridViewCellValidatingEventArgs) Handles dgvPoint.CellValidating
 
-        If Not dgvPoint.IsCurrentRowDirty Then Exit Sub
+        If Not dgvPoint.IsCurrentCellDirty Then Exit Sub
 
         If Not IsInteger(CStr(e.FormattedValue)) Then
             MessageBox.Show("得点は数値で入力してください。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -328,10 +328,16 @@ Partial Public Class dlgNew
 
         '列を追加or削除
         If Table.Columns.Contains(udPoint.Value.ToString()) Then
-            Table.Columns.RemoveAt(Table.Columns.Count - 1)
+            Do While Table.Columns.Contains((CInt(udPoint.Value) + 1).ToString())
+                Table.Columns.RemoveAt(Table.Columns.Count - 1)
+            Loop
 
         Else
-            Table.Columns.Add(New DataColumn(udPoint.Value.ToString(), GetType(Integer)))
+            For i = 1 To CInt(udPoint.Value)
+                If Not Table.Columns.Contains(i.ToString()) Then
+                    Table.Columns.Add(New DataColumn(i.ToString(), GetType(Integer)))
+                End If
+            Next
 
         End If
 
