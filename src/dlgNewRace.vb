@@ -201,7 +201,7 @@ Partial Public Class dlgNew
                 strSQLList.Add("INSERT INTO クラスDB (クラス基準ID, クラスID) VALUES (" & row2.Cells("クラス基準ID").Value.ToString & ", " & row2.Cells("クラスID").Value.ToString & ")")
             End If
         Next
-        Dim dt As DataTable = CType(CType(Me.dgvClass2Team.DataSource, BindingSource).DataSource, DataTable)
+        Dim dt As DataTable = CType(CType(Me.dgvClass2Individual.DataSource, BindingSource).DataSource, DataTable)
         dt.AcceptChanges()
         For Each row2 As DataGridViewRow In dgvClass2Team.Rows
             If row2.Cells("クラスID").Value IsNot DBNull.Value Then
