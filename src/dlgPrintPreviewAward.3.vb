@@ -371,10 +371,6 @@ Partial Public Class dlgPrintPreviewAward
                 Next
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(sheet)
             Next i
-            ' Quit runs while DisplayAlerts is False, so the unsaved new workbook closes without a
-            ' save prompt.
-            app.Quit()
-            app.DisplayAlerts = True '終了時にエラーにならないようにTrueに戻す
             ' e.Result is set only when the scan finishes without an exception.
             e.Result = table
         Catch ex As Exception
@@ -382,6 +378,13 @@ Partial Public Class dlgPrintPreviewAward
             ' so the box goes to the main window's thread.
             _frm.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         Finally
+            ' Quit runs while DisplayAlerts is False, so the unsaved new workbook closes without a
+            ' save prompt.
+            If app IsNot Nothing Then
+                app.DisplayAlerts = False
+                app.Quit()
+                app.DisplayAlerts = True '終了時にエラーにならないようにTrueに戻す
+            End If
             ' Child objects are released before their parents, and the application is released
             ' last.
             If sheet IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(sheet)
@@ -396,6 +399,11 @@ Partial Public Class dlgPrintPreviewAward
     End Sub
 
     Private Sub bgWorker1_RunWorkerCompleted(sender As System.Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles bgWorker1.RunWorkerCompleted
+        If e.Error IsNot Nothing Then
+            MessageBox.Show(e.Error.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Exit Sub
+        End If
+        If e.Result Is Nothing Then Exit Sub
         Dim awardTemplateTable As DataTable = CType(e.Result, DataTable)
         ' One empty entry is added per template row, so listValue indexes follow the row order of
         ' the template table.
