@@ -114,17 +114,29 @@ Partial Public Class dlgPrintPreviewAward
                             If Not target.Cells(columns_index).Value Is DBNull.Value Then
                                 ' The leading apostrophe makes Excel store the time as text, which
                                 ' keeps zeros such as "05".
-                                oCell.Value = "'" & target.Cells(columns_index).FormattedValue
+                                Dim strTime As String = target.Cells(columns_index).FormattedValue.ToString()
+                                If Not strTime.Contains(":") Then
+                                    strTime = GetViewValue(strTime)
+                                End If
+                                oCell.Value = "'" & strTime
                             End If
                         ElseIf strTemp = "分" Then
                             oCell.Value = ""
                             If Not target.Cells(columns_index).Value Is DBNull.Value Then
-                                oCell.Value = "'" & target.Cells(columns_index).FormattedValue.ToString.Split(":")(0)
+                                Dim strTime As String = target.Cells(columns_index).FormattedValue.ToString()
+                                If Not strTime.Contains(":") Then
+                                    strTime = GetViewValue(strTime)
+                                End If
+                                oCell.Value = "'" & strTime.Split(":")(0)
                             End If
                         ElseIf strTemp = "秒" Then
                             oCell.Value = ""
                             If Not target.Cells(columns_index).Value Is DBNull.Value Then
-                                oCell.Value = "'" & target.Cells(columns_index).FormattedValue.ToString.Split(":")(1).Split(".")(0)
+                                Dim strTime As String = target.Cells(columns_index).FormattedValue.ToString()
+                                If Not strTime.Contains(":") Then
+                                    strTime = GetViewValue(strTime)
+                                End If
+                                oCell.Value = "'" & strTime.Split(":")(1).Split(".")(0)
                             End If
                         ElseIf strTemp = "小数" Then
                             oCell.Value = ""
@@ -235,15 +247,17 @@ Partial Public Class dlgPrintPreviewAward
 
             File.Move(DATABASE_PATH & "\tmp\" & strAwardTemplate & ".pdf", strPatternFullPath)
 
-            'エクセル操作 終了
-            oExcelApp.Quit()
-            oExcelApp.DisplayAlerts = True
-
         Catch ex As Exception
             ' The error is shown and the task ends normally, so RunWorkerCompleted still runs and
             ' loads whatever .tmpp file is present.
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         Finally
+            'エクセル操作 終了
+            If Not oExcelApp Is Nothing Then
+                oExcelApp.Quit()
+                oExcelApp.DisplayAlerts = True
+            End If
+
             ' COM objects are released from the innermost to the Excel application, so no
             ' reference keeps the Excel process alive.
             If Not oCell Is Nothing Then
