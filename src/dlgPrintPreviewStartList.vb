@@ -192,11 +192,12 @@ Public Class dlgPrintPreviewStartList
                     End If
                 Next
                 Dim filter As String = GetFilterString()
+                If strEvent <> "" Then strEvent = ", " & strEvent
                 ' Candidates must match the event, gender and class filter, must not already be in
                 ' this heat, and must rank no better than the worst-ranked swimmer in the heat.
                 ' NULL in the list keeps the NOT IN list from being empty when every lane is
                 ' blank.
-                rows = dtSub.Select(filter & " AND 選手ID NOT IN (NULL, " & strEvent & ") AND 順位 >= " & intRank, "競技ID, 順位, 選手ID")
+                rows = dtSub.Select(filter & " AND 選手ID NOT IN (NULL" & strEvent & ") AND 順位 >= " & intRank, "競技ID, 順位, 選手ID")
                 If rows.Length > 0 Then cmbSubstitute1.SelectedValue = rows(0)("記録ID")
                 If rows.Length > 1 Then cmbSubstitute2.SelectedValue = rows(1)("記録ID")
             End If
@@ -554,6 +555,7 @@ Public Class dlgPrintPreviewStartList
             For index As Integer = i To i + intLaneCount - 1
                 ' Empty lanes and rows whose 選手ID is -100 add nothing to the filter.
                 If frmPrint.dgvProgramRace.Rows(index).Cells("記録ID").Value Is System.DBNull.Value OrElse
+                    frmPrint.dgvProgramRace.Rows(index).Cells("選手ID").Value Is System.DBNull.Value OrElse
                     frmPrint.dgvProgramRace.Rows(index).Cells("選手ID").Value = -100 Then
                     Continue For
                 End If
