@@ -311,7 +311,7 @@ Public Class dlgSetup
         dt = CType(dgvEvent.DataSource, DataTable)
         ' Text fields are quoted and 距離 is compared as a number. For example, distance 50 on row 3
         ' gives "距離 = 50 AND 距離ID <> 3", and any match is a duplicate.
-        strNewValue = strField & " = '" & dgvEvent.CurrentRow.Cells(strField).Value & "'"
+        strNewValue = strField & " = '" & dgvEvent.CurrentRow.Cells(strField).Value.ToString.Replace("'", "''") & "'"
         If strField = "距離" Then
             strNewValue = strField & " = " & dgvEvent.CurrentRow.Cells(strField).Value
         End If
@@ -386,7 +386,7 @@ Public Class dlgSetup
     ''' </summary>
     Private Sub dgvEvent_UserDeletingRow(sender As Object, e As DataGridViewRowCancelEventArgs) Handles dgvEvent.UserDeletingRow
 
-        If CheckDefaultData() = True Then
+        If CheckDefaultData(e.Row) = True Then
             MessageBox.Show("初期データの編集はできません。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
             e.Cancel = True
             Return
@@ -400,9 +400,9 @@ Public Class dlgSetup
         Dim strSql As String = ""
         Dim dt As DataTable
         If cmbEvent.Text = "種目" Then
-            strSql = "SELECT * FROM 競技DB WHERE 種目ID = " & dgvEvent.CurrentRow.Cells(0).Value
+            strSql = "SELECT * FROM 競技DB WHERE 種目ID = " & e.Row.Cells(0).Value
         Else
-            strSql = "SELECT * FROM 種目マスタ WHERE " & cmbEvent.Text & "ID = " & dgvEvent.CurrentRow.Cells(0).Value
+            strSql = "SELECT * FROM 種目マスタ WHERE " & cmbEvent.Text & "ID = " & e.Row.Cells(0).Value
         End If
         dt = GetTableFromSQL(strSql)
         If dt.Rows.Count <> 0 Then
@@ -425,6 +425,10 @@ Public Class dlgSetup
     ''' first column leaves MaxValue at 0, so only ID 0 is protected.
     ''' </summary>
     Private Function CheckDefaultData() As Boolean
+        Return CheckDefaultData(dgvEvent.CurrentRow)
+    End Function
+
+    Private Function CheckDefaultData(row As DataGridViewRow) As Boolean
 
         Dim MaxValue As Integer = 0
 
@@ -436,7 +440,7 @@ Public Class dlgSetup
             MaxValue = 29
         End If
 
-        Return (dgvEvent.CurrentRow.Cells(0).Value >= 0 AndAlso dgvEvent.CurrentRow.Cells(0).Value <= MaxValue)
+        Return (row.Cells(0).Value >= 0 AndAlso row.Cells(0).Value <= MaxValue)
 
     End Function
 
