@@ -160,7 +160,9 @@ Partial Public Class frmMain
         ' The font shrinks from 36 until a digit is under 90% of the row height. With 30 px rows,
         ' that means under 27 px. If no size fits, it stays at 1.
         For i As Integer = 36 To 1 Step -1
-            dgvProgramScoreboard.DefaultCellStyle.Font = New Font(dgvProgramScoreboard.DefaultCellStyle.Font.Name, i)
+            Dim fntOld As Font = dgvProgramScoreboard.DefaultCellStyle.Font
+            dgvProgramScoreboard.DefaultCellStyle.Font = New Font(fntOld.Name, i)
+            If i < 36 Then fntOld.Dispose()
             If g.MeasureString("1", dgvProgramScoreboard.DefaultCellStyle.Font).Height < dgvProgramScoreboard.RowTemplate.Height * 90 / 100 Then
                 Exit For
             End If
@@ -250,7 +252,7 @@ Partial Public Class frmMain
         ' With 8 lanes, the grid ends up reading lanes 1 to 8 downward.
         For i As Integer = 1 To intLane
             Dim drEntry As DataRow = dtView.NewRow
-            If i = 1 Then drEntry("記録ID") = intRecordID
+            If i = intLane Then drEntry("記録ID") = intRecordID
             drEntry("プログラムNO") = intProgram
             drEntry("組") = intSet
             drEntry("レーン") = intLane - i + 1
@@ -273,7 +275,7 @@ Partial Public Class frmMain
         drSet("プログラムNO") = intProgram
         drSet("組") = intSet
         drSet("出場") = 0
-        dtView.Rows.InsertAt(drSet, CInt(intInsertAt - 1 / intLane + 1))
+        dtView.Rows.InsertAt(drSet, intInsertAt \ intLane)
     End Sub
 
     Private Sub btnInsertSet_Click(sender As Object, e As EventArgs) Handles btnInsertSet.Click
@@ -318,7 +320,7 @@ Partial Public Class frmMain
 
         For i As Integer = 1 To intLane
             Dim drEntry As DataRow = dtView.NewRow
-            If i = 1 Then drEntry("記録ID") = intRecordID
+            If i = intLane Then drEntry("記録ID") = intRecordID
             drEntry("プログラムNO") = intProgram
             drEntry("組") = intSet
             drEntry("レーン") = intLane - i + 1
