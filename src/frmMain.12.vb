@@ -262,7 +262,9 @@ Partial Public Class frmMain
                 ' The line is drawn in the cell's back color to hide the border between merged
                 ' cells.
                 If e.Value = dgvProgramRace.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value Then
-                    e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    Using _pen As New Pen(e.CellStyle.BackColor)
+                        e.Graphics.DrawLine(_pen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    End Using
                 End If
             End If
         Else
@@ -273,7 +275,9 @@ Partial Public Class frmMain
         If e.RowIndex < dgvProgramRace.Rows.Count - 1 Then
             If dgvProgramRace.Rows(e.RowIndex).Cells("プログラムNO").Value <> dgvProgramRace.Rows(e.RowIndex + 1).Cells("プログラムNO").Value Then
                 '線を描く
-                e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right, e.CellBounds.Bottom - 1))
+                Using _pen As New Pen(Color.Black, 2)
+                    e.Graphics.DrawLine(_pen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right, e.CellBounds.Bottom - 1))
+                End Using
             End If
         End If
 
