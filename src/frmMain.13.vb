@@ -140,6 +140,10 @@ Partial Public Class frmMain
         e.Effect = DragDropEffects.Move
 
         ' This relies on CellFrom having been set in MouseDown before the drag began.
+        If CellFrom Is Nothing Then
+            e.Effect = DragDropEffects.None
+            Exit Sub
+        End If
         dgvProgramRace.Rows(CellFrom.RowIndex).Selected = True
         'マウスカーソルの座標を取得してクライアント座標に変換
         Dim point As Point = dgvProgramRace.PointToClient(New Point(e.X, e.Y))
@@ -153,7 +157,7 @@ Partial Public Class frmMain
             ' the bottom of the displayed rows scrolls down one.
             If range.RowIndex = dgvProgramRace.FirstDisplayedScrollingRowIndex Then
                 '一番上のセルまでドラッグしたときはスクロールする
-                dgvProgramRace.FirstDisplayedScrollingRowIndex -= 1
+                If dgvProgramRace.FirstDisplayedScrollingRowIndex > 0 Then dgvProgramRace.FirstDisplayedScrollingRowIndex -= 1
             ElseIf range.RowIndex - dgvProgramRace.FirstDisplayedScrollingRowIndex >= dgvProgramRace.Rows.GetRowCount(DataGridViewElementStates.Displayed) - 2 Then
                 '一番下のセルまでドラッグしたときはスクロールする
                 dgvProgramRace.FirstDisplayedScrollingRowIndex += 1
