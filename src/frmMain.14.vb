@@ -131,7 +131,9 @@ Partial Public Class frmMain
             rect.Width += dgvProgramScoreboard.Rows(e.RowIndex).Cells(3).Size.Width + 1
             rect.Width += dgvProgramScoreboard.Rows(e.RowIndex).Cells(4).Size.Width + 1
 
-            e.Graphics.FillRectangle(New SolidBrush(e.CellStyle.BackColor), rect)
+            Using b As New SolidBrush(e.CellStyle.BackColor)
+                e.Graphics.FillRectangle(b, rect)
+            End Using
 
             TextRenderer.DrawText(e.Graphics, e.FormattedValue.ToString(), e.CellStyle.Font, rect, p, TextFormatFlags.VerticalCenter)
 
@@ -144,9 +146,11 @@ Partial Public Class frmMain
             Dim rect As New Rectangle(e.CellBounds.Left, e.CellBounds.Top, e.CellBounds.Width, e.CellBounds.Height)
             Dim p As Color = e.CellStyle.ForeColor
 
-            If dgvProgramScoreboard.Rows(0).Cells(6).Selected Then p = Color.White
+            If dgvProgramScoreboard.Rows(e.RowIndex).Cells(e.ColumnIndex).Selected Then p = Color.White
 
-            e.Graphics.FillRectangle(New SolidBrush(e.CellStyle.BackColor), rect)
+            Using b As New SolidBrush(e.CellStyle.BackColor)
+                e.Graphics.FillRectangle(b, rect)
+            End Using
 
             ' Row 0 shows GR whenever its 記録 cell has text.
             If e.RowIndex = 0 AndAlso Convert.ToString(dgvProgramScoreboard.Rows(e.RowIndex).Cells("記録").Value) <> "" Then
@@ -415,9 +419,10 @@ Partial Public Class frmMain
         ' afterwards, also when CheckPrinter fails.
         intPrintType = -1
 
-        Dim frmDialog As New dlgPrintPreviewStartList(Me)
+        Using frmDialog As New dlgPrintPreviewStartList(Me)
 
-        If CheckPrinter() Then frmDialog.ShowDialog()
+            If CheckPrinter() Then frmDialog.ShowDialog()
+        End Using
 
         intPrintType = intPrintTypeCache
 
