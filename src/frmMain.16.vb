@@ -151,7 +151,7 @@ Partial Public Class frmMain
                         End If
 
                         rowFrom.Cells("競技ID").Value = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & StyleID _
-                                                                        & " AND 性別ID = " & rowFrom.Cells("性別ID").Value.ToString _
+                                                                        & " AND 性別ID IN (" & rowFrom.Cells("性別ID").Value.ToString & ", 3)" _
                                                                         & " AND クラスID " & mode & " ORDER BY レースID")
                         ' Makes the actual event match the target program, so the mismatch mark
                         ' clears.
