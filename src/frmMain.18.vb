@@ -87,7 +87,9 @@ Partial Public Class frmMain
                 If (e.RowIndex < dgvRankingEvent.Rows.Count - 1) AndAlso (e.Value = dgvRankingEvent.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value) Then
                     ' The bottom border is drawn over in the background colour so that equal
                     ' neighbouring cells look like one block.
-                    e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    Using myPen As New Pen(e.CellStyle.BackColor)
+                        e.Graphics.DrawLine(myPen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    End Using
                 End If
             Case Else
                 e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
@@ -223,7 +225,9 @@ Partial Public Class frmMain
                 'If next row value is same, delete bottom border.
                 If (e.RowIndex < dgvRankingView.Rows.Count - 1) AndAlso (e.Value.ToString = dgvRankingView.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value.ToString) _
                         AndAlso dgvRankingView.Rows(e.RowIndex).Cells(e.ColumnIndex - 1).Value.ToString = dgvRankingView.Rows(e.RowIndex + 1).Cells(e.ColumnIndex - 1).Value.ToString Then
-                    e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    Using myPen As New Pen(e.CellStyle.BackColor)
+                        e.Graphics.DrawLine(myPen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    End Using
                 End If
             Case "クラス1"
                 'If previous row value is same, do not show value.
@@ -236,7 +240,9 @@ Partial Public Class frmMain
                 'If next row value is same, delete bottom border.
                 If (e.RowIndex < dgvRankingView.Rows.Count - 1) AndAlso (e.Value.ToString = dgvRankingView.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value.ToString) _
                         AndAlso dgvRankingView.Rows(e.RowIndex).Cells(e.ColumnIndex - 1).Value.ToString = dgvRankingView.Rows(e.RowIndex + 1).Cells(e.ColumnIndex - 1).Value.ToString Then
-                    e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    Using myPen As New Pen(e.CellStyle.BackColor)
+                        e.Graphics.DrawLine(myPen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    End Using
                 End If
             Case Else
                 e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
