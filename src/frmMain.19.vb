@@ -148,9 +148,9 @@ Partial Public Class frmMain
                 For Each objWorkSheet In objWorkSheets
                     Dim intCount As Integer = 1
                     objColumns = objWorkSheet.Columns
-                    ' Sheet columns follow the grid's display order and skip hidden columns.
+                    ' Sheet columns follow the grid's index order and skip hidden columns.
                     For IndexCol As Integer = 0 To dgvRankingView.Columns.Count - 1
-                        Dim dgvRankingCol As DataGridViewColumn = dgvRankingView.GetColumnFromDisplayIndex(IndexCol)
+                        Dim dgvRankingCol As DataGridViewColumn = dgvRankingView.Columns(IndexCol)
                         With dgvRankingCol
                             If Not dgvRankingCol.Visible Then Continue For
                             objColumn = objColumns(intCount)
@@ -171,11 +171,14 @@ Partial Public Class frmMain
                 app.DisplayAlerts = False
                 objWorkBook.Save()
             Catch
+                msMenu.Enabled = True
+                pnlView0.Enabled = True
+                ResettsProgressBar("", 1)
                 Throw
             Finally
                 ' Quit and release run even when saving throws. The exception still reaches the
                 ' caller.
-                app.Quit()
+                If Not app Is Nothing Then app.Quit()
                 If Not objColumn Is Nothing Then Marshal.FinalReleaseComObject(objColumn)
                 If Not objColumns Is Nothing Then Marshal.FinalReleaseComObject(objColumns)
                 If Not objWorkSheet Is Nothing Then Marshal.FinalReleaseComObject(objWorkSheet)
