@@ -359,7 +359,7 @@ Partial Public Class frmMain
         If dgv.CurrentCell Is Nothing Then Exit Sub
         ' DBNull gives "" here, so empty cells stop before Clipboard.SetText, which rejects an
         ' empty string.
-        If dgv.CurrentCell.Value.ToString = "" Then Exit Sub
+        If dgv.CurrentCell.Value Is Nothing OrElse dgv.CurrentCell.Value.ToString = "" Then Exit Sub
 
         'クリップボードにテキストをコピー
         Clipboard.SetText(dgv.CurrentCell.Value.ToString)
@@ -379,7 +379,7 @@ Partial Public Class frmMain
         Dim dgv As DataGridView = GetDataGridView()
         If dgv Is Nothing Then Exit Sub
         If dgv.CurrentCell Is Nothing Then Exit Sub
-        If dgv.CurrentCell.Value.ToString = "" Then Exit Sub
+        If dgv.CurrentCell.Value Is Nothing OrElse dgv.CurrentCell.Value.ToString = "" Then Exit Sub
 
         'クリップボードにテキストをコピー
         Clipboard.SetText(dgv.CurrentCell.Value.ToString)
