@@ -237,7 +237,8 @@ Partial Public Class frmMain
                     excelCell = excelSheet.Columns
 
                     For intColumn2 As Integer = 0 To tmpDataGridView.Columns.Count - 1
-                        Dim cell As DataGridViewColumn = tmpDataGridView.GetColumnFromDisplayIndex(intColumn2)
+                        ' The 個人 sheet was written in display order, the team sheet in collection order.
+                        Dim cell As DataGridViewColumn = If(tmpDataGridView Is dgvResultIndividual, tmpDataGridView.GetColumnFromDisplayIndex(intColumn2), tmpDataGridView.Columns(intColumn2))
                         If Not cell.Visible Then
                             Continue For
                         End If
@@ -262,11 +263,16 @@ Partial Public Class frmMain
                 excelApp.DisplayAlerts = False
                 excelBook.Save()
             Catch
+                msMenu.Enabled = True
+                pnlView0.Enabled = True
+                ResettsProgressBar("", 1)
                 Throw
             Finally
                 ' Excel is quit first and then every COM object is released, so no hidden Excel
                 ' instance is left per club.
-                excelApp.Quit()
+                If Not excelApp Is Nothing Then
+                    excelApp.Quit()
+                End If
                 If Not excelCellValue Is Nothing Then
                     Runtime.InteropServices.Marshal.FinalReleaseComObject(excelCellValue)
                 End If
