@@ -104,10 +104,10 @@ Partial Public Class frmMain
                     For Each xlSheet In xlSheets
                         Dim Iteration As Integer = 1
                         xlCols = xlSheet.Columns
-                        ' Walks the columns by display index and counts only the visible ones, so
+                        ' Walks the columns in collection order, as the export does, and counts only the visible ones, so
                         ' Iteration is the 1-based Excel column number.
                         For i As Integer = 0 To dgvTeamView.Columns.Count - 1
-                            Dim dgvc As DataGridViewColumn = dgvTeamView.GetColumnFromDisplayIndex(i)
+                            Dim dgvc As DataGridViewColumn = dgvTeamView.Columns(i)
                             If dgvc.Visible = False Then Continue For
                             xlCol = xlCols(Iteration)
                             ' Excel ColumnWidth is in characters, so pixels are divided by 6; for
@@ -125,10 +125,13 @@ Partial Public Class frmMain
                     xlApp.DisplayAlerts = False
                     xlBook.Save()
                 Catch
+                    msMenu.Enabled = True
+                    pnlView0.Enabled = True
+                    ResettsProgressBar("", 1)
                     Throw
                 Finally
                     ' Quit runs even when an error is rethrown, so Excel is not left running.
-                    xlApp.Quit()
+                    If xlApp IsNot Nothing Then xlApp.Quit()
 
                     ' References are released in the reverse order from how they were obtained,
                     ' ending with the application.
@@ -226,7 +229,9 @@ Partial Public Class frmMain
             If e.RowIndex < dgvLevelView.Rows.Count - 1 AndAlso e.Value = dgvLevelView.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value Then
                 ' Draws over the bottom border in the background colour so the cell below looks
                 ' joined to this one.
-                e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                Using pen As New Pen(e.CellStyle.BackColor)
+                    e.Graphics.DrawLine(pen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                End Using
             End If
         Else
             'それ以外は描画
