@@ -118,11 +118,14 @@ Partial Public Class frmMain
                 xlApplication.DisplayAlerts = False
                 xlWorkbook.Save()
             Catch ex As Exception
+                msMenu.Enabled = True
+                pnlView0.Enabled = True
+                ResettsProgressBar("", 1)
                 Throw
             Finally
                 ' Excel is quit first, then the remaining references are released in reverse order
                 ' of acquisition.
-                xlApplication.Quit()
+                If xlApplication IsNot Nothing Then xlApplication.Quit()
                 If xlColumn IsNot Nothing Then FinalReleaseComObject(xlColumn)
                 If xlColumns IsNot Nothing Then FinalReleaseComObject(xlColumns)
                 If xlWorksheet IsNot Nothing Then FinalReleaseComObject(xlWorksheet)
@@ -211,7 +214,9 @@ Partial Public Class frmMain
                 If e.Value = dgv.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value Then
                     ' While the next row has the same gender, the cell's bottom border is covered
                     ' with the background colour so the run looks joined.
-                    e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    Using linePen As New Pen(e.CellStyle.BackColor)
+                        e.Graphics.DrawLine(linePen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                    End Using
                 End If
             End If
         Else
@@ -222,7 +227,9 @@ Partial Public Class frmMain
             If dgv.Rows(e.RowIndex).Cells("性別").Value <> dgv.Rows(e.RowIndex + 1).Cells("性別").Value Then
                 ' A thick black line is drawn across every column where the gender changes between
                 ' this row and the next.
-                e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right, e.CellBounds.Bottom - 1))
+                Using linePen As New Pen(Color.Black, 2)
+                    e.Graphics.DrawLine(linePen, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right, e.CellBounds.Bottom - 1))
+                End Using
             End If
         End If
 
