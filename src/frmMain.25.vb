@@ -148,10 +148,13 @@ Partial Public Class frmMain
                 xlApp.DisplayAlerts = False
                 xlWorkbook.Save()
             Catch
+                msMenu.Enabled = True
+                pnlView0.Enabled = True
+                Call ResettsProgressBar("", 1)
                 Throw
             Finally
                 ' Quit runs in Finally so Excel is closed even when formatting fails.
-                xlApp.Quit()
+                If Not xlApp Is Nothing Then xlApp.Quit()
                 If Not xlObj Is Nothing Then Runtime.InteropServices.Marshal.FinalReleaseComObject(xlObj)
                 If Not xlRange Is Nothing Then Runtime.InteropServices.Marshal.FinalReleaseComObject(xlRange)
                 If Not xlSheet Is Nothing Then Runtime.InteropServices.Marshal.FinalReleaseComObject(xlSheet)
@@ -309,7 +312,9 @@ Partial Public Class frmMain
             ' A line in the background colour hides the grid border between equal cells.
             If e.RowIndex < dgv.Rows.Count - 1 AndAlso e.Value = dgv.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value Then
                 'セルの下に線を描画
-                e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                Using p As New Pen(e.CellStyle.BackColor)
+                    e.Graphics.DrawLine(p, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                End Using
             End If
         Else
             e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
@@ -318,7 +323,9 @@ Partial Public Class frmMain
         ' A thick black line marks each change of gender across every column.
         If e.RowIndex < dgv.Rows.Count - 1 AndAlso dgv.Rows(e.RowIndex).Cells("性別").Value <> dgv.Rows(e.RowIndex + 1).Cells("性別").Value Then
             'セルの下に線を描画
-            e.Graphics.DrawLine(New Pen(Color.Black, 2), New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right, e.CellBounds.Bottom - 1))
+            Using p As New Pen(Color.Black, 2)
+                e.Graphics.DrawLine(p, New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1), New Point(e.CellBounds.Right, e.CellBounds.Bottom - 1))
+            End Using
         End If
 
         'セルの描画が完了したことを知らせる
