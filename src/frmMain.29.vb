@@ -139,11 +139,13 @@ Partial Public Class frmMain
                     End If
 
                     objColumns = objWorksheet.Columns
-                    ' Columns are walked in display order so widths match the grid as the user
-                    ' sees it.
+                    ' Columns are walked in collection order, as in the export, so widths match
+                    ' the sheet columns.
                     For lngIndex As Integer = 0 To dgvDGV.Columns.Count - 1
-                        Dim dgvColumn As DataGridViewColumn = dgvDGV.GetColumnFromDisplayIndex(lngIndex)
+                        Dim dgvColumn As DataGridViewColumn = dgvDGV.Columns(lngIndex)
                         If Not dgvColumn.Visible Then Continue For
+
+                        If dgvColumn.Name = "認定" Then Continue For
 
                         objColumn = objColumns(intColumnIndex)
                         ' Pixel width is scaled down to Excel's character width, e.g. 120 px
@@ -162,10 +164,13 @@ Partial Public Class frmMain
                 objExcel.DisplayAlerts = False
                 objWorkbook.Save()
             Catch
+                Me.msMenu.Enabled = True
+                Me.pnlView0.Enabled = True
+                Call ResettsProgressBar("", 1)
                 Throw
             Finally
                 ' Objects are released in reverse order of creation after Quit.
-                objExcel.Quit()
+                If objExcel IsNot Nothing Then objExcel.Quit()
                 If objColumn IsNot Nothing Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objColumn)
                 If objColumns IsNot Nothing Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objColumns)
                 If objWorksheet IsNot Nothing Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objWorksheet)
