@@ -214,6 +214,7 @@ Partial Public Class frmMain
                         If dgvOrderTeam.Columns(intIndexColumn).Name = "エントリー" Then
                             ' Entry times in the team file use the same format as individual
                             ' times.
+                            If row(intIndexColumn) Is DBNull.Value Then Continue For
                             msg &= EncloseDoubleQuotesIfNeed(Single.Parse(row(intIndexColumn)).ToString("#,#0,00.00"))
                         ElseIf IsInteger(dgvOrderTeam.Columns(intIndexColumn).HeaderText.Replace("ID", "")) = True Then
                             ' The comma was already added, so an empty member slot still yields an
@@ -287,7 +288,7 @@ Partial Public Class frmMain
         If Me.Validate = False Then Exit Sub
 
 
-        Dim dlgExeProgram As New dlgExeProgram
+        Using dlgExeProgram As New dlgExeProgram
 
         If dlgExeProgram.ShowDialog = Windows.Forms.DialogResult.OK Then
 
@@ -319,6 +320,7 @@ Partial Public Class frmMain
             MessageBox.Show(strComment, "プログラム作成", MessageBoxButtons.OK)
             Exit Sub
         End If
+        End Using
 
     End Sub
 
@@ -328,7 +330,7 @@ Partial Public Class frmMain
         If Me.Validate = False Then Exit Sub
 
 
-        Dim dlgExeProgramOrder As New dlgExeProgramOrder
+        Using dlgExeProgramOrder As New dlgExeProgramOrder
 
         If dlgExeProgramOrder.ShowDialog = Windows.Forms.DialogResult.OK Then
 
@@ -356,6 +358,7 @@ Partial Public Class frmMain
             MessageBox.Show(strComment, "プログラム整理", MessageBoxButtons.OK)
             Exit Sub
         End If
+        End Using
 
     End Sub
 
@@ -364,7 +367,7 @@ Partial Public Class frmMain
         If msMenu.Enabled = False Then Exit Sub
         If Me.Validate = False Then Exit Sub
 
-        Dim dlgExeRanking As New dlgExeRanking
+        Using dlgExeRanking As New dlgExeRanking
 
         If dlgExeRanking.ShowDialog = Windows.Forms.DialogResult.OK Then
 
@@ -406,6 +409,7 @@ Partial Public Class frmMain
             MessageBox.Show(strComment, "ランキング作成", MessageBoxButtons.OK)
             Exit Sub
         End If
+        End Using
 
     End Sub
 
@@ -578,7 +582,7 @@ Partial Public Class frmMain
         Dim strFileName As String = "デフォルトの大会ファイル"
         If strFileCompName <> "" Then strFileName = strFileCompName
 
-        Dim dlgSetup As New dlgSetup(False, strFileName)
+        Using dlgSetup As New dlgSetup(False, strFileName)
 		If dlgSetup.ShowDialog = Windows.Forms.DialogResult.OK Then
 
             ' The current view is remembered so the same view can be reselected after all views
@@ -600,6 +604,7 @@ Partial Public Class frmMain
             tscbSelectView.SelectedIndex = -1
             tscbSelectView.SelectedIndex = selectedViewIndex
         End If
+        End Using
     End Sub
 
     Private Sub btnSetupRace_Click(sender As Object, e As EventArgs) Handles btnSetupRace.Click
@@ -615,6 +620,7 @@ Partial Public Class frmMain
         ' The dialog result is ignored. PROVIDER is restored on every normal close, whether the
         ' dialog was confirmed or cancelled.
         dlgNew.ShowDialog()
+        dlgNew.Dispose()
 
 		'メインデータベースに戻す
         PROVIDER = strProvider
@@ -637,6 +643,7 @@ Partial Public Class frmMain
 
         Dim dlgSetupPassword As New dlgSetupPassword
         dlgSetupPassword.ShowDialog()
+        dlgSetupPassword.Dispose()
 	End Sub
 
 End Class
