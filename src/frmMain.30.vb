@@ -109,10 +109,10 @@ Partial Public Class frmMain
                 For Each xWorkSheet In xSheets
                     Dim intColumnsCount As Integer = 1
                     xRange = xWorkSheet.Columns
-                    ' Columns are walked in display order with the same visible-only filter as the
-                    ' SQL, so Excel column n gets the width of the nth visible column on screen.
+                    ' Columns are walked in index order with the same visible-only filter as the
+                    ' SQL, so Excel column n gets the width of the nth visible column in the SQL.
                     For i As Integer = 0 To dgvScheduleView.Columns.Count - 1
-                        Dim col As DataGridViewColumn = dgvScheduleView.GetColumnFromDisplayIndex(i)
+                        Dim col As DataGridViewColumn = dgvScheduleView.Columns(i)
                         If Not col.Visible Then Continue For
                         xRange2 = xRange(intColumnsCount)
                         ' Pixel width over 6 gives Excel's character width, e.g. 120 px becomes
@@ -131,9 +131,12 @@ Partial Public Class frmMain
                 xApplication.DisplayAlerts = False
                 xWorkBook.Save()
             Catch ex As Exception
+                msMenu.Enabled = True
+                pnlView0.Enabled = True
+                ResettsProgressBar("", 1)
                 Throw
             Finally
-                xApplication.Quit()
+                If xApplication IsNot Nothing Then xApplication.Quit()
 
                 ' Leftover references are released in reverse order of acquisition, application
                 ' last.
