@@ -228,9 +228,11 @@ Partial Public Class frmMain
         If strPassword <> "" Then
             Dim dlgPassword As New dlgPassword(strPassword)
             If dlgPassword.ShowDialog = DialogResult.Cancel Then
+                dlgPassword.Dispose()
                 PROVIDER = strCurrentProvider
                 Exit Sub
             End If
+            dlgPassword.Dispose()
         End If
         ResetView0()
         ResetView1()
