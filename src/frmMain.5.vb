@@ -96,11 +96,11 @@ Partial Public Class frmMain
         ElseIf dgv Is dgvOrderTeam AndAlso Not dgv.CurrentRow.IsNewRow Then
             '専用プログラム
             '現在、セル編集中なので、選択されている場合、選択前の値が取得される
-            Dim ary = CType(CType(CType(dgv.Columns("競技"), DataGridViewComboBoxColumn).DataSource, BindingSource).DataSource, DataTable).Select("競技 = '" & e.FormattedValue & "'")
-            If dgv.Columns(e.ColumnIndex).Name = "競技" AndAlso cmbOrderFilterSex.Text <> "" AndAlso cmbOrderFilterSex.Text <> ary(0)("性別") Then
+            Dim ary = CType(CType(CType(dgv.Columns("競技"), DataGridViewComboBoxColumn).DataSource, BindingSource).DataSource, DataTable).Select("競技 = '" & Convert.ToString(e.FormattedValue).Replace("'", "''") & "'")
+            If dgv.Columns(e.ColumnIndex).Name = "競技" AndAlso ary.Length <> 0 AndAlso cmbOrderFilterSex.Text <> "" AndAlso cmbOrderFilterSex.Text <> ary(0)("性別") Then
                 MessageBox.Show("この競技はフィルタによる表示対象でないため、入力ができません。" & vbCrLf & "入力にはフィルタの解除が必要です。（ESCキーでキャンセル）", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 e.Cancel = True
-            ElseIf dgv.Columns(e.ColumnIndex).Name = "競技" AndAlso cmbOrderFilterClassTeam.Text <> "" AndAlso cmbOrderFilterClassTeam.Text <> ary(0)("クラス").ToString Then
+            ElseIf dgv.Columns(e.ColumnIndex).Name = "競技" AndAlso ary.Length <> 0 AndAlso cmbOrderFilterClassTeam.Text <> "" AndAlso cmbOrderFilterClassTeam.Text <> ary(0)("クラス").ToString Then
                 MessageBox.Show("この競技はフィルタによる表示対象でないため、入力ができません。" & vbCrLf & "入力にはフィルタの解除が必要です。（ESCキーでキャンセル）", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
                 e.Cancel = True
             End If
@@ -127,7 +127,7 @@ Partial Public Class frmMain
             dgv.Refresh()
         ElseIf dgv.Columns(e.ColumnIndex).Name = "競技" Then
             '種目IDを取得するためにitemValue()ではなくselect()を実行
-            Dim ary = CType(CType(CType(dgv.Columns("競技"), DataGridViewComboBoxColumn).DataSource, BindingSource).DataSource, DataTable).Select("競技 = '" & e.FormattedValue & "'")
+            Dim ary = CType(CType(CType(dgv.Columns("競技"), DataGridViewComboBoxColumn).DataSource, BindingSource).DataSource, DataTable).Select("競技 = '" & Convert.ToString(e.FormattedValue).Replace("'", "''") & "'")
             ' An event name not found in the event table leaves the row's IDs and member count
             ' unchanged.
             If ary.Length = 0 Then
