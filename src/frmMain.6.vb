@@ -75,6 +75,10 @@ Partial Public Class frmMain
                 search_qry &= "LEFT JOIN クラス基準DB B ON B.クラス基準ID = D.クラス基準ID) WHERE D.クラスID IN (SELECT クラスID FROM 競技DB "
                 search_qry &= "WHERE 種目ID = " & c.Name & " AND 性別ID IN (" & dgvOrderIndividual.CurrentRow.Cells("性別ID").Value.ToString & ", 3)) ORDER BY D.クラス基準ID"
                 Dim dt1 As DataTable = GetTableFromSQL(search_qry)
+                If dt1.Rows.Count = 0 Then
+                    MessageBox.Show(c.HeaderText & " は対象のレースがありません。（ESCキーでキャンセル）", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    e.Cancel = True : Exit For
+                End If
                 ' The middle row of the classes sorted by クラス基準ID gives the reference standard;
                 ' with 5 rows, index 5 \ 2 = 2 is used.
                 Dim str_Class As String = CType(dt1.Rows(dt1.Rows.Count \ 2)("クラス基準"), String)
