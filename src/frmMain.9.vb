@@ -94,7 +94,7 @@ Partial Public Class frmMain
             If Not dgv.Rows(RowIndex).Cells("クラスID").Value Is DBNull.Value Then strFilter = "= " & dgv.Rows(RowIndex).Cells("クラスID").Value.ToString
             Dim dr() As DataRow = dtStandard.Select("種目ID = " & dgv.Rows(RowIndex).Cells("種目ID").Value & " AND 性別ID = " & dgv.Rows(RowIndex).Cells("性別ID").Value & " AND クラスID " & strFilter)
             If dr.Length > 0 Then
-                If dr(0)("記録") < dgv.Rows(RowIndex).Cells("エントリー").Value Then
+                If Not dgv.Rows(RowIndex).Cells("エントリー").Value Is DBNull.Value AndAlso dr(0)("記録") < dgv.Rows(RowIndex).Cells("エントリー").Value Then
                     dgv.Rows(RowIndex).Cells("エントリー").ErrorText = "標準記録に達していません。"
                 End If
             End If
@@ -247,7 +247,8 @@ Partial Public Class frmMain
                         End If
                         ranges = wsstarget.Columns
                         For y = 0 To dgv.Columns.Count - 1
-                            Dim c As DataGridViewColumn = dgv.GetColumnFromDisplayIndex(y)
+                            ' The 個人 sheet was written in display order, the team sheet in collection order.
+                            Dim c As DataGridViewColumn = If(dgv Is dgvOrderIndividual, dgv.GetColumnFromDisplayIndex(y), dgv.Columns(y))
                             If Not c.Visible Then Continue For
                             range = ranges(colIndex, Type.Missing)
                             ' Pixel width divided by 6 gives Excel's character-based width. For
@@ -268,6 +269,9 @@ Partial Public Class frmMain
                     ' This lets the progress bar repaint between clubs.
                     Application.DoEvents()
                 Catch
+                    msMenu.Enabled = True
+                    pnlView0.Enabled = True
+                    ResettsProgressBar("", 1)
                     Throw
                 Finally
                     ' Quit runs before the references are released, so Excel is closed even when
@@ -296,6 +300,7 @@ Partial Public Class frmMain
         If dtbl.Rows.Count <> 0 Then If MessageBox.Show("実行すると、プログラムや種目別ランキング、結果一覧表からも削除されます。" & vbNewLine & "関連する順位の更新にはランキング作成の再実行が必要です。" & vbNewLine & "本当によろしいですか？", "確認", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = DialogResult.Cancel Then Return True
         Dim strSQLDML As New List(Of String)
         strSQLDML.Add("DELETE FROM 所属マスタ WHERE 所属ID = " & intGroupID)
+        strSQLDML.Add("DELETE FROM 団体オーダーDB WHERE 選手ID IN (SELECT 選手ID FROM 選手マスタ WHERE 所属ID = " & intGroupID & ")")
         strSQLDML.Add("DELETE FROM 選手マスタ WHERE 所属ID = " & intGroupID)
         UpdateDatabase(strSQLDML)
         strSQLDML = New List(Of String)
@@ -332,7 +337,7 @@ Partial Public Class frmMain
         For Each c As DataGridViewColumn In dgvOrderTeam.Columns
             If IsInteger(c.Name) Then DirectCast(c, DataGridViewComboBoxColumn).DataSource = dtbl
         Next
-        Dim dr1 As DataRow = DirectCast(dgvOrderGroup.DataSource, DataTable).Rows(dgvOrderGroup.CurrentRow.Index)
+        Dim dr1 As DataRow = DirectCast(dgvOrderGroup.CurrentRow.DataBoundItem, DataRowView).Row
         ' One row is subtracted for the new-entry row and one for the deleted swimmer, who is
         ' still in the grid until the views reset. For example, 5 swimmers plus the new row gives
         ' 6 rows and a count of 4.
