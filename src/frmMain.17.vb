@@ -238,10 +238,13 @@ Partial Public Class frmMain
                 ExcelApp.DisplayAlerts = False
                 Book.Save()
             Catch
+                msMenu.Enabled = True
+                pnlView0.Enabled = True
+                ResettsProgressBar("", 1)
                 Throw
             Finally
                 ' Quit comes before the references are released so the Excel process can end.
-                ExcelApp.Quit()
+                If ExcelApp IsNot Nothing Then ExcelApp.Quit()
                 If Column IsNot Nothing Then
                     FinalReleaseComObject(Column)
                 End If
