@@ -123,10 +123,13 @@ Partial Public Class frmMain
                 excelApp.DisplayAlerts = False
                 excelBook.Save()
             Catch ex As Exception
+                msMenu.Enabled = True
+                pnlView0.Enabled = True
+                ResettsProgressBar("", 1)
                 Throw
             Finally
                 'Excelを終了
-                excelApp.Quit()
+                If excelApp IsNot Nothing Then excelApp.Quit()
                 If Not excelColumn Is Nothing Then FinalReleaseComObject(excelColumn)
                 If Not excelColumns Is Nothing Then FinalReleaseComObject(excelColumns)
                 If Not excelSheet Is Nothing Then FinalReleaseComObject(excelSheet)
@@ -280,8 +283,10 @@ Partial Public Class frmMain
             e.Graphics.RotateTransform(90)
             rect = New Rectangle(0, 0, rect.Height, rect.Width)
         End If
-        e.Graphics.DrawString(dgvEntry.Columns(e.ColumnIndex).HeaderText,
-            dgvEntry.ColumnHeadersDefaultCellStyle.Font, New SolidBrush(dgvEntry.ColumnHeadersDefaultCellStyle.ForeColor), rect, strF)
+        Using b As New SolidBrush(dgvEntry.ColumnHeadersDefaultCellStyle.ForeColor)
+            e.Graphics.DrawString(dgvEntry.Columns(e.ColumnIndex).HeaderText,
+                dgvEntry.ColumnHeadersDefaultCellStyle.Font, b, rect, strF)
+        End Using
         e.Graphics.ResetTransform()
         ' Handled stops the grid painting the cell again over the vertical text.
         e.Handled = True
