@@ -123,10 +123,13 @@ Partial Public Class frmMain
                 objExcel.DisplayAlerts = False
                 objBook.Save()
             Catch
+                msMenu.Enabled = True
+                Me.pnlView0.Enabled = True
+                ResettsProgressBar("", 1)
                 Throw
             Finally
                 ' Quit runs in Finally so Excel is closed even when an error is rethrown.
-                objExcel.Quit()
+                If objExcel IsNot Nothing Then objExcel.Quit()
 
                 If objCell IsNot Nothing Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objCell)
                 If objCells IsNot Nothing Then System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objCells)
@@ -363,9 +366,11 @@ Partial Public Class frmMain
             If e.RowIndex < dgvWinView.Rows.Count - 1 AndAlso e.Value.ToString = dgvWinView.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value.ToString Then
                 ' Overdraws the bottom border in the background color when the next row has the
                 ' same value. This joins the two cells visually.
-                e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor),
-                                    New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1),
-                                    New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                Using _pen As New Pen(e.CellStyle.BackColor)
+                    e.Graphics.DrawLine(_pen,
+                                        New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1),
+                                        New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                End Using
             End If
         ElseIf dgvWinView.Columns(e.ColumnIndex).Name = "性別" Then
             If e.RowIndex = 0 OrElse e.Value.ToString <> dgvWinView.Rows(e.RowIndex - 1).Cells(e.ColumnIndex).Value.ToString Then
@@ -382,9 +387,11 @@ Partial Public Class frmMain
             ' of 種目.
             If e.RowIndex < dgvWinView.Rows.Count - 1 AndAlso dgvWinView.Rows(e.RowIndex).Cells(e.ColumnIndex - 1).Value.ToString = dgvWinView.Rows(e.RowIndex + 1).Cells(e.ColumnIndex - 1).Value.ToString AndAlso
                     e.Value.ToString = dgvWinView.Rows(e.RowIndex + 1).Cells(e.ColumnIndex).Value.ToString Then
-                e.Graphics.DrawLine(New Pen(e.CellStyle.BackColor),
-                                    New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1),
-                                    New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                Using _pen As New Pen(e.CellStyle.BackColor)
+                    e.Graphics.DrawLine(_pen,
+                                        New Point(e.CellBounds.Left, e.CellBounds.Bottom - 1),
+                                        New Point(e.CellBounds.Right - 2, e.CellBounds.Bottom - 1))
+                End Using
             End If
         Else
             e.Paint(e.ClipBounds, DataGridViewPaintParts.All)
