@@ -98,15 +98,17 @@ Partial Public Class dlgPrintPreviewAward
 
             System.Runtime.InteropServices.Marshal.ReleaseComObject(_workbookSource)
             System.Runtime.InteropServices.Marshal.ReleaseComObject(_worksheetSource)
-            _application.Quit()
-            'warning表示をもとにもどす
-            _application.DisplayAlerts = True
         Catch ex As Exception
             ' Any non-Nothing Result marks failure for RunWorkerCompleted; on success Result stays
             ' Nothing.
             e.Result = 0
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         Finally
+            If _application IsNot Nothing Then
+                _application.Quit()
+                'warning表示をもとにもどす
+                _application.DisplayAlerts = True
+            End If
             If (Not _cell Is Nothing) Then
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(_cell)
             End If
@@ -288,12 +290,14 @@ Partial Public Class dlgPrintPreviewAward
 
             File.Move(DATABASE_PATH + "\" + "tmp\" + _lpath + ".pdf", lpathtmpp)
 
-            _application.Quit()
-            'warning表示をもとにもどす
-            _application.DisplayAlerts = True
         Catch ex As Exception
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
         Finally
+            If _application IsNot Nothing Then
+                _application.Quit()
+                'warning表示をもとにもどす
+                _application.DisplayAlerts = True
+            End If
             If (Not _cell Is Nothing) Then
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(_cell)
             End If
