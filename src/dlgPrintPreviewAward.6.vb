@@ -128,14 +128,15 @@ Partial Public Class dlgPrintPreviewAward
                         True, False, Type.Missing, Type.Missing, False, Type.Missing)
             IO.File.Move(DATABASE_PATH & "\tmp\" & strDestination & ".pdf", strPDF_Path_P)
 
-            oExcel.Quit() '終了
-            oExcel.DisplayAlerts = True ''問合せを有効化
-
         Catch ex As Exception
             ' The error is shown and not rethrown, so the completed handler still runs with no
             ' error set.
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Hand)))
         Finally
+            If oExcel IsNot Nothing Then
+                oExcel.Quit() '終了
+                oExcel.DisplayAlerts = True ''問合せを有効化
+            End If
             ' References are released child before parent, the reverse of the order they were
             ' acquired.
             If oCell IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oCell)
@@ -232,12 +233,13 @@ Partial Public Class dlgPrintPreviewAward
                         True, False, Type.Missing, Type.Missing, False, Type.Missing)
             IO.File.Move(DATABASE_PATH & "\tmp\" & strDestination & ".pdf", strPDF_Path_P)
 
-            oExcel.Quit() '終了
-            oExcel.DisplayAlerts = True ''問合せを有効化
-
         Catch ex As Exception
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Hand)))
         Finally
+            If oExcel IsNot Nothing Then
+                oExcel.Quit() '終了
+                oExcel.DisplayAlerts = True ''問合せを有効化
+            End If
             If oCell IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oCell)
             If oCells IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oCells)
             If oSheet IsNot Nothing Then System.Runtime.InteropServices.Marshal.ReleaseComObject(oSheet)
