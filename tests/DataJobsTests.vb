@@ -366,6 +366,63 @@ Public Class DataJobsTests
     End Sub
 
     ''' <summary>
+    ''' 所属を「所属の削除」で消した後、別の所属の選手を「選手の削除」で消す：その所属の人数だけが1つ減る
+    ''' （表の行番号で所属の一覧の行を引き、消した行の後ろの所属は1つ前の所属の人数を書き換えた）
+    ''' </summary>
+    <Fact>
+    Public Sub DeleteSwimmerAfterAClubIsDeleted_CountsDownItsOwnClub()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim groups As Swimmy.DataGridViewEX = main.dgvOrderGroup
+        Dim menu As ContextMenuStrip = groups.ContextMenuStrip
+        Dim delete As Action(Of DataGridView) = Sub(grid)
+                                                    grid.Focus()
+                                                    GetType(ContextMenuStrip).GetField("source_control", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(menu, grid)
+                                                    menu.Show(grid, New Drawing.Point(10, 10))
+                                                    OnModal(AddressOf PressOK)
+                                                    menu.Items.OfType(Of ToolStripMenuItem).First().PerformClick()
+                                                    menu.Close()
+                                                End Sub
+        groups.CurrentCell = groups.Rows(0).Cells("所属")
+        delete(groups)
+        ' 残るのは みなとスイミング（6人）と 北高校水泳部（6人）：北高校水泳部の選手を消す
+        groups.CurrentCell = groups.Rows(1).Cells("所属")
+        main.dgvOrderIndividual.CurrentCell = main.dgvOrderIndividual.Rows(0).Cells("氏名")
+        delete(main.dgvOrderIndividual)
+        Assert.Equal({"みなとスイミング 6", "北高校水泳部 5"}, groups.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) r.Cells("所属").Value & " " & r.Cells("人数").Value).ToArray())
+        main.Close()
+    End Sub
+
+    ''' <summary>標準記録のあるリレー（女子 13歳以上）にエントリータイムのない行がある所属を選ぶ：落ちず、その行に標準記録のエラーは付かない</summary>
+    <Fact>
+    Public Sub Team_RelayWithoutTimeUnderAStandard_SelectsTheClub()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        ' みなとスイミングのﾘﾚｰ200m 女子 13歳以上（記録ID 33）のタイムを消し、その競技に標準記録を入れて開き直す
+        Assert.True(UpdateDatabase(New List(Of String) From {"UPDATE 記録DB SET エントリー = NULL WHERE 記録ID = 33", "INSERT INTO 標準記録DB (種目ID, 性別ID, クラスID, 記録) VALUES (24, 1, 7, 230)"}))
+        CallPrivate(main, "OpenFile", Swimmy.ModuleMain.strFilePath)
+        main.dgvOrderGroup.CurrentCell = main.dgvOrderGroup.Rows(1).Cells("所属")
+        Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
+        Assert.Equal(DBNull.Value, team.Rows(0).Cells("エントリー").Value)
+        Assert.Equal("", team.Rows(0).Cells("エントリー").ErrorText)
+        main.Close()
+    End Sub
+
+    ''' <summary>団体の行の備考に「'」を含む値を打ってセルを離れる：落ちず、打った値が記録DB に入る</summary>
+    <Fact>
+    Public Sub Team_RemarkWithAnApostrophe_IsStored()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        main.dgvOrderGroup.CurrentCell = main.dgvOrderGroup.Rows(2).Cells("所属")
+        Dim team As Swimmy.DataGridViewEX = main.dgvOrderTeam
+        team.Focus()
+        team.CurrentCell = team.Rows(0).Cells("備考")
+        Dim id As Integer = CInt(team.Rows(0).Cells("記録ID").Value)
+        team.BeginEdit(True)
+        team.EditingControl.Text = "A'B"
+        team.CurrentCell = team.Rows(1).Cells("備考")
+        Assert.Equal("A'B", GetValuefromSQL("SELECT 備考 FROM 記録DB WHERE 記録ID = " & id))
+        main.Close()
+    End Sub
+
+    ''' <summary>
     ''' 団体の新しい行でセルからセルへ移り、所属の表へ移って所属を選び直す（Mono は入力のない追加行を移る途中や表を離れる
     ''' ときに取り消し、消えた行のセルに入ろうとして落ちた）
     ''' </summary>
@@ -521,6 +578,30 @@ Public Class DataJobsTests
         CType(main.GetType().GetProperty("tsmiRecordInvalid", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(main), ToolStripMenuItem).PerformClick()
         Assert.Equal(0, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 大会記録DB WHERE 無効 = FALSE")))
         main.Close()
+    End Sub
+
+    ''' <summary>
+    ''' 男子のレースのない種目（自由形100m）に男子の選手のタイムを打って行を離れる：「自由形100m は対象のレースがありません」で断られ、
+    ''' 行に留まる（クラスの一覧が空のまま引いて落ちた）
+    ''' </summary>
+    <Fact>
+    Public Sub SwimmerTimeInAnEventWithoutARaceForTheSex_IsRefused()
+        Dim main As Swimmy.frmMain = OpenMain("DELETE FROM 競技DB WHERE 種目ID = 3 AND 性別ID = 2")
+        Dim swimmers As Swimmy.DataGridViewEX = main.dgvOrderIndividual
+        swimmers.Focus()
+        Dim row As Integer = swimmers.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells("氏名").Value.Equals("鈴木 一郎")).Index
+        swimmers.CurrentCell = swimmers.Rows(row).Cells("3")
+        swimmers.BeginEdit(True)
+        swimmers.EditingControl.Text = "1:10.00"
+        Dim texts As New List(Of String)
+        OnModal(Sub(box)
+                    texts.Add(box.Text)
+                    box.Close()
+                End Sub)
+        swimmers.CurrentCell = swimmers.Rows(If(row = 0, 1, 0)).Cells("氏名")
+        Assert.Equal({"エラー"}, texts)
+        Assert.Equal(row, swimmers.CurrentCellAddress.Y)
+        main.Dispose()
     End Sub
 
     ''' <summary>
