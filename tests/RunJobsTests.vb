@@ -217,6 +217,24 @@ Public Class RunJobsTests
         dlg.Close()
     End Sub
 
+    ' レーン1のスピードを Delete で空にして作成しても、設定（レーン8を使わない）は保存され、空のスピードは NULL になる
+    <Fact>
+    Public Sub ExeProgram_BlankLaneSpeed_SavesTheLaneSettings()
+        SeedMeet({"1,1"}, {"1,1,1,1,1"}, Entries(1, 1, 1, 3, 100))
+        Assert.True(UpdateDatabase("UPDATE レーンマスタ SET スピード = レーン"))
+        Dim dlg As New Swimmy.dlgExeProgram
+        dlg.Show()
+        Dim dgv As Swimmy.DataGridViewEX = dlg.dgvOrderSpeed
+        dgv.CurrentCell = dgv.Rows(0).Cells(7)
+        dgv.CurrentCell.Value = False
+        dgv.CurrentCell = dgv.Rows(1).Cells(0)
+        CallPrivate(dgv, "WndProc", Message.Create(dgv.Handle, &H100, New IntPtr(Keys.Delete), IntPtr.Zero))
+        OnModal(AddressOf PressOK)
+        dlg.btnOK.PerformClick()
+        WaitFor(Function() dlg.IsDisposed)
+        Assert.Equal({"1,True,", "2,True,2", "8,False,8"}, Rows("SELECT レーン, 利用, スピード FROM レーンマスタ WHERE レーン IN (1, 2, 8) ORDER BY レーン"))
+    End Sub
+
     ' プログラムNOに欠番があっても、その後のプログラムの組を詰める
     <Fact>
     Public Sub ProgramOrder_ClosesHeatGapsAfterAGapInProgramNumbers()

@@ -62,6 +62,22 @@ Public Class SetupJobsTests
         Assert.Equal(New Object() {1, 2, 3, 4, 5, 6, 7}, GetTableFromSQL("SELECT 泳法ID FROM 泳法マスタ ORDER BY 泳法ID").Rows.Cast(Of DataRow).Select(Function(r) r(0)).ToArray())
     End Sub
 
+    ' 泳法の新しい行にアポストロフィを含む名前を打つ：重複の確かめ（DataTable.Select）で落ちず、泳法マスタに入る
+    <Fact>
+    Public Sub Setup_StrokeNameWithApostrophe_IsAddedWithoutError()
+        NewMeet()
+        Dim dlg As New Swimmy.dlgSetup(True, "試験大会")
+        Dim dgv As DataGridView = OpenSetupGrid(dlg)
+        ModalTitles.Clear()
+        OnModal()
+        dgv.CurrentCell = dgv.Rows(dgv.NewRowIndex).Cells("泳法")
+        dgv.BeginEdit(True)
+        dgv.EditingControl.Text = "O'Neill"
+        dgv.CurrentCell = dgv.Rows(0).Cells("泳法")
+        Assert.Empty(ModalTitles)
+        Assert.Equal(1, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 泳法マスタ WHERE 泳法 = 'O''Neill'")))
+    End Sub
+
     ' 初期データの泳法に打ったキーで出る「初期データの編集はできません。」に i を打つ：画面は OK まで残り、
     ' プログラムは続く（Mono のメッセージボックスは i を3つ目のボタンのキーとして読み、ボタンが2つ以下だと例外で終わった）
     <Fact>
