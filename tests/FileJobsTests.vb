@@ -237,6 +237,76 @@ Public Class FileJobsTests
         Assert.EndsWith(" - 新しい大会", main.Text)
     End Sub
 
+    ''' <summary>新規作成の案内を競技方法の頁まで進め（GridFocusTests の手順）、自由形50m 女子 タイム決勝を No.1 の行として確定した画面を返す</summary>
+    Private Shared Function WizardWithAProgram() As Swimmy.dlgNew
+        Dim steps As New GridFocusTests
+        Dim d As Swimmy.dlgNew = CType(CallPrivate(steps, "NewMeetWizard"), Swimmy.dlgNew)
+        CallPrivate(steps, "ToProgramPage", d)
+        Dim grid As Swimmy.DataGridViewEX = d.dgvRace2Individual
+        grid.Focus()
+        grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
+        For Each choice As String() In {({"種目", "自由形50m"}), ({"性別", "女子"}), ({"レース", "タイム決勝"})}
+            grid.CurrentCell = grid.CurrentRow.Cells(choice(0))
+            grid.BeginEdit(True)
+            CType(grid.EditingControl, ComboBox).SelectedIndex = CType(grid.EditingControl, ComboBox).FindStringExact(choice(1))
+        Next
+        grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
+        Return d
+    End Function
+
+    ' 2 新規作成：競技方法の表でプログラムNOを消して離れると、落ちずに行の確かめで「No.が設定されていません」と断り、行に留まる
+    <Fact>
+    Public Sub New_ProgramNumberClearedInTheWizard_IsRefusedWithAMessage()
+        Dim d As Swimmy.dlgNew = WizardWithAProgram()
+        Try
+            Dim grid As Swimmy.DataGridViewEX = d.dgvRace2Individual
+            grid.CurrentCell = grid.Rows(0).Cells("プログラムNO")
+            grid.BeginEdit(True)
+            grid.EditingControl.Text = ""
+            ModalTitles.Clear()
+            OnModal(AddressOf PressOK)
+            grid.CurrentCell = grid.Rows(grid.NewRowIndex).Cells("種目")
+            Assert.Equal({"エラー"}, ModalTitles)
+            Assert.Equal(0, grid.CurrentCellAddress.Y)
+        Finally
+            OnModal()
+            d.Close()
+        End Try
+    End Sub
+
+    ' 2 新規作成：開催競技に入れた二つのクラスをクラスの頁で消すと、開催種目のクラスから両方とも消える
+    <Fact>
+    Public Sub New_TwoClassesDeletedAfterTheEvents_LeaveTheEventsClassList()
+        Dim steps As New GridFocusTests
+        Dim d As Swimmy.dlgNew = CType(CallPrivate(steps, "NewMeetWizard"), Swimmy.dlgNew)
+        Try
+            CallPrivate(steps, "ToProgramPage", d)   ' 自由形50m を全クラスで開催
+            Assert.Equal("1,2,3,4", GetValuefromSQL("SELECT クラス FROM 開催種目DB"))
+            d.btnPrev4.PerformClick() : d.btnPrev3.PerformClick() : d.btnPrev2.PerformClick()
+            Dim classes As DataTable = CType(d.dgvClass1Individual.DataSource, DataTable)
+            For Each row In classes.Select("クラスID IN (1, 2)") : row.Delete() : Next
+            d.btnNext1.PerformClick()
+            Assert.Equal("3,4", GetValuefromSQL("SELECT クラス FROM 開催種目DB"))
+        Finally
+            d.Close()
+        End Try
+    End Sub
+
+    ' 2 新規作成：得点の頁で順位を 8 から 5 へ一度に減らすと、得点は 5 位まで、どれも 1 点以上
+    <Fact>
+    Public Sub New_PlacesCutFromEightToFive_ScorePlacesOneToFive()
+        Dim d As Swimmy.dlgNew = WizardWithAProgram()
+        OnModal(AddressOf PressOK)   ' 男子の行がないという確認は OK
+        d.btnNext4.PerformClick()
+        d.btnNext5.PerformClick()
+        d.udPoint.Value = 5
+        d.btnNext6.PerformClick()
+        Assert.Equal(DialogResult.OK, d.DialogResult)
+        Swimmy.ModuleMain.PROVIDER = "Provider=Microsoft.Jet.OLEDB.4.0;Data Source=" & d.FileName   ' 書かれた大会ファイル
+        Assert.Equal(5, GetValuefromSQL("SELECT MAX(順位) FROM 得点DB"))
+        Assert.Equal(1, GetValuefromSQL("SELECT MIN(得点) FROM 得点DB"))
+    End Sub
+
     ' 2 新規作成：すでにある大会の名前では次の頁へ進まない
     <Fact>
     Public Sub New_RefusesANameAlreadyUsed()
@@ -332,6 +402,36 @@ Public Class FileJobsTests
         ' 申込は 16 人で 2 頁、プログラムは組がまだないので 0 頁
         Assert.Equal(2, pages(0))
         Assert.Equal(0, pages(1))
+    End Sub
+
+    ' 4 印刷：ランキングのクラスごとの印刷（タイプ 1）は、一つのプログラムの同じクラスの女子と男子を別の頁にし、どの組も頁に入る
+    <Fact>
+    Public Sub Print_RankingByClassGivesEachSexOfAClassItsOwnPage()
+        Dim file As String = OpenSampleMeet()
+        ' 自由形50m の女子（No.1）と男子（No.2）を一つのプログラム No.1 にする
+        Assert.True(UpdateDatabase(New List(Of String) From {"UPDATE 競技DB SET プログラムNO = 1, 競技順序1 = 0 WHERE プログラムNO = 2",
+                                                             "DELETE FROM プログラムNOマスタ WHERE プログラムNO = 2", "UPDATE 印刷マスタ SET タイプ = 1 WHERE 画面ID = 2"}))
+        StartMain()
+        CallPrivate(main, "OpenFile", file)
+        ' プログラム作成、No.1 に記録を入れてランキング作成（ViewJobsATests.RankProgram1 と同じ）
+        OnModal(Later(Sub(f) CType(f, Swimmy.dlgExeProgram).btnOK.PerformClick()), AddressOf PressOK, AddressOf PressOK)
+        CallPrivate(main, "btnExeProgram_Click", main, EventArgs.Empty)
+        Assert.True(UpdateDatabase("UPDATE 記録DB SET 記録 = 30 + 記録ID / 100 WHERE プログラムNO = 1 AND 選手ID > 0"))
+        OnModal(Later(Sub(f)
+                          Dim ranking = CType(f, Swimmy.dlgExeRanking)
+                          ranking.chkAll.Checked = False
+                          ranking.cmbExeRanking.SelectedValue = 1
+                          ranking.btnOK.PerformClick()
+                      End Sub), AddressOf PressOK)
+        CallPrivate(main, "btnExeRanking_Click", main, EventArgs.Empty)
+        main.tscbSelectView.SelectedIndex = 2
+        Dim groups As List(Of String) = main.dgvRankingView.Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("性別1").FormattedValue) & "/" & CStr(r.Cells("クラス1").FormattedValue)).ToList()
+        Dim dlg As New Swimmy.dlgPrintPreview(main)
+        dlg.Show()
+        PreviewPages()
+        dlg.Close()
+        ' 頁数は 性別1・クラス1 の組（続く行）の数：5 クラス × 女子・男子 で 10
+        Assert.Equal(groups.Where(Function(g, i) i = 0 OrElse g <> groups(i - 1)).Count(), Swimmy.ModulePrint.MaximumPage)
     End Sub
 
     ' 4 印刷：プログラムの印刷設定（2列印刷）が記録され、プレビューに使われる
