@@ -250,6 +250,44 @@ Public Class ViewJobsATests
     End Sub
 
     <Fact>
+    Public Sub View1_SwimmerMovedToAnEventHeldOnlyAsMixedGetsTheMixedRace()
+        ' 背泳ぎ50m の 11-12歳（競技ID 12、プログラム3）は男女混合だけ
+        Dim main As Swimmy.frmMain = OpenMain("UPDATE 競技DB SET 性別ID = 3 WHERE 競技ID = 12")
+        CreateProgram(main)
+        ' 佐藤 美咲（11歳女子）の自由形50m（記録ID 3）をプログラム3 へ移動し、種目は背泳ぎ50m を選ぶ
+        main.dgvProgramRace.CurrentCell = Entrants(main, 1).First(Function(r) r.Cells("記録ID").Value = 3).Cells("氏名")
+        OnModal(Later(Sub(f)
+                          Dim dlg = CType(f, Swimmy.dlgMoveMember)
+                          dlg.cmbNO.SelectedValue = 3
+                          dlg.btnOK.PerformClick()
+                      End Sub),
+                Later(Sub(f)
+                          Dim dlg = CType(f, Swimmy.dlgSelectStyle)
+                          dlg.cmbStyle.SelectedValue = 9
+                          dlg.btnOK.PerformClick()
+                      End Sub))
+        main.btnMoveMember.PerformClick()
+        Assert.Equal({12, 3}, {CInt(Value("SELECT 競技ID FROM 記録DB WHERE 記録ID = 3")), CInt(Value("SELECT プログラムNO FROM 記録DB WHERE 記録ID = 3"))})
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub View1_DraggingOverTheTopRowAtTheTopOfTheListKeepsItThere()
+        Dim main As Swimmy.frmMain = OpenMain()
+        CreateProgram(main)
+        Dim race As DataGridView = main.dgvProgramRace
+        race.FirstDisplayedScrollingRowIndex = 0
+        ' 山田 花子（プログラム1 の1組4レーン）の氏名をつかんで、一番上の行（1レーン）の氏名の上へ
+        ' マウスダウンはドラッグ（DoDragDrop）が終わるまで戻らないので、つかんだセル（CellFrom）は直に置く
+        GetType(Swimmy.frmMain).GetField("CellFrom", Reflection.BindingFlags.Instance Or Reflection.BindingFlags.NonPublic).SetValue(main, Lane(main, 1, 1, 4).Cells("氏名"))
+        Dim cell As Drawing.Rectangle = race.GetCellDisplayRectangle(race.Columns("氏名").Index, 0, False)
+        Dim screen As Drawing.Point = race.PointToScreen(New Drawing.Point(cell.X + 5, cell.Y + 5))
+        CallPrivate(main, "dgvProgramRace_DragOver", race, New DragEventArgs(New DataObject(race), 1, screen.X, screen.Y, DragDropEffects.Move, DragDropEffects.None))
+        Assert.Equal(0, race.FirstDisplayedScrollingRowIndex)
+        main.Close()
+    End Sub
+
+    <Fact>
     Public Sub View1_DeletingLastSwimmerOfEventDropsTheEmptiedHeat()
         Dim main As Swimmy.frmMain = OpenMain()
         CreateProgram(main)
@@ -324,6 +362,11 @@ Public Class ViewJobsATests
         AddHandler Application.ThreadException, handler
         OnModal(Sub(f) f.Close())
         Try
+            CallPrivate(main, "tsmiProgramStartList_Click", main, EventArgs.Empty)
+            ' 組の追加（組3）のすぐあとの組の提示：1レーンの行は記録IDだけで選手IDがない
+            OnModal(Later(Sub(f) CType(f, Swimmy.dlgAddSet).btnOK.PerformClick()), Sub(f) f.Close())
+            main.btnAddSet.PerformClick()
+            main.dgvProgramRace.CurrentCell = Lane(main, 13, 3, 1).Cells("プログラムNO")
             CallPrivate(main, "tsmiProgramStartList_Click", main, EventArgs.Empty)
         Finally
             RemoveHandler Application.ThreadException, handler
