@@ -28,7 +28,7 @@ CREATE TABLE 大会マスタ (大会 TEXT, 日付1 DATETIME, 日付2 DATETIME, �
   制限 INTEGER, ライセンスID TEXT, ライセンスキー TEXT, パスワード TEXT, バージョン TEXT,
   プログラム作成組ID INTEGER, プログラム作成レーンID INTEGER);
 CREATE TABLE クラスマスタ (クラスID INTEGER PRIMARY KEY AUTOINCREMENT, クラス TEXT,
-  団体 BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);  -- column order used by dlgNew.6.vb:33 Rows.Add(0, "", False)
+  団体 BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0);  -- column order used by dlgNew.RaceMethodCheck.vb:33 Rows.Add(0, "", False)
 CREATE TABLE クラスDB (クラス基準ID INTEGER, クラスID INTEGER);
 
 -- Event masters. IDs 0..7 / 0..7 / 0..29 are the built-ins dlgSetup will not edit (dlgSetup.vb:429);
@@ -39,7 +39,7 @@ INSERT INTO 泳法マスタ VALUES (1,'自由形',0),(2,'背泳ぎ',0),(3,'平�
   (6,'ﾘﾚｰ',-1),(7,'ﾒﾄﾞﾚｰﾘﾚｰ',-1);
 CREATE TABLE 距離マスタ (距離ID INTEGER PRIMARY KEY AUTOINCREMENT, 距離 DOUBLE);
 INSERT INTO 距離マスタ VALUES (1,25),(2,50),(3,100),(4,200),(5,400),(6,800),(7,1500);
--- Names as the code spells them: "個人ﾒﾄﾞﾚｰ400m" (dlgNew.7.vb:23).
+-- Names as the code spells them: "個人ﾒﾄﾞﾚｰ400m" (dlgNew.ProgramPointsPages.vb:23).
 CREATE TABLE 種目マスタ (種目ID INTEGER PRIMARY KEY AUTOINCREMENT, 種目 TEXT, 泳法ID INTEGER, 距離ID INTEGER);
 INSERT INTO 種目マスタ VALUES
   (1,'自由形25m',1,1),(2,'自由形50m',1,2),(3,'自由形100m',1,3),(4,'自由形200m',1,4),(5,'自由形400m',1,5),
@@ -59,13 +59,13 @@ INSERT INTO 団体種目DB VALUES
   (29,1,10),(29,2,14),(29,3,18),(29,4,3);
 
 -- 1 = 女子 and 2 = 男子 (GetSQL_TeamView sums 性別ID 1 into 女子総合, ModuleSQL.vb:523-530); 3 = mixed, accepted
--- for either sex (frmMain.16.vb:101).
+-- for either sex (frmMain.ProgramMoveMember.vb:101).
 CREATE TABLE 性別マスタ (性別ID INTEGER, 性別 TEXT);
 INSERT INTO 性別マスタ VALUES (1,'女子'),(2,'男子'),(3,'混合');
 -- 1 timed final, 2 heats, 3 semi-final (two heats), 4 B final, 5 final; points and winners from 1 and 5.
 CREATE TABLE レースマスタ (レースID INTEGER, レース TEXT);
 INSERT INTO レースマスタ VALUES (1,'タイム決勝'),(2,'予選'),(3,'準決勝'),(4,'B決勝'),(5,'決勝');
-CREATE TABLE 水路マスタ (水路ID INTEGER, 水路 TEXT);  -- 水路ID 2 = 50 m laps (frmMain.15.vb:113)
+CREATE TABLE 水路マスタ (水路ID INTEGER, 水路 TEXT);  -- 水路ID 2 = 50 m laps (frmMain.ProgramColumns.vb:113)
 INSERT INTO 水路マスタ VALUES (1,'短水路'),(2,'長水路');
 CREATE TABLE レーンマスタ (レーン INTEGER, 利用 BIT NOT NULL ON CONFLICT REPLACE DEFAULT 0, スピード INTEGER);
 INSERT INTO レーンマスタ VALUES (1,-1,NULL),(2,-1,NULL),(3,-1,NULL),(4,-1,NULL),(5,-1,NULL),(6,-1,NULL),
@@ -106,7 +106,7 @@ INSERT INTO クラスサンプルDB VALUES
   (10,'学年別',0,'中学','107-109','中学1年～3年'),(11,'学年別',0,'高校','110-112','高校1年～3年'),
   (12,'学年別',-1,'小学','301-306','小学1年～6年'),(13,'学年別',-1,'中高','307-312','中学1年～高校3年');
 
--- Qualification levels of both ranking bodies: 日本水泳連盟 rows first (dlgNew.3.vb:177 reads the first row),
+-- Qualification levels of both ranking bodies: 日本水泳連盟 rows first (dlgNew.BasicInfoSave.vb:177 reads the first row),
 -- then 日本スイミングクラブ協会 rows, marked クラス '-'; the wizard deletes the set not chosen. A higher 資格級 is a
 -- faster 基準. Few rows: the four 50 m events, ages 10 and 12, levels 1..3 (基準 in seconds).
 CREATE TABLE 資格級DB (種目ID INTEGER, 性別ID INTEGER, 年齢 INTEGER, 資格級 INTEGER, 基準 DOUBLE, クラス TEXT);
@@ -116,7 +116,7 @@ WITH b(k, クラス) AS (VALUES (0,'A'),(1,'-')), e(種目ID, t) AS (VALUES (2,5
   FROM b, e, s, a, l ORDER BY k, 種目ID, 性別ID, 年齢, 資格級;
 
 -- New-meet wizard lists; IDs are 1-based list positions, and a '・' entry stands for each of its parts
--- (names of 性別マスタ / レースマスタ). 性別ID 1 must be the entry that covers both sexes (dlgNew.4.vb:23).
+-- (names of 性別マスタ / レースマスタ). 性別ID 1 must be the entry that covers both sexes (dlgNew.EventsSaveRaceMethodEdit.vb:23).
 CREATE TABLE 新規作成用性別マスタ (性別ID INTEGER, 性別 TEXT);
 INSERT INTO 新規作成用性別マスタ VALUES (1,'女子・男子'),(2,'女子'),(3,'男子'),(4,'混合');
 CREATE TABLE 新規作成用レースマスタ (レースID INTEGER, レース TEXT);

@@ -109,7 +109,7 @@ Public Class DatabaseTests
                                                              "INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー) VALUES (1, 3, 200, 240)"}))
         ' 日付リテラル（dlgImport.vb:669）
         Assert.Equal(1, GetValuefromSQL("SELECT 選手ID FROM 選手マスタ WHERE 氏名 = '山田 花子' AND ﾌﾘｶﾞﾅ = 'ﾔﾏﾀﾞ ﾊﾅｺ' AND 生年月日 = #2013/05/10# AND 性別ID = 1"))
-        ' 団体オーダーの CSV の泳者（frmMain.3.vb:227、画面のスレッドは ja-JP）を dlgImport.vb:746 が探す：& は NULL を ''、日付を Jet の文字列にする
+        ' 団体オーダーの CSV の泳者（frmMain.RunSetupMenus.vb:227、画面のスレッドは ja-JP）を dlgImport.vb:746 が探す：& は NULL を ''、日付を Jet の文字列にする
         Dim row As DataRow = GetTableFromSQL(GetSQL_OrderIndividual()).Select("選手ID = 4")(0)
         Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("ja-JP")
@@ -146,7 +146,7 @@ Public Class DatabaseTests
         tbl = GetTableFromSQL("SELECT R.*, E.性別ID, E.クラスID FROM 記録DB R LEFT JOIN 競技DB E ON R.競技ID = E.競技ID WHERE 記録 IS NOT NULL AND 違反 IS NULL AND 親記録ID = 記録ID AND " &
             "R.競技ID IN (SELECT TOP 1 競技ID FROM 競技DB WHERE 種目ID = 2 AND 性別ID = 1 AND クラスID = 1 AND レースID < 5 ORDER BY レースID DESC)")
         Assert.Equal(New Object() {6}, Values(tbl, "記録ID"))
-        ' 記録を消した申込の削除（frmMain.7.vb:176）
+        ' 記録を消した申込の削除（frmMain.OrderIndividualSave.vb:176）
         Assert.True(UpdateDatabase("DELETE R.* FROM 記録DB R LEFT JOIN 競技DB E ON E.競技ID = R.競技ID WHERE 選手ID = 1 AND 種目ID = 2"))
         Assert.Equal(New Object() {3, 4, 5}, Values(GetTableFromSQL("SELECT 記録ID FROM 記録DB ORDER BY 記録ID"), "記録ID"))
     End Sub

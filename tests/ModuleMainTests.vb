@@ -93,7 +93,7 @@ Public Class ModuleMainTests
     <Fact>
     Public Sub InsertAndGetIdentity_ReturnsKeyOfCopiedRecord()
         DatabaseTests.SeedMeet()
-        ' frmMain.11.vb:214：前の記録をエントリーにして別の組・レーンへ
+        ' frmMain.ProgramAddMember.vb:214：前の記録をエントリーにして別の組・レーンへ
         Assert.Equal(6, InsertAndGetIdentity("INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー, 記録, プログラムNO, 組, レーン) SELECT 選手ID, 1, 距離, 記録, NULL, 1, 2, 3 FROM 記録DB WHERE 記録ID = 1"))
         Assert.Equal(39.12, GetValuefromSQL("SELECT エントリー FROM 記録DB WHERE 記録ID = 6"))
     End Sub
@@ -119,7 +119,7 @@ Public Class ModuleMainTests
     Public Sub FileExport_WritesWorkbookOrReportsFailure()
         NewMeet()
         Dim strPath As String = DATABASE_PATH & "\結果.xls"
-        ' frmMain.17.vb の形：シートごとに CREATE TABLE（列は String）、行ごとに INSERT
+        ' frmMain.ProgramExport.vb の形：シートごとに CREATE TABLE（列は String）、行ごとに INSERT
         Assert.True(FileExport(New List(Of String) From {
             "CREATE TABLE [1 自由形50m] ([レーン] String, [氏名] String, [記録] String)",
             "INSERT INTO [1 自由形50m] ([レーン], [氏名], [記録]) VALUES ('4', 'O''Brien, J', '0:39.12')",

@@ -167,7 +167,7 @@ Partial Public Class frmMain
                 Exit For
             End If
         Next
-        g.Dispose() ' not left to the finalizer (see frmMain.23.vb)
+        g.Dispose() ' not left to the finalizer (see frmMain.LevelExportEntryView.vb)
 
         For Each strTemp As String In SCOREBOARD_LIST
             Dim clmTemp As New DataGridViewColumn

@@ -20,7 +20,7 @@ Partial Public Class frmMain
             txtProgramScoreboard.Font = New Font(txtProgramScoreboard.Font.Name, intFontSize)
             If g.MeasureString(txtProgramScoreboard.Text, txtProgramScoreboard.Font).Width < txtProgramScoreboard.ClientSize.Width Then Exit For
         Next intFontSize
-        g.Dispose() ' not left to the finalizer (see frmMain.23.vb)
+        g.Dispose() ' not left to the finalizer (see frmMain.LevelExportEntryView.vb)
 
         ' This is the height left for the grid once the menu, status bar, button panel and panel
         ' padding are taken away.
@@ -47,7 +47,7 @@ Partial Public Class frmMain
                 ' the text must measure under 20 px.
                 If g.MeasureString("1", dgvProgramScoreboard.DefaultCellStyle.Font).Height < (dgvProgramScoreboard.Rows(0).Height * 50 / 100) Then Exit For
             Next intFontSize
-            g.Dispose() ' not left to the finalizer (see frmMain.23.vb)
+            g.Dispose() ' not left to the finalizer (see frmMain.LevelExportEntryView.vb)
 
             ' The chosen font is also written into every cell's own style, so all cells keep the
             ' same size as the default.
