@@ -187,12 +187,12 @@ ByVal cIndex As Integer) As Integer
         Dim dtMaster As DataTable
         ' Expects exactly one 印刷マスタ row for the view. Only Rows(0) is read.
         dtMaster = GetTableFromSQL("SELECT * FROM 印刷マスタ WHERE 画面ID = " & VIEW_LIST_INDEX(frmPrint.tscbSelectView.SelectedIndex))
-        Dim intPapaerSize As Integer = dtMaster.Rows(0)("用紙サイズ"), pgsPaperSize As Printing.PaperSize = Nothing
+        Dim intPaperSize As Integer = dtMaster.Rows(0)("用紙サイズ"), pgsPaperSize As Printing.PaperSize = Nothing
         ' Takes the first printer paper size whose Kind equals the stored integer. If none
         ' matches, pgsPaperSize stays Nothing.
         For Each prtPaperSize As System.Drawing.Printing.PaperSize In pdDocument.PrinterSettings.PaperSizes
             ' Mono（CUPS）の用紙は A4 なども Kind が Custom なので、種類の名前でも探す
-            If prtPaperSize.Kind = intPapaerSize OrElse prtPaperSize.PaperName = CType(intPapaerSize, Printing.PaperKind).ToString Then
+            If prtPaperSize.Kind = intPaperSize OrElse prtPaperSize.PaperName = CType(intPaperSize, Printing.PaperKind).ToString Then
                 pgsPaperSize = prtPaperSize
                 Exit For
             End If
@@ -561,12 +561,12 @@ ByVal cIndex As Integer) As Integer
             End If
             'ページ番号
             If intAfterTitleCellCount > 0 Then
-                Dim vLogo As String
-                vLogo = CurrentPage & " / " & MaximumPage
+                Dim vPageNo As String
+                vPageNo = CurrentPage & " / " & MaximumPage
                 sFormat = GetStringFormat(StringAlignment.Center)
                 Dim LeftBottomRect As New RectangleF(sngX1, sngY2 - sngCellHeight * intAfterTitleCellCount, e.MarginBounds.Width, sngCellHeight)
                 LeftBottomRect.Inflate(-CellInnerMargin, -CellInnerMargin)
-                e.Graphics.DrawString(vLogo, GetFont(e, vLogo, fntTitle, LeftBottomRect), Brushes.Black, LeftBottomRect, sFormat)
+                e.Graphics.DrawString(vPageNo, GetFont(e, vPageNo, fntTitle, LeftBottomRect), Brushes.Black, LeftBottomRect, sFormat)
             End If
             '罫線作成
             For i As Integer = 0 To intLaneWidth - 1
@@ -740,12 +740,12 @@ ByVal cIndex As Integer) As Integer
             End If
             'ページ番号
             If intAfterTitleCellCount > 0 Then
-                Dim vLogo As String
-                vLogo = CurrentPage & " / " & MaximumPage
+                Dim vPageNo As String
+                vPageNo = CurrentPage & " / " & MaximumPage
                 sFormat = GetStringFormat(StringAlignment.Center)
                 Dim LeftBottomRect As New RectangleF(sngX1, sngY2 - sngCellHeight * intAfterTitleCellCount, e.MarginBounds.Width, sngCellHeight)
                 LeftBottomRect.Inflate(-CellInnerMargin, -CellInnerMargin)
-                e.Graphics.DrawString(vLogo, GetFont(e, vLogo, fntTitle, LeftBottomRect), Brushes.Black, LeftBottomRect, sFormat)
+                e.Graphics.DrawString(vPageNo, GetFont(e, vPageNo, fntTitle, LeftBottomRect), Brushes.Black, LeftBottomRect, sFormat)
             End If
             '罫線と項目とセル描画
             For k As Integer = 0 To 1
@@ -975,12 +975,12 @@ ByVal cIndex As Integer) As Integer
             End If
             'ページ番号
             If intAfterTitleCellCount > 0 Then
-                Dim vLogo As String
-                vLogo = CurrentPage & " / " & MaximumPage
+                Dim vPageNo As String
+                vPageNo = CurrentPage & " / " & MaximumPage
                 sFormat = GetStringFormat(StringAlignment.Center)
                 Dim LeftBottomRect As New RectangleF(sngX1, sngY2 - sngCellHeight * intAfterTitleCellCount, e.MarginBounds.Width, sngCellHeight)
                 LeftBottomRect.Inflate(-CellInnerMargin, -CellInnerMargin)
-                e.Graphics.DrawString(vLogo, GetFont(e, vLogo, fntTitle, LeftBottomRect), Brushes.Black, LeftBottomRect, sFormat)
+                e.Graphics.DrawString(vPageNo, GetFont(e, vPageNo, fntTitle, LeftBottomRect), Brushes.Black, LeftBottomRect, sFormat)
             End If
             '項目とセル描画
             Dim intPageProgramId As Integer = 1

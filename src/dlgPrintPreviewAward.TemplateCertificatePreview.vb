@@ -187,22 +187,22 @@ Partial Public Class dlgPrintPreviewAward
             End If
         Next
 
-        Dim rikuthon As String = ""
-        Dim hun As String = ""
-        Dim byou As String = ""
+        Dim strMinutes As String = ""
+        Dim strSeconds As String = ""
+        Dim strFraction As String = ""
 
-        ' A record such as "1:05.32" splits into rikuthon "1", hun "05" and byou "32". A value
+        ' A record such as "1:05.32" splits into strMinutes "1", strSeconds "05" and strFraction "32". A value
         ' lacking ":" or a "." after it throws here, outside the Try.
         If _row.Cells("記録").FormattedValue <> "" Then
-            Dim mojiretu As String = _row.Cells("記録").FormattedValue.ToString
-            If Not mojiretu.Contains(":") Then
-                mojiretu = GetViewValue(mojiretu)
+            Dim strRecord As String = _row.Cells("記録").FormattedValue.ToString
+            If Not strRecord.Contains(":") Then
+                strRecord = GetViewValue(strRecord)
             End If
-            Dim arr() As String = mojiretu.Split(":")
-            rikuthon = arr(0)
+            Dim arr() As String = strRecord.Split(":")
+            strMinutes = arr(0)
             arr = arr(1).Split(".")
-            hun = arr(0)
-            byou = arr(1)
+            strSeconds = arr(0)
+            strFraction = arr(1)
         End If
 
 
@@ -239,11 +239,11 @@ Partial Public Class dlgPrintPreviewAward
                         ' keeps its zero and is not read as a time or number.
                         _cell.Value = "'" & _row.Cells("記録").FormattedValue
                     Case "分"
-                        _cell.Value = "'" & rikuthon
+                        _cell.Value = "'" & strMinutes
                     Case "秒"
-                        _cell.Value = "'" & hun
+                        _cell.Value = "'" & strSeconds
                     Case "小数"
-                        _cell.Value = "'" & byou
+                        _cell.Value = "'" & strFraction
                     Case "クラス"
                         _cell.Value = _row.Cells("クラス1").FormattedValue
                     Case "性別"

@@ -79,8 +79,8 @@ Partial Public Class frmMain
                     class_sign = "= " & table_op.Select("特別資格 = '" & rows(0)("特別資格").ToString() & "'")(0)("特別資格ID").ToString()
                 End If
                 ' Also accepts races with 性別ID 3. Ordering by レースID puts the lowest race first.
-                Dim teamid As Object = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3) AND クラスID " & class_sign & " ORDER BY レースID")
-                If teamid Is Nothing Then
+                Dim raceid As Object = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3) AND クラスID " & class_sign & " ORDER BY レースID")
+                If raceid Is Nothing Then
                     Dim query_err As String = "SELECT D.クラス基準ID, B.クラス基準, B.クラスカテゴリID, D.クラスID, C.クラス FROM ((クラスDB D LEFT JOIN クラスマスタ C ON C.クラスID = D.クラスID) "
                     query_err &= "LEFT JOIN クラス基準DB B ON B.クラス基準ID = D.クラス基準ID) WHERE D.クラスID IN (SELECT クラスID FROM 競技DB "
                     query_err &= "WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3)) ORDER BY D.クラス基準ID"
@@ -115,11 +115,11 @@ Partial Public Class frmMain
 
                     ' Unlike the first lookup, this one matches 性別ID exactly and does not also
                     ' accept 3.
-                    teamid = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID = " & rows(0)("性別ID").ToString() & " AND クラスID = " & class_err & " ORDER BY レースID")
+                    raceid = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID = " & rows(0)("性別ID").ToString() & " AND クラスID = " & class_err & " ORDER BY レースID")
                 End If
                 query2 = "INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー) VALUES (" & rows(0)("選手ID").ToString() & ", "
                 ' The event column's header Tag carries the distance stored with the record.
-                query2 &= teamid.ToString() & ", " & dgvOrderIndividual.Columns(table.Columns(j).ColumnName).HeaderCell.Tag.ToString() & ", " & rows(0)(j).ToString() & ")"
+                query2 &= raceid.ToString() & ", " & dgvOrderIndividual.Columns(table.Columns(j).ColumnName).HeaderCell.Tag.ToString() & ", " & rows(0)(j).ToString() & ")"
                 records.Add(query2)
             Next
             UpdateDatabase(records)
@@ -176,8 +176,8 @@ Partial Public Class frmMain
                     query2 = "DELETE R.* FROM 記録DB R LEFT JOIN 競技DB E ON E.競技ID = R.競技ID WHERE 選手ID = " & rows(0)("選手ID").ToString() & " AND 種目ID = " & table.Columns(j).ColumnName
                     records.Add(query2)
                 ElseIf rows(0)(j, DataRowVersion.Original) Is DBNull.Value Then
-                    Dim teamid As Object = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3) AND クラスID " & class_sign & " ORDER BY レースID")
-                    If teamid Is Nothing Then
+                    Dim raceid As Object = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3) AND クラスID " & class_sign & " ORDER BY レースID")
+                    If raceid Is Nothing Then
                         Dim query_err As String = "SELECT D.クラス基準ID, B.クラス基準, B.クラスカテゴリID, D.クラスID, C.クラス FROM ((クラスDB D LEFT JOIN クラスマスタ C ON C.クラスID = D.クラスID) "
                         query_err &= "LEFT JOIN クラス基準DB B ON B.クラス基準ID = D.クラス基準ID) WHERE D.クラスID IN (SELECT クラスID FROM 競技DB "
                         query_err &= "WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3)) ORDER BY D.クラス基準ID"
@@ -202,17 +202,17 @@ Partial Public Class frmMain
                             class_err = CStr(table_err.Rows(table_err.Rows.Count - 1)("クラスID"))
                         End If
 
-                        teamid = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID = " & rows(0)("性別ID").ToString() & " AND クラスID = " & class_err & " ORDER BY レースID")
+                        raceid = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID = " & rows(0)("性別ID").ToString() & " AND クラスID = " & class_err & " ORDER BY レースID")
                     End If
                     query2 = "INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー) VALUES (" & rows(0)("選手ID").ToString() & ", "
-                    query2 &= teamid.ToString() & ", " & dgvOrderIndividual.Columns(table.Columns(j).ColumnName).HeaderCell.Tag.ToString() & ", " & rows(0)(j).ToString() & ")"
+                    query2 &= raceid.ToString() & ", " & dgvOrderIndividual.Columns(table.Columns(j).ColumnName).HeaderCell.Tag.ToString() & ", " & rows(0)(j).ToString() & ")"
                     records.Add(query2)
                 Else
                     ' Both versions hold a time. The existing record is updated, and its 競技ID is
                     ' resolved again because sex, class or qualification may have changed.
                     Dim recordid As String = CStr(GetValuefromSQL("SELECT 記録ID FROM 記録DB R LEFT JOIN 競技DB E ON R.競技ID = E.競技ID WHERE 選手ID = " & rows(0)("選手ID").ToString() & " AND 種目ID = " & table.Columns(j).ColumnName))
-                    Dim teamid As Object = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3) AND クラスID " & class_sign & " ORDER BY レースID")
-                    If teamid Is Nothing Then
+                    Dim raceid As Object = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3) AND クラスID " & class_sign & " ORDER BY レースID")
+                    If raceid Is Nothing Then
                         Dim query_err As String = "SELECT D.クラス基準ID, B.クラス基準, B.クラスカテゴリID, D.クラスID, C.クラス FROM ((クラスDB D LEFT JOIN クラスマスタ C ON C.クラスID = D.クラスID) "
                         query_err &= "LEFT JOIN クラス基準DB B ON B.クラス基準ID = D.クラス基準ID) WHERE D.クラスID IN (SELECT クラスID FROM 競技DB "
                         query_err &= "WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID IN (" & rows(0)("性別ID").ToString() & ", 3)) ORDER BY D.クラス基準ID"
@@ -237,11 +237,11 @@ Partial Public Class frmMain
                             class_err = CStr(table_err.Rows(table_err.Rows.Count - 1)("クラスID"))
                         End If
 
-                        teamid = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID = " & rows(0)("性別ID").ToString() & " AND クラスID = " & class_err & " ORDER BY レースID")
+                        raceid = GetValuefromSQL("SELECT 競技ID FROM 競技DB WHERE 種目ID = " & table.Columns(j).ColumnName & " AND 性別ID = " & rows(0)("性別ID").ToString() & " AND クラスID = " & class_err & " ORDER BY レースID")
                     End If
 
                     query2 = "UPDATE 記録DB SET エントリー = " & rows(0)(j).ToString() & ", 競技ID = "
-                    query2 &= teamid & " WHERE 記録ID = " & recordid
+                    query2 &= raceid & " WHERE 記録ID = " & recordid
                     records.Add(query2)
                 End If
             Next

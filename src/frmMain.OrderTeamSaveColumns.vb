@@ -17,11 +17,11 @@ Partial Public Class frmMain
 
         Dim tblDataSource As DataTable = CType(CType(dgvOrderTeam.DataSource, BindingSource).DataSource, DataTable)
 
-        Dim ProductRows As DataRow() = tblDataSource.Select("記録ID = " & dgvOrderTeam.CurrentRow.Cells("記録ID").Value)
+        Dim TeamRows As DataRow() = tblDataSource.Select("記録ID = " & dgvOrderTeam.CurrentRow.Cells("記録ID").Value)
 
-        If ProductRows.Length = 0 Then Return
+        If TeamRows.Length = 0 Then Return
         ' A row that was only visited, not edited, causes no database write.
-        If ProductRows(0).RowState = DataRowState.Unchanged Then Return
+        If TeamRows(0).RowState = DataRowState.Unchanged Then Return
 
         ' Swimmer slot columns are the ones named by a number plus "ID". Any slot above the team's
         ' 人数 is cleared before saving, so with 人数 = 4 a value left in "5ID" is dropped and no
@@ -31,43 +31,43 @@ Partial Public Class frmMain
                 Continue For
             End If
 
-            If ProductRows(0)("人数") >= Integer.Parse(cl.ColumnName.Replace("ID", "")) Then
+            If TeamRows(0)("人数") >= Integer.Parse(cl.ColumnName.Replace("ID", "")) Then
                 Continue For
             End If
 
-            If ProductRows(0)(cl.ColumnName) Is DBNull.Value Then
+            If TeamRows(0)(cl.ColumnName) Is DBNull.Value Then
                 Continue For
             End If
 
-            ProductRows(0)(cl.ColumnName) = DBNull.Value
+            TeamRows(0)(cl.ColumnName) = DBNull.Value
         Next
 
-        Dim w_id As Integer
+        Dim intDistance As Integer
 
         ' An integer 記録ID is required above, because it is joined straight into the Select
         ' expression.
-        If ProductRows(0).RowState = DataRowState.Added Then
-            w_id = CInt(GetValuefromSQL("SELECT 距離 FROM ((競技DB E LEFT JOIN 種目マスタ S ON E.種目ID = S.種目ID) LEFT JOIN 距離マスタ D ON S.距離ID = D.距離ID) WHERE 競技ID = " & ProductRows(0)("競技ID")))
+        If TeamRows(0).RowState = DataRowState.Added Then
+            intDistance = CInt(GetValuefromSQL("SELECT 距離 FROM ((競技DB E LEFT JOIN 種目マスタ S ON E.種目ID = S.種目ID) LEFT JOIN 距離マスタ D ON S.距離ID = D.距離ID) WHERE 競技ID = " & TeamRows(0)("競技ID")))
 
             ' "NULL" goes into the SQL unquoted. Text values are quoted, with apostrophes doubled.
             Dim bikou As String = "NULL"
-            If Not ProductRows(0)("備考") Is DBNull.Value Then
-                bikou = "'" & ProductRows(0)("備考").ToString().Replace("'", "''") & "'"
+            If Not TeamRows(0)("備考") Is DBNull.Value Then
+                bikou = "'" & TeamRows(0)("備考").ToString().Replace("'", "''") & "'"
             End If
 
             ' A relay record keeps the club's 所属ID in the 選手ID column of 記録DB.
-            Dim q As String = "INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー, 特別資格, 備考) VALUES (" & ProductRows(0)("所属ID").ToString() & ", "
+            Dim q As String = "INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー, 特別資格, 備考) VALUES (" & TeamRows(0)("所属ID").ToString() & ", "
 
             ' Both an empty 特別資格 and a DBNull one are written as NULL.
-            q &= ProductRows(0)("競技ID").ToString & ", " & w_id & ", " & ProductRows(0)("エントリー").ToString & ", " & IIf(ProductRows(0)("特別資格").ToString() = "", "NULL", "'" & ProductRows(0)("特別資格").ToString().Replace("'", "''") & "'") & ", " & bikou & ")"
+            q &= TeamRows(0)("競技ID").ToString & ", " & intDistance & ", " & TeamRows(0)("エントリー").ToString & ", " & IIf(TeamRows(0)("特別資格").ToString() = "", "NULL", "'" & TeamRows(0)("特別資格").ToString().Replace("'", "''") & "'") & ", " & bikou & ")"
 
             ' The record is inserted on its own first, because the order rows below need its new
             ' 記録ID. The table row takes that ID in place of the one it had.
-            ProductRows(0)("記録ID") = InsertAndGetIdentity(q)
+            TeamRows(0)("記録ID") = InsertAndGetIdentity(q)
 
             ' Copies the text shown in the grid's 競技 cell into the row. The delete handlers pass
             ' this same FormattedValue as the event name.
-            ProductRows(0)("競技") = dgvOrderTeam.CurrentRow.Cells("競技").FormattedValue.ToString
+            TeamRows(0)("競技") = dgvOrderTeam.CurrentRow.Cells("競技").FormattedValue.ToString
 
             Dim sql As New List(Of String)
             For j As Integer = 0 To tblDataSource.Columns.Count - 1
@@ -75,51 +75,51 @@ Partial Public Class frmMain
                     Continue For
                 End If
 
-                If ProductRows(0)(j) Is DBNull.Value Then
+                If TeamRows(0)(j) Is DBNull.Value Then
                     Continue For
                 End If
 
-                q = "INSERT INTO 団体オーダーDB (記録ID, 順序, 選手ID) VALUES (" & ProductRows(0)("記録ID").ToString & ", "
-                q &= tblDataSource.Columns(j).ColumnName.Replace("ID", "") & ", " & ProductRows(0)(j).ToString & ")"
+                q = "INSERT INTO 団体オーダーDB (記録ID, 順序, 選手ID) VALUES (" & TeamRows(0)("記録ID").ToString & ", "
+                q &= tblDataSource.Columns(j).ColumnName.Replace("ID", "") & ", " & TeamRows(0)(j).ToString & ")"
 
                 sql.Add(q)
             Next
 
             UpdateDatabase(sql)
 
-        ElseIf ProductRows(0).RowState = DataRowState.Modified Then
+        ElseIf TeamRows(0).RowState = DataRowState.Modified Then
             Dim sql As New List(Of String)
 
-            Dim kyori As Single = CSng(GetValuefromSQL("SELECT 距離 FROM ((競技DB E LEFT JOIN 種目マスタ S ON E.種目ID = S.種目ID) LEFT JOIN 距離マスタ D ON S.距離ID = D.距離ID) WHERE 競技ID = " & ProductRows(0)("競技ID")))
+            Dim kyori As Single = CSng(GetValuefromSQL("SELECT 距離 FROM ((競技DB E LEFT JOIN 種目マスタ S ON E.種目ID = S.種目ID) LEFT JOIN 距離マスタ D ON S.距離ID = D.距離ID) WHERE 競技ID = " & TeamRows(0)("競技ID")))
 
             Dim bikou As String = "NULL"
-            If Not ProductRows(0)("備考") Is DBNull.Value Then
-                bikou = "'" & ProductRows(0)("備考").ToString().Replace("'", "''") & "'"
+            If Not TeamRows(0)("備考") Is DBNull.Value Then
+                bikou = "'" & TeamRows(0)("備考").ToString().Replace("'", "''") & "'"
             End If
 
-            Dim q As String = "UPDATE 記録DB SET 選手ID = " & ProductRows(0)("所属ID").ToString() & ", 競技ID = " & ProductRows(0)("競技ID").ToString()
-            q &= ", 距離 = " & kyori & ", エントリー = " & ProductRows(0)("エントリー").ToString & ", 特別資格 = " & IIf(ProductRows(0)("特別資格").ToString() = "", "NULL", "'" & ProductRows(0)("特別資格").ToString().Replace("'", "''") & "'") & ", 備考 = " & bikou
-            q &= " WHERE 記録ID = " & ProductRows(0)("記録ID").ToString
+            Dim q As String = "UPDATE 記録DB SET 選手ID = " & TeamRows(0)("所属ID").ToString() & ", 競技ID = " & TeamRows(0)("競技ID").ToString()
+            q &= ", 距離 = " & kyori & ", エントリー = " & TeamRows(0)("エントリー").ToString & ", 特別資格 = " & IIf(TeamRows(0)("特別資格").ToString() = "", "NULL", "'" & TeamRows(0)("特別資格").ToString().Replace("'", "''") & "'") & ", 備考 = " & bikou
+            q &= " WHERE 記録ID = " & TeamRows(0)("記録ID").ToString
             sql.Add(q)
 
-            ProductRows(0)("競技") = CStr(dgvOrderTeam.CurrentRow.Cells("競技").FormattedValue.ToString)
+            TeamRows(0)("競技") = CStr(dgvOrderTeam.CurrentRow.Cells("競技").FormattedValue.ToString)
 
             ' Order rows are replaced as a whole. The old rows for this record are deleted and the
             ' non-empty slots are inserted again, so a cleared or moved slot leaves no stale row.
             ' The DELETE is added to the list before the INSERTs.
-            sql.Add("DELETE FROM 団体オーダーDB WHERE 記録ID = " & ProductRows(0)("記録ID").ToString)
+            sql.Add("DELETE FROM 団体オーダーDB WHERE 記録ID = " & TeamRows(0)("記録ID").ToString)
 
             For j As Integer = 0 To tblDataSource.Columns.Count - 1
                 If Not IsInteger(tblDataSource.Columns(j).ColumnName.Replace("ID", "")) Then
                     Continue For
                 End If
 
-                If ProductRows(0)(j) Is DBNull.Value Then
+                If TeamRows(0)(j) Is DBNull.Value Then
                     Continue For
                 End If
 
-                q = "INSERT INTO 団体オーダーDB (記録ID, 順序, 選手ID) VALUES (" & ProductRows(0)("記録ID").ToString & ", "
-                q &= tblDataSource.Columns(j).ColumnName.Replace("ID", "") & ", " & ProductRows(0)(j).ToString & ")"
+                q = "INSERT INTO 団体オーダーDB (記録ID, 順序, 選手ID) VALUES (" & TeamRows(0)("記録ID").ToString & ", "
+                q &= tblDataSource.Columns(j).ColumnName.Replace("ID", "") & ", " & TeamRows(0)(j).ToString & ")"
 
                 sql.Add(q)
             Next
@@ -131,7 +131,7 @@ Partial Public Class frmMain
         ' Marks the row saved, so the next validation of this row stops at the Unchanged check. If
         ' any write above throws, this line is not reached and the row keeps its Added or Modified
         ' state.
-        ProductRows(0).AcceptChanges()
+        TeamRows(0).AcceptChanges()
 
         ResetView1()
 

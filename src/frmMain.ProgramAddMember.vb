@@ -90,7 +90,7 @@ Partial Public Class frmMain
                     UpdateDatabase(updateStr)
                 Else
                     Dim member As String = f.cmbMember.SelectedValue.ToString
-                    Dim sMember As String = GetValuefromSQL("SELECT 距離 FROM 種目マスタ S LEFT JOIN 距離マスタ D ON D.距離ID = S.距離ID WHERE 種目ID = " & f.cmbStyle.SelectedValue.ToString)
+                    Dim strDistance As String = GetValuefromSQL("SELECT 距離 FROM 種目マスタ S LEFT JOIN 距離マスタ D ON D.距離ID = S.距離ID WHERE 種目ID = " & f.cmbStyle.SelectedValue.ToString)
 
                     'この選手のクラスを取り出す
                     Dim dr1 As DataRow() = DirectCast(DirectCast(f.cmbMember.DataSource, BindingSource).DataSource, DataTable).Select("選手ID = " & member)
@@ -108,7 +108,7 @@ Partial Public Class frmMain
                     ' leaves only one.
                     UpdateDatabase("DELETE FROM 記録DB WHERE 選手ID = " & member & " AND 競技ID = " & competitionID) '前のデータを削除
 
-                    Dim strInsert As String = "INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー, 記録, プログラムNO, 組, レーン) VALUES (" & member & ", " & competitionID & ", " & sMember & ", "
+                    Dim strInsert As String = "INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー, 記録, プログラムNO, 組, レーン) VALUES (" & member & ", " & competitionID & ", " & strDistance & ", "
                     strInsert &= entry & ", NULL, " & dr("プログラムNO") & ", " & dr("組") & ", " & dr("レーン") & ")"
                     dr("記録ID") = InsertAndGetIdentity(strInsert)
                     ' A new record is its own parent.

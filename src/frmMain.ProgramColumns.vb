@@ -216,36 +216,36 @@ Partial Public Class frmMain
 
     ''' 表示メニューの項目を作成する関数（プログラム設定-競技）
     Private Sub SetmiViewProgram()
-        Dim tsmiItem As CheckBox
+        Dim chkItem As CheckBox
         ' The outer loop walks display positions so the checkboxes appear in on-screen column
         ' order, not collection order.
         For i As Integer = 0 To dgvProgramRace.Columns.Count - 1
             For Each colGrid As DataGridViewColumn In dgvProgramRace.Columns
                 If i = colGrid.DisplayIndex Then
                     If Not colGrid.Tag Then Continue For
-                    tsmiItem = New CheckBox
-                    tsmiItem.Text = colGrid.HeaderText
+                    chkItem = New CheckBox
+                    chkItem.Text = colGrid.HeaderText
                     ' The handler uses "grid name,column name" to find the column it toggles.
-                    tsmiItem.Tag = dgvProgramRace.Name & "," & colGrid.Name
-                    tsmiItem.Checked = colGrid.Visible
-                    tsmiItem.Dock = DockStyle.Left
-                    tsmiItem.AutoSize = True
-                    tsmiItem.AutoEllipsis = True
-                    AddHandler tsmiItem.CheckedChanged, AddressOf chkView_CheckedChanged
-                    tlpMenuView.Controls.Add(tsmiItem)
+                    chkItem.Tag = dgvProgramRace.Name & "," & colGrid.Name
+                    chkItem.Checked = colGrid.Visible
+                    chkItem.Dock = DockStyle.Left
+                    chkItem.AutoSize = True
+                    chkItem.AutoEllipsis = True
+                    AddHandler chkItem.CheckedChanged, AddressOf chkView_CheckedChanged
+                    tlpMenuView.Controls.Add(chkItem)
                 End If
             Next
         Next
-        tsmiItem = New CheckBox
-        tsmiItem.Text = "すべて表示"
+        chkItem = New CheckBox
+        chkItem.Text = "すべて表示"
         ' The show-all box is wired to Click rather than CheckedChanged, so it acts only when the
         ' user clicks it.
-        tsmiItem.Tag = True
-        tsmiItem.Dock = DockStyle.Left
-        tsmiItem.AutoSize = True
-        tsmiItem.AutoEllipsis = True
-        AddHandler tsmiItem.Click, AddressOf chkViewAll_Click
-        tlpMenuView.Controls.Add(tsmiItem)
+        chkItem.Tag = True
+        chkItem.Dock = DockStyle.Left
+        chkItem.AutoSize = True
+        chkItem.AutoEllipsis = True
+        AddHandler chkItem.Click, AddressOf chkViewAll_Click
+        tlpMenuView.Controls.Add(chkItem)
     End Sub
 
     ''' DataGridView行の背景色を白/水色に設定する関数

@@ -75,12 +75,12 @@ Partial Public Class frmMain
                     ' With -1 the row is still moved, but its event, record data and 競技ID stay as
                     ' they are.
                     If dlg.cmbStyle.SelectedValue <> -1 Then
-                        Dim strFeeStyleID As String = ""
+                        Dim strClearOriginalID As String = ""
 
                         ' When the stroke changes, 元競技ID is cleared in the same UPDATE that sets
                         ' the new 競技ID.
                         If rowFrom.Cells("実泳種目ID").Value <> StyleID Then
-                            strFeeStyleID = ", 元競技ID = NULL"
+                            strClearOriginalID = ", 元競技ID = NULL"
                         End If
 
                         '実泳種目の更新
@@ -157,16 +157,16 @@ Partial Public Class frmMain
                         ' clears.
                         rowFrom.Cells("プログラムNO2").Value = rowTo.Cells("プログラムNO").Value
 
-                        Dim RecordLevel As Object
+                        Dim MeetRecord As Object
 
                         Dim strSQL As String = "SELECT 記録 FROM 大会記録DB WHERE 種目ID = " & StyleID & " AND 性別ID = " & rowFrom.Cells("性別ID").Value _
                              & " AND クラスID " & mode
 
                         '大会記録がある場合は変更する
-                        RecordLevel = GetValuefromSQL(strSQL)
+                        MeetRecord = GetValuefromSQL(strSQL)
                         ' A missing meet record becomes DBNull. CheckProgramError then treats any
                         ' time as a new meet record.
-                        rowFrom.Cells("大会記録").Value = (IIf(RecordLevel Is Nothing, DBNull.Value, RecordLevel))
+                        rowFrom.Cells("大会記録").Value = (IIf(MeetRecord Is Nothing, DBNull.Value, MeetRecord))
 
                         '参加標準記録があれば変更する。
                         rowFrom.Cells("資格級").Value = DBNull.Value
@@ -179,7 +179,7 @@ Partial Public Class frmMain
 
                         UpdateDatabase("UPDATE 記録DB SET 競技ID = " & rowFrom.Cells("競技ID").Value _
                                                & ", 距離 = " & Distance _
-                                               & strFeeStyleID _
+                                               & strClearOriginalID _
                                                & " WHERE 記録ID = " & rowFrom.Cells("記録ID").Value)
                         ResetView0()
                         ResetView10()

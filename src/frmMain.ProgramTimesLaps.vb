@@ -23,7 +23,7 @@ Partial Public Class frmMain
         If dgvProgramRace.CurrentRow.Cells("記録ID").Value Is Nothing OrElse dgvProgramRace.CurrentRow.Cells("記録ID").Value Is DBNull.Value Then Exit Sub 'VBの意味ないnull判定（DB側はNullで判定）
         Dim dt As DataTable = CType(dgvProgramRace.DataSource, BindingSource).DataSource
         Dim dr() As DataRow = dt.Select("記録ID = " & dgvProgramRace.CurrentRow.Cells("記録ID").Value) '主キー
-        Dim ErrorLog As New List(Of String)
+        Dim queries As New List(Of String)
 
         ' Only Modified rows go on to the database. Unchanged rows have no edit, and Added or
         ' Deleted rows are skipped here.
@@ -50,7 +50,7 @@ Partial Public Class frmMain
                 contentRemarks = "'" & dr(0)("備考").ToString.Replace("'", "''") & "'"
             End If
             ' 親記録ID is set to the row's own 記録ID.
-            ErrorLog.Add("UPDATE 記録DB SET 記録 = NULL, 資格級 = NULL, 違反 = " & contentViolation & ", 備考 = " & contentRemarks & ", 親記録ID = " & dr(0)("記録ID") & " WHERE 記録ID = " & dr(0)("記録ID"))
+            queries.Add("UPDATE 記録DB SET 記録 = NULL, 資格級 = NULL, 違反 = " & contentViolation & ", 備考 = " & contentRemarks & ", 親記録ID = " & dr(0)("記録ID") & " WHERE 記録ID = " & dr(0)("記録ID"))
         Else
             '1-.資格級をセット。
             dr(0)("資格級") = 0
@@ -78,10 +78,10 @@ Partial Public Class frmMain
             End If
             Dim contentQuery As String = "UPDATE 記録DB SET 記録 = " & dr(0)("記録").ToString & ", 資格級 = " & contentLevel & ", 違反 = " & contentViolation & ", 備考 = " & contentRemarks &
                                          ", 親記録ID = " & dr(0)("記録ID") & " WHERE 記録ID = " & dr(0)("記録ID")
-            ErrorLog.Add(contentQuery)
+            queries.Add(contentQuery)
         End If
 
-        UpdateDatabase(ErrorLog)
+        UpdateDatabase(queries)
 
         '値の変更当該行のView更新
         ResetView0()
@@ -432,16 +432,16 @@ Partial Public Class frmMain
         '0-Team-1.対応される記録IDのデータをテーブル：団体オーダー項 から削除する。
         'ただし選手:IDが入力されていれば（未入力でないと）それらを更新する。
 
-        Dim ErrorLog As New List(Of String)
+        Dim queries As New List(Of String)
 
         ' The slot is deleted and then reinserted, so it holds at most one swimmer. With 氏名 at -1,
         ' the slot stays empty.
-        ErrorLog.Add("DELETE FROM 団体オーダーDB WHERE 記録ID = " & dr(0)("記録ID") & " AND 順序 = " & dr(0)("順序"))
+        queries.Add("DELETE FROM 団体オーダーDB WHERE 記録ID = " & dr(0)("記録ID") & " AND 順序 = " & dr(0)("順序"))
         If dgvProgramTeam.CurrentRow.Cells("氏名").Value <> -1 Then
-            ErrorLog.Add("INSERT INTO 団体オーダーDB (記録ID, 順序, 選手ID) VALUES (" & dr(0)("記録ID") & ", " & dr(0)("順序") & ", " & dr(0)("選手ID") & ")")
+            queries.Add("INSERT INTO 団体オーダーDB (記録ID, 順序, 選手ID) VALUES (" & dr(0)("記録ID") & ", " & dr(0)("順序") & ", " & dr(0)("選手ID") & ")")
         End If
 
-        UpdateDatabase(ErrorLog)
+        UpdateDatabase(queries)
 
         ' The swimmer's details come from the 氏名 combo column's own table, so the grid matches the
         ' chosen swimmer without a new query.

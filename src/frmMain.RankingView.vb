@@ -51,11 +51,11 @@ Partial Public Class frmMain
     Private Sub dgvRankingEvent_CurrentCellChanged(sender As Object, e As EventArgs) Handles dgvRankingEvent.CurrentCellChanged
 
         If dgvRankingEvent.DataSource Is Nothing Or dgvRankingEvent.CurrentRow Is Nothing Then Return
-        Dim BindingSourceForJoinTable15 = DirectCast(Me.dgvRankingView.DataSource, BindingSource)
+        Dim bsRankingView = DirectCast(Me.dgvRankingView.DataSource, BindingSource)
         ' The values go into the filter without quotes, so プログラムNO, 種目ID and レースID must hold
         ' numbers. The cast works only because pnlView2_VisibleChanged binds this grid through a
         ' BindingSource.
-        BindingSourceForJoinTable15.Filter = "プログラムNO = " & dgvRankingEvent.CurrentRow.Cells("プログラムNO").Value & " AND 種目ID = " & dgvRankingEvent.CurrentRow.Cells("種目ID").Value & " AND レースID = " & dgvRankingEvent.CurrentRow.Cells("レースID").Value
+        bsRankingView.Filter = "プログラムNO = " & dgvRankingEvent.CurrentRow.Cells("プログラムNO").Value & " AND 種目ID = " & dgvRankingEvent.CurrentRow.Cells("種目ID").Value & " AND レースID = " & dgvRankingEvent.CurrentRow.Cells("レースID").Value
 
         ' Only the rows left after the filter are checked, so only the selected event's rows are
         ' checked.
