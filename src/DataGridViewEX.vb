@@ -35,7 +35,7 @@ Public Class DataGridViewEX
         ElseIf (keyData And Keys.KeyCode) = Keys.Enter Then
 
             If Me.Name = "dgvProgramRace" AndAlso Columns(CurrentCell.ColumnIndex).Name = "記録" Then
-                Dim strEntryTime As String = Convert.ToString(GetDatabaseValue(CurrentCell.EditedFormattedValue, Columns(CurrentCell.ColumnIndex).Name, True))
+                Dim strEntryTime As String = GetDatabaseValue(CurrentCell.EditedFormattedValue, Columns(CurrentCell.ColumnIndex).Name, True)
                 Dim strErrorText As String = CheckError(Columns(CurrentCell.ColumnIndex).Name, strEntryTime, True)
                 ' The cursor also moves when the entered text is one of DONOT_LIST_KEY, even if
                 ' the record check reports an error.

@@ -675,7 +675,7 @@ Public Class dlgImport
             Me.Invoke(UpdatepbInfoThread, strMsg)
         Next
 
-        If CBool(UpdateDatabase(alstrSQL)) = True Then
+        If UpdateDatabase(alstrSQL) Then
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(xTable.Rows.Count.ToString & " 件のエントリーをインポートしました。", "完了")))
         Else
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("エントリーのインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
@@ -801,7 +801,7 @@ Public Class dlgImport
             Me.Invoke(UpdatepbInfoThread, strMsg)
         Next
 
-        If CBool(UpdateDatabase(alstrSQL)) = True Then
+        If UpdateDatabase(alstrSQL) Then
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(xTable.Rows.Count.ToString & " 件のエントリーをインポートしました。", "完了")))
         Else
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("エントリーのインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
@@ -990,7 +990,7 @@ Public Class dlgImport
             Me.Invoke(UpdatepbInfoThread, strMsg)
         Next
 
-        If CBool(UpdateDatabase(alstrSQL)) = True Then
+        If UpdateDatabase(alstrSQL) Then
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(xTable.Rows.Count.ToString & " 件の標準記録をインポートしました。", "完了")))
         Else
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("標準記録のインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
@@ -1153,7 +1153,7 @@ Public Class dlgImport
             Me.Invoke(UpdatepbInfoThread, strMsg)
         Next
 
-        If CBool(UpdateDatabase(alstrSQL)) = True Then
+        If UpdateDatabase(alstrSQL) Then
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(xTable.Rows.Count.ToString & " 件の大会記録をインポートしました。", "完了")))
         Else
             Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("大会記録のインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))

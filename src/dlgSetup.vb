@@ -274,7 +274,7 @@ Public Class dlgSetup
         Dim strNewValue As String
         Dim Message As String
 
-        strNewValue = Convert.ToString(GetDatabaseValue(e.FormattedValue, dgvEvent.Columns(dgvEvent.CurrentCell.ColumnIndex).Name, False))
+        strNewValue = GetDatabaseValue(e.FormattedValue, dgvEvent.Columns(dgvEvent.CurrentCell.ColumnIndex).Name, False)
         Message = CheckError(dgvEvent.Columns(dgvEvent.CurrentCell.ColumnIndex).Name, strNewValue, False)
         If Message <> "" Then
             MessageBox.Show(Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

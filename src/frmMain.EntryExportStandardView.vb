@@ -243,7 +243,7 @@ Partial Public Class frmMain
 
         ' The format string "#,#0,00.00" marks record columns; the text is converted to its stored
         ' form before CheckError sees it.
-        Dim strNewValue As String = Convert.ToString(GetDatabaseValue(e.FormattedValue, dgv.Columns(e.ColumnIndex).Name, (dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")))
+        Dim strNewValue As String = GetDatabaseValue(e.FormattedValue, dgv.Columns(e.ColumnIndex).Name, (dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00"))
 
         Dim strCheckMessage As String = CheckError(dgv.Columns(e.ColumnIndex).Name, strNewValue, (dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00"))
         If strCheckMessage <> "" Then

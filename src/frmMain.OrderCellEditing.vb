@@ -45,7 +45,7 @@ Partial Public Class frmMain
         Dim dgv = CType(sender, DataGridView)
         ' The "#,#0,00.00" format marks a time column. The flag comes from the current cell's
         ' column and goes to GetDatabaseValue and CheckError alike.
-        Dim value = Convert.ToString(GetDatabaseValue(e.FormattedValue, dgv.Columns(e.ColumnIndex).Name, dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00"))
+        Dim value = GetDatabaseValue(e.FormattedValue, dgv.Columns(e.ColumnIndex).Name, dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")
         Dim errMessage As String
 
         errMessage = CheckError(dgv.Columns(e.ColumnIndex).Name, value, dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")
@@ -211,7 +211,7 @@ Partial Public Class frmMain
             Exit Sub
         End If
 
-        Dim value = Convert.ToString(GetDatabaseValue(e.FormattedValue, "所属", False))
+        Dim value = GetDatabaseValue(e.FormattedValue, "所属", False)
         Dim errMessage As String
         errMessage = CheckError("所属", value, False)
         If errMessage <> "" Then

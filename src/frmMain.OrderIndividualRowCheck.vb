@@ -100,7 +100,7 @@ Partial Public Class frmMain
                 If class_num > dgvOrderIndividual.Rows(e.RowIndex).Cells("年齢").Value Then
                     str_Class = CStr(dt1.Rows(0)("クラス"))
                 Else
-                    str_Class = CStr(dt1.Rows(CType(dt1.Rows.Count, Integer) - 1)("クラス"))
+                    str_Class = CStr(dt1.Rows(dt1.Rows.Count - 1)("クラス"))
                 End If
                 If MessageBox.Show(c.HeaderText & " はクラス対象外です。" & vbCrLf _
                  & str_Class & " クラスとして特別資格を与え、出場することを許可しますか？" & vbCrLf & "（ESCキーでキャンセル）", "エントリー", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Cancel Then

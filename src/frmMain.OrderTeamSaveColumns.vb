@@ -102,7 +102,7 @@ Partial Public Class frmMain
             q &= " WHERE 記録ID = " & TeamRows(0)("記録ID").ToString
             sql.Add(q)
 
-            TeamRows(0)("競技") = CStr(dgvOrderTeam.CurrentRow.Cells("競技").FormattedValue.ToString)
+            TeamRows(0)("競技") = dgvOrderTeam.CurrentRow.Cells("競技").FormattedValue.ToString
 
             ' Order rows are replaced as a whole. The old rows for this record are deleted and the
             ' non-empty slots are inserted again, so a cleared or moved slot leaves no stale row.

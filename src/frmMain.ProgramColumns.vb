@@ -304,7 +304,7 @@ Partial Public Class frmMain
             ' outside a row goes to the last row.
             If ColumnHeadersHeight > ptClientPosition.Y Then
                 '   移動先行＝最上行のインデックス
-                indexRowTo = CInt(grid.FirstDisplayedCell.RowIndex)
+                indexRowTo = grid.FirstDisplayedCell.RowIndex
             Else
                 indexRowTo = grid.Rows.Count - 1
             End If

@@ -234,7 +234,7 @@ Partial Public Class frmMain
                 ' lane still exists in 記録DB.
                 If dr.Length = 0 Then
                     '移動元が選手１人のみの場合
-                    Dim Identity = InsertAndGetIdentity("INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー, 記録, プログラムNO, 組, レーン) VALUES (" _
+                    InsertAndGetIdentity("INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー, 記録, プログラムNO, 組, レーン) VALUES (" _
                                                     & -100 & ", " & -100 & ", 0, NULL, NULL, " _
                                                     & dgvProgramRace.Rows(CellFrom.RowIndex).Cells("プログラムNO").Value & ", " _
                                                     & dgvProgramRace.Rows(CellFrom.RowIndex).Cells("組").Value & ", " _
@@ -244,7 +244,7 @@ Partial Public Class frmMain
                 Dim dtProgramSet As DataTable = CType(dgvProgramSet.DataSource, BindingSource).DataSource
 
                 ' The source heat loses one entrant.
-                CType(dtProgramSet.Select("プログラムNO = " & dt.Rows(CellFrom.RowIndex)("プログラムNO") & " AND 組 = " & dt.Rows(CellFrom.RowIndex)("組"))(0), DataRow)("出場") -= 1
+                dtProgramSet.Select("プログラムNO = " & dt.Rows(CellFrom.RowIndex)("プログラムNO") & " AND 組 = " & dt.Rows(CellFrom.RowIndex)("組"))(0)("出場") -= 1
 
                 dr = dtProgramSet.Select("プログラムNO = " & dt.Rows(CellTo.RowIndex)("プログラムNO") & " AND 組 = " & dt.Rows(CellTo.RowIndex)("組"))
                 ' A heat not yet in the set table is added as (program, heat 1, 0 entrants), and
@@ -255,7 +255,7 @@ Partial Public Class frmMain
                           .Select("プログラムNO = " & dt.Rows(CellTo.RowIndex)("プログラムNO"))(0)("組数") = 1
                     dr = dtProgramSet.Select("プログラムNO = " & dt.Rows(CellTo.RowIndex)("プログラムNO") & " AND 組 = " & dt.Rows(CellTo.RowIndex)("組"))
                 End If
-                CType(dr(0), DataRow)("出場") += 1
+                dr(0)("出場") += 1
 
                 ' The database has already been written directly, so both rows are marked
                 ' unchanged.

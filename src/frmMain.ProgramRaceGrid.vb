@@ -213,7 +213,7 @@ Partial Public Class frmMain
         ' to show.
         If dgvProgramRace.Rows(e.RowIndex).Cells("記録ID").Value Is DBNull.Value OrElse dgvProgramRace.Rows(e.RowIndex).Cells("記録ID").Value < 0 Then Exit Sub
 
-        Call SetdgvProgramLap(CInt(e.RowIndex))
+        Call SetdgvProgramLap(e.RowIndex)
 
         '選手一覧の更新
         scProgramView4.Panel2Collapsed = Not IIf(dgvProgramRace.Rows(e.RowIndex).Cells("団体").Value Is DBNull.Value, False, dgvProgramRace.Rows(e.RowIndex).Cells("団体").Value)
@@ -226,7 +226,7 @@ Partial Public Class frmMain
                 .Filter = "所属ID = -1 OR 所属ID = " & dgvProgramRace.Rows(e.RowIndex).Cells("所属ID").Value
             End With
             For Each _r As DataGridViewRow In dgvProgramTeam.Rows
-                Call CheckProgramTeamError(CInt(e.RowIndex), _r.Index)
+                Call CheckProgramTeamError(e.RowIndex, _r.Index)
             Next
         End If
     End Sub
@@ -303,7 +303,7 @@ Partial Public Class frmMain
         Else
             ' The format "#,#0,00.00" marks a time column, and it tells both helpers to treat the
             ' text as a time.
-            Dim _value As String = Convert.ToString(GetDatabaseValue(e.FormattedValue, _DGV.Columns(e.ColumnIndex).Name, _DGV.Columns(_DGV.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00"))
+            Dim _value As String = GetDatabaseValue(e.FormattedValue, _DGV.Columns(e.ColumnIndex).Name, _DGV.Columns(_DGV.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")
             _error = CheckError(_DGV.Columns(e.ColumnIndex).Name, _value, _DGV.Columns(_DGV.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")
             If _error <> "" Then
                 MessageBox.Show(_error, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -214,8 +214,8 @@ Partial Public Class frmMain
             If Not .IsCurrentCellDirty Then Exit Sub
             ' The "#,#0,00.00" format marks a time column, and this flag is passed on to the
             ' conversion and the check.
-            Dim strEditValue As String = Convert.ToString(GetDatabaseValue(e.FormattedValue, .Columns(e.ColumnIndex).Name, CBool(.Columns(.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")))
-            Dim strMessage As String = CheckError(.Columns(e.ColumnIndex).Name, strEditValue, CBool(.Columns(.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00"))
+            Dim strEditValue As String = GetDatabaseValue(e.FormattedValue, .Columns(e.ColumnIndex).Name, .Columns(.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")
+            Dim strMessage As String = CheckError(.Columns(e.ColumnIndex).Name, strEditValue, .Columns(.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")
 
             If strMessage <> "" Then
                 MessageBox.Show(strMessage, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -230,7 +230,7 @@ Partial Public Class frmMain
     Private Sub dgvProgramScoreboard_CellParsing(sender As Object, e As DataGridViewCellParsingEventArgs) Handles dgvProgramScoreboard.CellParsing
 
         With DirectCast(sender, DataGridView)
-            e.Value = GetDatabaseValue(e.Value, .Columns(e.ColumnIndex).Name, CBool(.Columns(.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00"))
+            e.Value = GetDatabaseValue(e.Value, .Columns(e.ColumnIndex).Name, .Columns(.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")
 
             ' A cleared cell is stored as DBNull, and time columns are stored as Single.
             If e.Value = "" Then

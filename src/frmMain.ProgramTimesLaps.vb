@@ -258,7 +258,7 @@ Partial Public Class frmMain
 
         ' The typed value gets the same conversion as CellParsing, so it is checked in its stored
         ' form.
-        Dim tmpValidated As String = Convert.ToString(GetDatabaseValue(e.FormattedValue, dgv.Columns(e.ColumnIndex).Name, True))
+        Dim tmpValidated As String = GetDatabaseValue(e.FormattedValue, dgv.Columns(e.ColumnIndex).Name, True)
         Dim msg As String = CheckError(dgv.Columns(e.ColumnIndex).Name, tmpValidated, True)
         If msg <> "" Then
             MessageBox.Show(msg, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)

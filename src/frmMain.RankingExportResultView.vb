@@ -21,9 +21,9 @@ Partial Public Class frmMain
             dgvRankingView.Rows(RowIndex).Cells("記録").ErrorText = ""
         ElseIf dgvRankingView.Rows(RowIndex).Cells("特別資格").FormattedValue.ToString = "OP" Then
             dgvRankingView.Rows(RowIndex).Cells("記録").ErrorText = ""
-        ElseIf CBool(dgvRankingView.Rows(RowIndex).Cells("除外").Value IsNot DBNull.Value AndAlso CBool(dgvRankingView.Rows(RowIndex).Cells("除外").Value)) Then
+        ElseIf dgvRankingView.Rows(RowIndex).Cells("除外").Value IsNot DBNull.Value AndAlso CBool(dgvRankingView.Rows(RowIndex).Cells("除外").Value) Then
             dgvRankingView.Rows(RowIndex).Cells("記録").ErrorText = ""
-        ElseIf CBool(dgvRankingView.Rows(RowIndex).Cells("無効").Value IsNot DBNull.Value AndAlso CBool(dgvRankingView.Rows(RowIndex).Cells("無効").Value)) Then
+        ElseIf dgvRankingView.Rows(RowIndex).Cells("無効").Value IsNot DBNull.Value AndAlso CBool(dgvRankingView.Rows(RowIndex).Cells("無効").Value) Then
             dgvRankingView.Rows(RowIndex).Cells("記録").ErrorText = ""
         ElseIf dgvRankingView.Rows(RowIndex).Cells("記録").Value IsNot DBNull.Value AndAlso
                 dgvRankingView.Rows(RowIndex).Cells("大会記録").Value IsNot DBNull.Value AndAlso
@@ -89,7 +89,7 @@ Partial Public Class frmMain
                 Dim strField As String = ""
                 For Each dgvRankingCol As DataGridViewColumn In dgvRankingView.Columns
                     With dgvRankingCol
-                        If Not CBool(dgvRankingCol.Visible) Then Continue For
+                        If Not dgvRankingCol.Visible Then Continue For
                         If strField <> "" Then strField &= ", "
                         ' A "." in a grid column name becomes "．" in the table column name. The
                         ' same list, without the types, is reused for every INSERT.
@@ -105,7 +105,7 @@ Partial Public Class frmMain
                     Dim strValue As String = ""
                     For Each dgvRankingCol As DataGridViewColumn In dgvRankingView.Columns
                         With dgvRankingCol
-                            If Not CBool(dgvRankingCol.Visible) Then Continue For
+                            If Not dgvRankingCol.Visible Then Continue For
                             If strValue <> "" Then strValue &= ", "
                             ' Time columns are reformatted from their stored number. Other values
                             ' are quoted, with single quotes doubled.

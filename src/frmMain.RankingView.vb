@@ -106,8 +106,7 @@ Partial Public Class frmMain
         ' set, so width changes made during setup are not written back to the settings.
         If dgvRankingEvent.DataSource Is Nothing Then Return
 
-        Dim myDgv As DataGridView = DirectCast(sender, DataGridView)
-        SetColumnWidthToSettings(DirectCast(myDgv, DataGridViewEX))
+        SetColumnWidthToSettings(DirectCast(sender, DataGridViewEX))
 
     End Sub
 

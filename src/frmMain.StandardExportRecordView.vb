@@ -341,7 +341,7 @@ Partial Public Class frmMain
         If dgv.IsCurrentCellDirty = False Then Exit Sub
 
         '表示値をデータベース格納値に変換する
-        Dim value As String = Convert.ToString(GetDatabaseValue(e.FormattedValue, dgv.Columns(e.ColumnIndex).Name, CStr(dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format) = "#,#0,00.00"))
+        Dim value As String = GetDatabaseValue(e.FormattedValue, dgv.Columns(e.ColumnIndex).Name, dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format = "#,#0,00.00")
         'ルールチェックを行う
         Dim msg As String = CheckError(dgv.Columns(e.ColumnIndex).Name, value, CStr(dgv.Columns(dgv.CurrentCell.ColumnIndex).DefaultCellStyle.Format) = "#,#0,00.00")
         'エラーがある場合はエラーメッセージを表示する/ない場合は継続する

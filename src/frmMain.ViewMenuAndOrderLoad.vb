@@ -81,7 +81,7 @@ Partial Public Class frmMain
                 chkMenu = tlpMenuView.Controls(i)
                 ' The target state is checked when the label reads "すべて表示". Boxes already in that
                 ' state are left alone.
-                If chkMenu IsNot chkAll And chkMenu.Checked <> Convert.ToBoolean(chkAll.Text = "すべて表示") Then
+                If chkMenu IsNot chkAll And chkMenu.Checked <> (chkAll.Text = "すべて表示") Then
                     ' The Tag stays False only around this one flip, so the CheckedChanged handler
                     ' it raises does not save widths.
                     chkAll.Tag = False
@@ -269,7 +269,7 @@ Partial Public Class frmMain
     ''' <remarks></remarks>
     Private Sub ResettsProgressBar(ByVal strInfo As String, ByVal Count As Integer)
         ' An empty status hides the bar, so ("", 1) clears it.
-        tsProgressBar.Visible = Convert.ToBoolean(strInfo <> "")
+        tsProgressBar.Visible = strInfo <> ""
         tsProgressBar.Minimum = 0
         ' The maximum equals the number of steps the caller adds. chkViewAll_Click adds exactly
         ' one per control, so Value ends at Maximum.
@@ -449,7 +449,7 @@ Partial Public Class frmMain
         Dim tblTemp As DataTable = GetTableFromSQL(GetSQL_StyleTeamCount)
         ' The team grid is shown only when the team-count query gives a 順序 value. When that value
         ' is null, the team panel stays collapsed and no team columns are built.
-        scOrderView2.Panel2Collapsed = Convert.ToBoolean(tblTemp.Rows(0)("順序") Is DBNull.Value)
+        scOrderView2.Panel2Collapsed = tblTemp.Rows(0)("順序") Is DBNull.Value
         If scOrderView2.Panel2Collapsed = False Then
             tbl = GetTableFromSQL(GetSQL_OrderTeam)
             ' The query returns member columns named "1".."n". They are renamed to "1ID".."nID" so
