@@ -23,11 +23,11 @@ Partial Public Class dlgNew
 
             ' File.Copy without overwrite throws if NewData.mdb already exists, so any leftover
             ' copy is removed first.
-            If IO.File.Exists(DATABASE_PATH & "\NewData.mdb") Then IO.File.Delete(DATABASE_PATH & "\NewData.mdb")
-            IO.File.Copy(Application.StartupPath & "\Data.mdb", DATABASE_PATH & "\NewData.mdb")
+            If IO.File.Exists(DATABASE_PATH & "\" & DB_FILE) Then IO.File.Delete(DATABASE_PATH & "\" & DB_FILE)
+            IO.File.Copy(Application.StartupPath & "\Data.mdb", DATABASE_PATH & "\" & DB_FILE)
 
             ' From here on, every query in this dialog goes to the working copy, not to Data.mdb.
-            PROVIDER = "Provider=Microsoft.Jet.OLEDB.4.0;" & "Jet OLEDB:database Password=YOUR_DB_PASSWORD;Data Source=" & DATABASE_PATH & "\NewData.mdb"
+            PROVIDER = "Provider=Microsoft.Jet.OLEDB.4.0;" & "Jet OLEDB:database Password=YOUR_DB_PASSWORD;Data Source=" & DATABASE_PATH & "\" & DB_FILE
         End If
 
         Dim tb As DataTable
@@ -82,7 +82,7 @@ Partial Public Class dlgNew
     Private Sub dlgNew_FormClosing(sender As Object, e As FormClosingEventArgs) Handles MyBase.FormClosing
         ' The working copy is discarded on every close, whether the dialog ends in OK or Cancel,
         ' and PROVIDER is cleared after it.
-        IO.File.Delete(DATABASE_PATH & "\NewData.mdb")
+        IO.File.Delete(DATABASE_PATH & "\" & DB_FILE)
 
         PROVIDER = ""
     End Sub
@@ -129,11 +129,11 @@ Partial Public Class dlgNew
 
         If MessageBox.Show(strMsg, "過去の大会より設定", MessageBoxButtons.OKCancel, MessageBoxIcon.Information) = DialogResult.OK Then
             'データベースコピー
-            If IO.File.Exists(DATABASE_PATH & "\NewData.mdb") Then IO.File.Delete(DATABASE_PATH & "\NewData.mdb")
+            If IO.File.Exists(DATABASE_PATH & "\" & DB_FILE) Then IO.File.Delete(DATABASE_PATH & "\" & DB_FILE)
             ' Copying a past meet replaces the working copy entirely, so edits made since load are
             ' lost. The delete before it is needed because File.Copy without overwrite throws if
             ' the target exists.
-            IO.File.Copy(DATABASE_PATH & "\" & cmbRaceName.Text & ".mdb", DATABASE_PATH & "\NewData.mdb")
+            IO.File.Copy(DATABASE_PATH & "\" & cmbRaceName.Text & ".mdb", DATABASE_PATH & "\" & DB_FILE)
 
             'コピーしたデータベースの　記録データと競技結果をクリア
             listSql = New List(Of String)
@@ -208,7 +208,7 @@ Partial Public Class dlgNew
         Dim dtProgram As DataTable = CType(dgvLane.DataSource, DataTable)
 
         ' At most 50 lane columns are allowed.
-        If dtProgram.Columns.Count = 50 Then Exit Sub
+        If dtProgram.Columns.Count = LANE_MAX Then Exit Sub
 
         Dim iMax As Integer = 1
 

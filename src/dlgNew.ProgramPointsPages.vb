@@ -376,7 +376,7 @@ Partial Public Class dlgNew
             ' The new meet database is a copy of the NewData.mdb template, named after the meet.
             ' File.Copy without overwrite throws if a file with that name already exists.
             _FileName = DATABASE_PATH & "\" & Me.cmbRaceName.Text & ".mdb"
-            File.Copy(DATABASE_PATH & "\NewData.mdb", _FileName)
+            File.Copy(DATABASE_PATH & "\" & DB_FILE, _FileName)
         End If
 
         Me.DialogResult = DialogResult.OK
@@ -393,7 +393,7 @@ Partial Public Class dlgNew
         dgvPoint.Columns.Clear()
 
         '初期値
-        udPoint.Maximum = 50
+        udPoint.Maximum = POINT_TARGET_MAX
         ' DataSource was cleared above, so udPoint_ValueChanged stops early here and does not
         ' change columns. The stored maximum place must not be more than 50, or setting Value
         ' throws.

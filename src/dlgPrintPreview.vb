@@ -199,7 +199,6 @@ Public Class dlgPrintPreview
     Private Sub btnExcel_Click(sender As System.Object, e As System.EventArgs) Handles btnExcel.Click
         If Not CheckCharge() Then Exit Sub
 
-        ' VIC-47/VIC-58-2 Start
         pnlPrintPreview.Enabled = False
         ' The export calls Application.DoEvents, so the panel and preview are disabled to keep
         ' clicks from starting a second export or turning pages meanwhile.
@@ -221,7 +220,6 @@ Public Class dlgPrintPreview
 
         pnlPrintPreview.Enabled = True
         ppcPreview.Enabled = True
-        ' VIC-47/VIC-58-2 End
 
     End Sub
 

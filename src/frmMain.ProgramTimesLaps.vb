@@ -12,7 +12,7 @@ Partial Public Class frmMain
     Inherits Form
 
 
-    '5-Race
+    'Race
 
     Private Sub dgvProgramRace_RowValidated(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvProgramRace.RowValidated
 
@@ -103,7 +103,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    '/////////// (ここより下は記録順変更　090808)/////////
+    '/////////// (ここより下は記録順変更)/////////
     Private Sub dgvProgramRace_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles dgvProgramRace.MouseDown
 
         '既存の選択状態はクリアする
@@ -210,7 +210,7 @@ Partial Public Class frmMain
     End Sub
 
 
-    '5-Lap
+    'Lap
 
     Private Sub dgvProgramlap_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles dgvProgramLap.KeyDown
 
@@ -411,7 +411,7 @@ Partial Public Class frmMain
 
 
 
-    '5-Team
+    'Team
 
     Private Sub dgvProgramTeam_RowValidated(ByVal sender As Object, ByVal e As DataGridViewCellEventArgs) Handles dgvProgramTeam.RowValidated
 
@@ -429,7 +429,7 @@ Partial Public Class frmMain
         End If
 
         '2.DBをアップデートする。
-        '0-Team-1.対応される記録IDのデータをテーブル：団体オーダー項 から削除する。
+        '対応される記録IDのデータをテーブル：団体オーダー項 から削除する。
         'ただし選手:IDが入力されていれば（未入力でないと）それらを更新する。
 
         Dim queries As New List(Of String)
