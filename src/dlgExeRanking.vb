@@ -478,11 +478,12 @@ NEXT3:
 
                             For intLoop1 As Integer = 1 To intGumi Step 1
                                 '上位組か判断
-                                While GetValuefromSQL("SELECT 記録ID FROM 記録DB WHERE プログラムNO = " & t3.Rows(0)("プログラムNO") & " AND 組 = " & intWhileLoop2 + intLoop1 & " AND エントリー IS NOT NULL AND 元競技ID IS NOT NULL") IsNot Nothing
+                                While GetValuefromSQL("SELECT 記録ID FROM 記録DB WHERE プログラムNO = " & tFinal.Rows(0)("プログラムNO") & " AND 組 = " & intWhileLoop2 + intLoop1 & " AND エントリー IS NOT NULL AND 元競技ID IS NOT NULL") IsNot Nothing
                                     intWhileLoop2 += 1
                                 End While
 
-                                For intLoop2 As Integer = rLane.Length - intBase To rLane.Length - 1
+                                ' The last intHasu heats take one swimmer more, so the leftover swimmers are seeded too.
+                                For intLoop2 As Integer = rLane.Length - intBase - IIf(intLoop1 > intGumi - intHasu, 1, 0) To rLane.Length - 1
                                     With tOrder.Rows(intLoop3)
                                         .Item("組") = intWhileLoop2 + 1
                                         .Item("レーン") = Integer.Parse(rLane(intLoop2).Item("レーン"))
@@ -677,7 +678,8 @@ NEXT2:
 
                             Dim iCount1 As Integer = Sql.Count
 
-                            For intLoop2 As Integer = rLane.Length - intBase To rLane.Length - 1
+                            ' The last intHasu heats take one swimmer more, so the leftover swimmers are seeded too.
+                            For intLoop2 As Integer = rLane.Length - intBase - IIf(intLoop1 > intGumi - intHasu, 1, 0) To rLane.Length - 1
                                 With tOrder.Rows(intBackNo)
                                     ' Placeholder rows (-1) are not inserted, but intBackNo still
                                     ' advances past them, so their lane stays empty.

@@ -310,6 +310,17 @@ Public Class RunJobsTests
         Assert.Equal({"2,8,108,115", "3,8,100,107"}, Rows("SELECT プログラムNO, COUNT(*), MIN(エントリー), MAX(エントリー) FROM 記録DB WHERE プログラムNO > 1 GROUP BY プログラムNO ORDER BY プログラムNO"))
     End Sub
 
+    ' 決勝が B決勝と別のプログラムなら、決勝のプログラムで手で入れた組（元競技IDのある組）を避けて次の組に作る
+    <Fact>
+    Public Sub Ranking_FinalInItsOwnProgramSkipsTheHeatPlacedByHand()
+        SeedMeet({"1,1", "2,1", "3,3"}, {"1,1,1,1,2", "2,2,1,1,4", "3,3,1,1,5"}, Entries(1, 1, 1, 20, 100))
+        RunProgram(0, 0)
+        SwimEntryTimes(1)
+        Assert.True(UpdateDatabase("INSERT INTO 記録DB (選手ID, 競技ID, 距離, エントリー, プログラムNO, 組, レーン, 元競技ID) VALUES (20, 3, 100, 99, 3, 1, 1, 1)"))
+        RunRanking(1)
+        Assert.Equal({"2,8"}, Rows("SELECT 組, COUNT(*) FROM 記録DB WHERE プログラムNO = 3 AND 元競技ID IS NULL GROUP BY 組"))
+    End Sub
+
     ' 全プログラムのランキングは、タイム決勝以外の競技（試験用の大会の予選・決勝）があると断る
     <Fact>
     Public Sub Ranking_AllProgramsRefusedWhenRoundsExist()
