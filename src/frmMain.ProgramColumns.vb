@@ -311,9 +311,9 @@ Partial Public Class frmMain
         End If
 
         '行追加の行の入れ替えの場合
-        If flgAnotherRow = grid.NewRowIndex Then
-            '   移動先行インデックス＝空行のインデックス
-            indexRowTo -= indexRowTo
+        If indexRowTo = grid.NewRowIndex Then
+            '   移動先行インデックス＝空行の一つ前の行のインデックス
+            indexRowTo -= 1
         End If
 
         '移動先が移動元より下にある場合
