@@ -120,7 +120,14 @@ Public Class dlgImport
         If File.Exists(DATABASE_PATH & "\" & IMPORT_FILE) Then
             File.Delete(DATABASE_PATH & "\" & IMPORT_FILE)
         End If
-        File.Copy(xFilePath & "\" & xFileName, DATABASE_PATH & "\" & IMPORT_FILE)
+        ' A file that cannot be read (e.g. still open in another program) is reported as the read errors below are.
+        Try
+            File.Copy(xFilePath & "\" & xFileName, DATABASE_PATH & "\" & IMPORT_FILE)
+        Catch ex As Exception
+            Me.Invoke(New MethodInvoker(Sub() MessageBox.Show(ex.Message, "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
+            Me.Invoke(FormCloseThread, DialogResult.Cancel)
+            Exit Sub
+        End Try
 
         'コピーしたファイルを対象とする
         xFilePath = DATABASE_PATH
@@ -631,6 +638,12 @@ Public Class dlgImport
                     strSQL &= "LEFT JOIN クラス基準DB B ON B.クラス基準ID = D.クラス基準ID) WHERE D.クラスID IN (SELECT クラスID FROM 競技DB "
                     strSQL &= "WHERE 種目ID = " & strNo & " AND 性別ID IN (" & Row("性別ID") & ", 3)) ORDER BY D.クラス基準ID"
                     Dim tblClass As DataTable = GetTableFromSQL(strSQL)
+                    ' No race of this event for the swimmer's sex: the import fails as when no race is found below.
+                    If tblClass.Rows.Count = 0 Then
+                        Me.Invoke(New MethodInvoker(Sub() MessageBox.Show("エントリーのインポートに失敗しました。", "エラー", MessageBoxButtons.OK, MessageBoxIcon.Error)))
+                        Me.Invoke(FormCloseThread, DialogResult.OK)
+                        Exit Sub
+                    End If
                     Dim strClassID As String = CStr(tblClass.Rows.Item((tblClass.Rows.Count \ 2)).Item("クラス基準"))
                     Dim AgeOrGrade As Integer = 0
 

@@ -199,6 +199,18 @@ Public Class DataJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>女子の競技のない種目に女子のエントリータイムがあれば、インポートは失敗と知らせて何も入れない（落ちない）</summary>
+    <Fact>
+    Public Sub Import_EntryInAnEventWithoutARaceForTheSex_FailsAndImportsNothing()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Assert.True(UpdateDatabase("DELETE FROM 競技DB WHERE 種目ID = 3 AND 性別ID = 1"))
+        ModalTitles.Clear()
+        Import(0, "所属,氏名,ﾌﾘｶﾞﾅ,生年月日,性別,自由形100m" & vbCrLf & "さくらSC,試験 花子,ｼｹﾝ ﾊﾅｺ,2012/04/02,女子,1:20.00" & vbCrLf)
+        Assert.Contains("エラー", ModalTitles)
+        Assert.Equal(0, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 選手マスタ WHERE 氏名 = '試験 花子'")))
+        main.Close()
+    End Sub
+
     <Fact>
     Public Sub Import_WithABadRow_ListsItAndImportsNothing()
         Dim main As Swimmy.frmMain = OpenSampleInMain()
