@@ -370,6 +370,7 @@ Partial Public Class dlgPrintPreviewAward
                     End If
                 Next
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(sheet)
+                sheet = Nothing
             Next i
             ' e.Result is set only when the scan finishes without an exception.
             e.Result = table

@@ -109,10 +109,13 @@ Partial Public Class dlgPrintPreviewAward
                 ' Every Range call yields a new COM reference, so each one is released inside the
                 ' loop to let the Excel process exit.
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(oCell)
+                oCell = Nothing
             Next
 
             System.Runtime.InteropServices.Marshal.ReleaseComObject(oCells)
+            oCells = Nothing
             System.Runtime.InteropServices.Marshal.ReleaseComObject(oSheet)
+            oSheet = Nothing
 
             'EXCEL->PDF（同レイアウトで）
             Dim strPDF_Path_P As String = DATABASE_PATH & "\tmp\" & strDestination & ".tmpp"
@@ -218,10 +221,13 @@ Partial Public Class dlgPrintPreviewAward
                         oCell.Value = ""
                 End Select
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(oCell)
+                oCell = Nothing
             Next
 
             System.Runtime.InteropServices.Marshal.ReleaseComObject(oCells)
+            oCells = Nothing
             System.Runtime.InteropServices.Marshal.ReleaseComObject(oSheet)
+            oSheet = Nothing
 
             'EXCEL->PDF（同レイアウトで）
             Dim strPDF_Path_P As String = DATABASE_PATH & "\tmp\" & strDestination & ".tmpp"

@@ -225,12 +225,15 @@ Partial Public Class dlgPrintPreviewAward
 
                 '解放
                 Marshal.ReleaseComObject(oCell)
+                oCell = Nothing
 
             Next
 
             '解放
             Marshal.ReleaseComObject(oCells)
+            oCells = Nothing
             Marshal.ReleaseComObject(xlWorkSheet)
+            xlWorkSheet = Nothing
 
             ' The preview reads the .tmpp name built from cmbAwardTemplate.Text, so
             ' strAwardTemplate must match the combo box text.

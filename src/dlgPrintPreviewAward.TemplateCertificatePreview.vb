@@ -71,6 +71,7 @@ Partial Public Class dlgPrintPreviewAward
                             ' Each cell proxy is released in the loop; up to 10,000 unreleased
                             ' proxies would keep Excel running.
                             System.Runtime.InteropServices.Marshal.ReleaseComObject(_cell)
+                            _cell = Nothing
                         Next
                     Next
                     Dim dt As DataTable = cmbAwardTemplate.DataSource.DataSource
@@ -85,10 +86,13 @@ Partial Public Class dlgPrintPreviewAward
                         End If
                     Next
                     System.Runtime.InteropServices.Marshal.ReleaseComObject(_range)
+                    _range = Nothing
                 End If
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(_worksheetNew)
+                _worksheetNew = Nothing
             Next
             System.Runtime.InteropServices.Marshal.ReleaseComObject(_worksheetsNew)
+            _worksheetsNew = Nothing
 
 
             ' The saved file name is the kept sheet's name, and bgWorker3 opens tmp\<template>.tmp
@@ -97,7 +101,9 @@ Partial Public Class dlgPrintPreviewAward
             _workbookSource.SaveAs(DATABASE_PATH + "\" + "tmp\" + _worksheetSource.Name + ".tmp")
 
             System.Runtime.InteropServices.Marshal.ReleaseComObject(_workbookSource)
+            _workbookSource = Nothing
             System.Runtime.InteropServices.Marshal.ReleaseComObject(_worksheetSource)
+            _worksheetSource = Nothing
         Catch ex As Exception
             ' Any non-Nothing Result marks failure for RunWorkerCompleted; on success Result stays
             ' Nothing.
@@ -269,11 +275,14 @@ Partial Public Class dlgPrintPreviewAward
                         _cell.Value = ""
                 End Select
                 System.Runtime.InteropServices.Marshal.ReleaseComObject(_cell)
+                _cell = Nothing
             Next
             '---
 
             System.Runtime.InteropServices.Marshal.ReleaseComObject(_range)
+            _range = Nothing
             System.Runtime.InteropServices.Marshal.ReleaseComObject(_worksheetNew)
+            _worksheetNew = Nothing
 
             Dim lpathtmpp As String = DATABASE_PATH + "\" + "tmp\" + _lpath + ".tmpp"
             ' File.Move throws when the target exists, so the previous preview file is removed

@@ -107,11 +107,14 @@ Partial Public Class frmMain
                         ' Each Range is released as soon as it is used; leftover COM references
                         ' can keep the Excel process running after Quit.
                         FinalReleaseComObject(xlColumn)
+                        xlColumn = Nothing
                         Column += 1
                     Next
 
                     FinalReleaseComObject(xlColumns)
+                    xlColumns = Nothing
                     FinalReleaseComObject(xlWorksheet)
+                    xlWorksheet = Nothing
                 Next
 
                 ' Alerts are turned off so Save does not stop on a prompt.

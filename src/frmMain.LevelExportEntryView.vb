@@ -114,10 +114,13 @@ Partial Public Class frmMain
                         ' Each COM object is released as soon as it is used so Excel can exit
                         ' after Quit.
                         FinalReleaseComObject(excelColumn)
+                        excelColumn = Nothing
                         intIndex += 1
                     Next
                     FinalReleaseComObject(excelColumns)
+                    excelColumns = Nothing
                     FinalReleaseComObject(excelSheet)
+                    excelSheet = Nothing
                 Next
                 ' Alerts are off so Save does not stop on an Excel prompt.
                 excelApp.DisplayAlerts = False

@@ -257,10 +257,13 @@ Partial Public Class frmMain
                             ' Each COM object is released as soon as it is used so the Excel
                             ' process can exit after Quit.
                             System.Runtime.InteropServices.Marshal.FinalReleaseComObject(range)
+                            range = Nothing
                             colIndex += 1
                         Next
                         System.Runtime.InteropServices.Marshal.FinalReleaseComObject(ranges)
+                        ranges = Nothing
                         System.Runtime.InteropServices.Marshal.FinalReleaseComObject(wsstarget)
+                        wsstarget = Nothing
                     Next
                     ' Alerts are turned off so Save does not stop on an Excel prompt.
                     appExcel.DisplayAlerts = False

@@ -229,10 +229,13 @@ Partial Public Class frmMain
                         ' 120-pixel column becomes 20.
                         Column.ColumnWidth = columnProgramRace.Width / 6
                         FinalReleaseComObject(Column)
+                        Column = Nothing
                         columnIndex += 1
                     Next
                     FinalReleaseComObject(Columns)
+                    Columns = Nothing
                     FinalReleaseComObject(Sheet)
+                    Sheet = Nothing
                 Next
                 ' Keeps Save from stopping on an Excel prompt.
                 ExcelApp.DisplayAlerts = False

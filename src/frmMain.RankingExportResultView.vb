@@ -160,11 +160,14 @@ Partial Public Class frmMain
                             ' Each COM object is released as soon as it is used so Excel can exit
                             ' after Quit.
                             Marshal.FinalReleaseComObject(objColumn)
+                            objColumn = Nothing
                             intCount += 1
                         End With
                     Next
                     Marshal.FinalReleaseComObject(objColumns)
+                    objColumns = Nothing
                     Marshal.FinalReleaseComObject(objWorkSheet)
+                    objWorkSheet = Nothing
                 Next
 
                 ' Keeps Save from raising a prompt.

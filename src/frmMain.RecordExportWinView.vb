@@ -113,10 +113,13 @@ Partial Public Class frmMain
                         ' Each COM object is released as soon as it is used so no reference keeps
                         ' the Excel process alive.
                         System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objCell)
+                        objCell = Nothing
                         idxCol += 1
                     Next
                     System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objCells)
+                    objCells = Nothing
                     System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objSheet)
+                    objSheet = Nothing
                 Next
 
                 ' Turning off alerts keeps Save from showing a prompt in the hidden instance.

@@ -250,12 +250,15 @@ Partial Public Class frmMain
                         ' px column becomes 20.
                         excelCellValue.ColumnWidth = (cell.Width / 6)
                         Runtime.InteropServices.Marshal.FinalReleaseComObject(excelCellValue)
+                        excelCellValue = Nothing
 
                         intColumn += 1
                     Next
 
                     Runtime.InteropServices.Marshal.FinalReleaseComObject(excelCell)
+                    excelCell = Nothing
                     Runtime.InteropServices.Marshal.FinalReleaseComObject(excelSheet)
+                    excelSheet = Nothing
                 Next
 
                 ' Alerts are turned off so Save does not stop on a dialog with nobody to answer

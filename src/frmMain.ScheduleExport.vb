@@ -121,10 +121,13 @@ Partial Public Class frmMain
                         ' Each COM object is released as soon as it is done with, so no reference
                         ' keeps the Excel process alive after Quit.
                         FinalReleaseComObject(xRange2)
+                        xRange2 = Nothing
                         intColumnsCount += 1
                     Next
                     FinalReleaseComObject(xRange)
+                    xRange = Nothing
                     FinalReleaseComObject(xWorkSheet)
+                    xWorkSheet = Nothing
                 Next
 
                 ' Alerts are turned off so Save runs without a dialog.

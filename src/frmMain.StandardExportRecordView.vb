@@ -139,10 +139,13 @@ Partial Public Class frmMain
                         ' Each range cell is released at once so no COM reference keeps Excel
                         ' running after Quit.
                         Runtime.InteropServices.Marshal.FinalReleaseComObject(xlObj)
+                        xlObj = Nothing
                         c += 1
                     Next
                     Runtime.InteropServices.Marshal.FinalReleaseComObject(xlRange)
+                    xlRange = Nothing
                     Runtime.InteropServices.Marshal.FinalReleaseComObject(xlSheet)
+                    xlSheet = Nothing
                 Next
                 ' Alerts are turned off so Save shows no prompt while Excel is hidden.
                 xlApp.DisplayAlerts = False

@@ -116,10 +116,13 @@ Partial Public Class frmMain
                             ' Each column range is released as soon as it has been used, so no COM
                             ' reference is left behind by the loop.
                             Runtime.InteropServices.Marshal.FinalReleaseComObject(xlCol)
+                            xlCol = Nothing
                             Iteration += 1
                         Next
                         Runtime.InteropServices.Marshal.FinalReleaseComObject(xlCols)
+                        xlCols = Nothing
                         Runtime.InteropServices.Marshal.FinalReleaseComObject(xlSheet)
+                        xlSheet = Nothing
                     Next
                     ' Turned off so Save cannot stop on an Excel dialog.
                     xlApp.DisplayAlerts = False

@@ -153,11 +153,14 @@ Partial Public Class frmMain
                         objColumn.ColumnWidth = dgvColumn.Width / 6
                         ' Each column is released at once so Excel can exit after Quit.
                         System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objColumn)
+                        objColumn = Nothing
                         intColumnIndex += 1
                     Next
                     System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objColumns)
+                    objColumns = Nothing
 
                     System.Runtime.InteropServices.Marshal.FinalReleaseComObject(objWorksheet)
+                    objWorksheet = Nothing
                 Next
 
                 ' Stops Excel prompting while it saves the .xls.
