@@ -262,8 +262,8 @@ Partial Public Class frmMain
         ' width guard in ColumnWidthChanged from saving those setup widths.
         dgvSchedule.DataSource = dtSchedule
         SetDataGridViewColumnSchedule()
-        ' Needs at least one date row.
-        dgvSchedule.CurrentCell = dgvSchedule.Rows(0).Cells("日付")
+        ' The first date is chosen when there is one; a meet with no program yet has none.
+        If dgvSchedule.Rows.Count > 0 Then dgvSchedule.CurrentCell = dgvSchedule.Rows(0).Cells("日付")
         Me.scSchedule.SplitterDistance = 260
     End Sub
 

@@ -324,6 +324,16 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 34 プログラムのまだない大会でもスケジュールの画面は開く（日付の一覧は空）
+    <Fact>
+    Public Sub View10_MeetWithoutPrograms_Opens()
+        Dim main As Swimmy.frmMain = OpenMain("DELETE FROM プログラムNOマスタ")
+        Ctl(Of Button)(main, "btnMenu10").PerformClick()
+        Application.DoEvents()
+        Assert.Equal(0, Ctl(Of DataGridView)(main, "dgvSchedule").Rows.Count)
+        main.Close()
+    End Sub
+
     ' 34 競技時間は数値だけ
     <Fact>
     Public Sub View10_NonNumericDuration_IsRefused()
