@@ -184,6 +184,10 @@ Public Class dlgExeRanking
                     Sql3 = Sql3.Replace("S.特別資格", "R.特別資格")
                 Dim t2 As DataTable = GetTableFromSQL(Sql3)
 
+                ' Places from an earlier run are cleared first, so a row whose time has since been
+                ' cleared keeps no place (and no points).
+                Sql.Add("UPDATE (記録DB R INNER JOIN 競技DB E ON E.競技ID = R.競技ID) SET 順位 = NULL, 順位2 = NULL WHERE 種目ID = " & r1("種目ID") & " AND レースID = " & r1("レースID") & Sql2)
+
                 For intLoop As Integer = 0 To t2.Rows.Count - 1
                     '順位付け
                     If r("表彰オーダーID") = 5 Then
@@ -281,8 +285,10 @@ NEXTInsert:
                 End If
                 Sql3 = "SELECT E.*, P.プログラムオーダーID FROM 競技DB E LEFT JOIN プログラムNOマスタ P ON P.プログラムNO = E.プログラムNO "
                 Sql3 &= "WHERE 種目ID = " & rOK("種目ID") & " AND 性別ID = " & rOK("性別ID") & " AND クラスID " & Sql4 & " AND レースID > " & rOK("レースID") & " ORDER BY レースID"
-                ' t3.Rows(0) is the nearest later round. At least one later round must exist.
+                ' t3.Rows(0) is the nearest later round. A race left without one (the new-meet wizard
+                ' allows it after a warning) has no one to move on.
                 t3 = GetTableFromSQL(Sql3)
+                If t3.Rows.Count = 0 Then GoTo NEXTInsert2
 
                 '前回生成した記録行を削除
                 Sql3 = "DELETE R.* FROM 記録DB R LEFT JOIN 競技DB E ON E.競技ID = R.競技ID WHERE R.プログラムNO = " & t3.Rows(0)("プログラムNO")
@@ -672,7 +678,7 @@ NEXT2:
 
                         For intLoop1 As Integer = 1 To intGumi Step 1
                             '上位組か判断
-                            While GetValuefromSQL("SELECT 記録ID FROM 記録DB WHERE プログラムNO = " & t3.Rows(0)("プログラムNO") & " AND 組 = " & intWhileLoop + intLoop1 & " AND エントリー IS NOT NULL AND 元競技ID IS NOT NULL") IsNot Nothing
+                            While GetValuefromSQL("SELECT 記録ID FROM 記録DB WHERE プログラムNO = " & t3.Rows(0)("プログラムNO") & " AND 組 = " & intWhileLoop + 1 & " AND エントリー IS NOT NULL AND 元競技ID IS NOT NULL") IsNot Nothing
                                 intWhileLoop += 1
                             End While
 

@@ -321,6 +321,45 @@ Public Class RunJobsTests
         Assert.Equal({"2,8"}, Rows("SELECT 組, COUNT(*) FROM 記録DB WHERE プログラムNO = 3 AND 元競技ID IS NULL GROUP BY 組"))
     End Sub
 
+    ' 予選の後の競技がない（新規作成で警告の後に続けた）予選も、順位を付けて終わる
+    <Fact>
+    Public Sub Ranking_PrelimWithoutALaterRound_RanksAndEnds()
+        SeedMeet({"1,1"}, {"1,1,1,1,2"}, Entries(1, 1, 1, 12, 100))
+        RunProgram(0, 0)
+        SwimEntryTimes(1)
+        RunRanking(1)
+        Assert.Equal({"1,1", "12,12"}, Rows("SELECT 選手ID, 順位 FROM 記録DB WHERE 選手ID IN (1, 12) ORDER BY 選手ID"))
+    End Sub
+
+    ' 男女別の準決勝：女子が予選なしで準決勝の3・4組に入っているとき、男子の準決勝は1・2組に作る（同じレーンに二人入れない）
+    <Fact>
+    Public Sub Ranking_SemiHeatsGoAroundTheHeatsAlreadyInTheSemi()
+        SeedMeet({"1,3", "2,3", "3,3"}, {"1,1,2,1,2", "2,1,1,1,2", "3,2,2,1,3", "4,2,1,1,3", "5,3,2,1,5", "6,3,1,1,5"},
+                 Entries(2, 1, 1, 20, 100).Concat(Entries(1, 1, 2, 12, 110)).ToArray())
+        RunProgram(0, 0)
+        SwimEntryTimes(1)
+        RunRanking(1)
+        Assert.Empty(Rows("SELECT 組, レーン FROM 記録DB WHERE プログラムNO = 2 AND 選手ID > 0 GROUP BY 組, レーン HAVING COUNT(*) > 1"))
+        Assert.Equal({"1,8", "2,8"}, Rows("SELECT 組, COUNT(*) FROM 記録DB WHERE プログラムNO = 2 AND 選手ID <= 20 GROUP BY 組 ORDER BY 組"))
+    End Sub
+
+    ' 記録を消してからランキングを作り直すと、その選手の順位は消え、得点も付かない
+    <Fact>
+    Public Sub Ranking_AgainAfterATimeIsCleared_LeavesThatSwimmerWithoutAPlace()
+        SeedMeet({"1,1"}, {"1,1,1,1,1"}, Entries(1, 1, 1, 5, 100))
+        RunProgram(0, 0)
+        SwimEntryTimes(1)
+        RunRanking(1)
+        Assert.True(UpdateDatabase("UPDATE 記録DB SET 記録 = NULL WHERE 選手ID = 1"))
+        Dim again As New Swimmy.dlgExeRanking
+        again.Show()
+        again.cmbExeRanking.SelectedValue = 1
+        OnModal(AddressOf PressOK)
+        again.btnOK.PerformClick()
+        WaitFor(Function() again.IsDisposed)
+        Assert.Equal({"1,,0", "2,1,9"}, Rows("SELECT 選手ID, 順位, 得点 FROM 記録DB WHERE 選手ID <= 2 ORDER BY 選手ID"))
+    End Sub
+
     ' 全プログラムのランキングは、タイム決勝以外の競技（試験用の大会の予選・決勝）があると断る
     <Fact>
     Public Sub Ranking_AllProgramsRefusedWhenRoundsExist()
