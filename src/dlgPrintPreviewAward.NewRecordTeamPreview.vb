@@ -265,7 +265,8 @@ Partial Public Class dlgPrintPreviewAward
     End Sub
 
     Private Sub SetFilter1()
-        If cmbAwardStyle1.DataSource Is Nothing Then
+        ' Before heats are made the program list is empty and no program is chosen.
+        If cmbAwardStyle1.DataSource Is Nothing OrElse cmbAwardStyle1.SelectedValue Is Nothing Then
             Exit Sub
         End If
 
@@ -321,16 +322,18 @@ Partial Public Class dlgPrintPreviewAward
         Dim oldrank As Integer = -1     '順位
 
         For index As Integer = 0 To dt.Rows.Count - 1
-            ' Each team's DataRow is found by 所属ID, so that ID must be unique. Writing 順位 does not
-            ' reorder rows, because the sort is on the score column.
-            Dim drs As DataRow() = dt.Select("所属ID = " & dgvAwardTarget4.Rows(index).Cells("所属ID").Value)
+            ' Each team's DataRow is the grid row's own (a club with no entry has no 所属ID here).
+            ' Writing 順位 does not reorder rows, because the sort is on the score column.
+            Dim drs As DataRow() = {CType(dgvAwardTarget4.Rows(index).DataBoundItem, DataRowView).Row}
             drs(0)("順位") = (index + 1).ToString
+            ' A club with no points in this total counts as 0, as the team view shows it.
+            Dim point As Integer = If(IsDBNull(drs(0)(cmbAwardTeam4.Text)), 0, drs(0)(cmbAwardTeam4.Text))
 
             ''記録が前回と同じだったら、順位も前回と同じにする。
-            If oldpoint = drs(0)(cmbAwardTeam4.Text) Then
+            If oldpoint = point Then
                 drs(0)("順位") = oldrank
             End If
-            oldpoint = drs(0)(cmbAwardTeam4.Text)
+            oldpoint = point
             oldrank = drs(0)("順位")
 
         Next
