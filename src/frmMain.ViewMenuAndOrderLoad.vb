@@ -364,8 +364,9 @@ Partial Public Class frmMain
         If width.ToString = "" Then Exit Sub
         Dim listColumnWidth() As String = width.ToString.Split(",")
         ' Entry i applies to column i, so the column order must match the order used when saving.
-        ' Each entry needs a column at that index.
-        For i As Integer = 0 To listColumnWidth.Length - 1
+        ' Widths past the last column (saved in a meet with more programs, whose settings a new meet
+        ' copied) are left out.
+        For i As Integer = 0 To Math.Min(listColumnWidth.Length, dgv.Columns.Count) - 1
             ' A 0 hides the column. A non-zero width never makes a hidden column visible again.
             If CDbl(listColumnWidth(i)) = 0 Then
                 dgv.Columns(i).Visible = False

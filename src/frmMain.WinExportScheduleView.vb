@@ -18,7 +18,8 @@ Partial Public Class frmMain
     ''' row takes the dgvWinView rows of its own カテゴリID.
     ''' </summary>
     Private Sub FileExportWin()
-        If dgvWinView.Rows.Count = 0 AndAlso dgvWinNew.Rows.Count = 0 Then
+        ' dgvWinView shows only the chosen category, so its whole table is counted.
+        If CType(CType(dgvWinView.DataSource, BindingSource).DataSource, DataTable).Rows.Count = 0 AndAlso dgvWinNew.Rows.Count = 0 Then
             MessageBox.Show("エクスポートの対象が見つかりませんでした。", "エクスポート", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Exit Sub
         End If
