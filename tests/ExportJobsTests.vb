@@ -167,6 +167,21 @@ Public Class ExportJobsTests
         End Using
     End Sub
 
+    ' 10 エクスポート：大会新記録がなくても、表彰の画面は（大会新記録の欄を選んだままでも）入賞者の欄を書き出す
+    <Fact>
+    Public Sub Export_WinnersWithoutANewRecordAreWritten()
+        Dim meet As String = OpenSampleMeet()
+        SwimProgramOne()
+        ' 前の大会から写した、どの記録にも破られない大会記録
+        Assert.True(UpdateDatabase("INSERT INTO 大会記録DB (種目ID, 性別ID, クラスID, 記録) SELECT S.種目ID, SE.性別ID, C.クラスID, 1 FROM 種目マスタ S, 性別マスタ SE, クラスマスタ C"))
+        StartMain(meet)
+        ShowView(9)
+        Assert.Equal(0, main.dgvWinNew.Rows.Count)
+        OnModal(AddressOf PressOK, AddressOf PressOK)
+        CallPrivate(main, "FileExportWin")
+        Assert.NotEmpty(Directory.GetFiles(desktop, "試験大会 - *.xls"))
+    End Sub
+
     ' 5 賞状：テンプレート.xls の賞状シートの ##キー## を1位の選手で埋めた PDF をプレビューに出す。印刷はライセンスの確認から
     <Fact>
     Public Sub Award_CertificateIsAPdfOfTheWinner()

@@ -449,6 +449,16 @@ Public Class ViewJobsBTests
         main.Close()
     End Sub
 
+    ' 30 エントリー：列幅の設定が画面の列より多くても（プログラムの多い大会から設定を写した新しい大会）、画面はできる
+    <Fact>
+    Public Sub View6_MoreSavedWidthsThanColumns_BuildsTheView()
+        Dim main As Swimmy.frmMain = OpenMain("UPDATE 印刷マスタ SET 列幅1 = '" & String.Join(",", Enumerable.Repeat("50", 40)) & "' WHERE 画面ID = 6")
+        Ctl(Of Button)(main, "btnMenu05").PerformClick()
+        Application.DoEvents()
+        Assert.NotNull(Ctl(Of DataGridView)(main, "dgvEntryGroup").DataSource)
+        main.Close()
+    End Sub
+
     ' 25 ランキング作成のあと画面1に戻っても、組の一覧の 組（Fill の列）は残りの幅に広がる
     <Fact>
     Public Sub View1_AfterRanking_HeatColumnKeepsItsWidth()
@@ -527,6 +537,31 @@ Public Class ViewJobsBTests
         Next
         Assert.Equal(1D, dlg.udAwardRank1.Value)
         Assert.Equal({"1"}, Column(dlg.dgvAwardTarget1, "順位").Distinct().ToArray())
+        dlg.Close()
+        main.Close()
+    End Sub
+
+    ' 33 チーム表彰：申込のない所属があっても一覧を作り、その所属は 0 点として最後の順位に並ぶ
+    <Fact>
+    Public Sub Award_TeamWithAClubWithoutEntries_IsRankedLast()
+        Dim main As Swimmy.frmMain = OpenView(6)
+        Assert.True(UpdateDatabase("INSERT INTO 所属マスタ (所属) VALUES ('申込なしクラブ')"))
+        Dim dlg As Swimmy.dlgPrintPreviewAward = OpenAward(main)
+        dlg.cmbAwardType.SelectedValue = 4
+        dlg.udAwardRank4.Value = 99
+        Dim last As DataGridViewRow = dlg.dgvAwardTarget4.Rows(dlg.dgvAwardTarget4.Rows.Count - 1)
+        Assert.Equal({"申込なしクラブ", dlg.dgvAwardTarget4.Rows.Count.ToString}, {last.Cells("所属").Value.ToString, last.Cells("順位").Value.ToString})
+        dlg.Close()
+        main.Close()
+    End Sub
+
+    ' 33 賞状：組がまだない大会でも対象順位を変えられる（プログラムの一覧は空）
+    <Fact>
+    Public Sub Award_RankChangedBeforeHeatsAreMade_IsTaken()
+        Dim main As Swimmy.frmMain = OpenMain()
+        Dim dlg As Swimmy.dlgPrintPreviewAward = OpenAward(main)
+        dlg.udAwardRank1.Value = 5
+        Assert.Equal(5D, dlg.udAwardRank1.Value)
         dlg.Close()
         main.Close()
     End Sub
