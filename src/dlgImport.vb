@@ -427,6 +427,13 @@ Public Class dlgImport
                 Row("性別ID") = strID
             End If
 
+            '特別資格のチェック（OP 以外は個人のクラス名。取り込みでクラスIDに変える）
+            If Row("特別資格").ToString <> "" AndAlso Row("特別資格").ToString <> "OP" AndAlso GetValuefromSQL("SELECT クラスID FROM クラスマスタ WHERE 団体 = FALSE AND クラス = '" & _
+                                                                   EscapeSQL(Row("特別資格")) & "'") Is Nothing Then
+                ErrTable.Rows.Add((xTable.Rows.IndexOf(Row) + 1 + 1).ToString & "行目",
+                                  "特別資格が登録されていません。（" & Row("特別資格") & "）")
+            End If
+
             'データチェック　同じ選手が登録されていないか（性別・生年月日の誤りは上で記録済み。空のままでは SQL にならない）
             strID = If(Row("性別ID") Is DBNull.Value OrElse Row("生年月日") Is DBNull.Value, "", CStr(GetValuefromSQL("SELECT 選手ID FROM 選手マスタ WHERE 氏名 = '" & EscapeSQL(Row("氏名")) & _
                 "' AND ﾌﾘｶﾞﾅ = '" & EscapeSQL(Row("ﾌﾘｶﾞﾅ")) & "' AND 生年月日 = #" & _
@@ -583,7 +590,7 @@ Public Class dlgImport
             If GetValuefromSQL("SELECT 選手ID FROM 選手マスタ WHERE 氏名 = '" & EscapeSQL(Row("氏名")) & _
                 "' AND ﾌﾘｶﾞﾅ = '" & EscapeSQL(Row("ﾌﾘｶﾞﾅ")) & "' AND 生年月日 = #" & _
                 Row("生年月日").ToString & "# AND 性別ID = " & Row("性別ID").ToString & " AND 所属ID = " & _
-                Row("所属ID").ToString) = "" Then
+                Row("所属ID").ToString) Is Nothing Then
                 Dim strGrade As String = "NULL"
                 If Row("学年ID").ToString <> "" Then strGrade = Row("学年ID").ToString
                 Dim strClass As String = "NULL"
@@ -805,9 +812,10 @@ Public Class dlgImport
                 If IsInteger(xTable.Columns(ColumnIndex).ColumnName) = False Then Continue For
                 If Row(xTable.Columns(ColumnIndex).ColumnName) Is DBNull.Value Then Continue For
 
+                ' The legs belong to the team row added just above in the same transaction (two teams of a
+                ' club may share an event and a time).
                 TempSQL = "INSERT INTO 団体オーダーDB (記録ID, 順序, 選手ID) SELECT 記録ID, " & xTable.Columns(ColumnIndex).ColumnName & " AS 順序, "
-                TempSQL &= Row(xTable.Columns(ColumnIndex).ColumnName) & " AS 選手ID FROM 記録DB WHERE 選手ID = " & Row("所属ID") & " AND 競技ID = " & _
-                    Row("競技ID") & " AND 距離 = " & strDistance & " AND エントリー = " & strEntry
+                TempSQL &= Row(xTable.Columns(ColumnIndex).ColumnName) & " AS 選手ID FROM 記録DB WHERE 記録ID = (SELECT MAX(記録ID) FROM 記録DB)"
                 alstrSQL.Add(TempSQL)
             Next
 

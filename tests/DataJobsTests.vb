@@ -211,6 +211,40 @@ Public Class DataJobsTests
         main.Close()
     End Sub
 
+    ''' <summary>大会にいる選手の新しい種目のエントリーは、選手を増やさずにエントリーだけ入る</summary>
+    <Fact>
+    Public Sub Import_SwimmerAlreadyInTheMeet_GetsTheNewEntry()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Import(0, "所属,氏名,ﾌﾘｶﾞﾅ,生年月日,性別,平泳ぎ50m" & vbCrLf & "さくらSC,山田 花子,ﾔﾏﾀﾞ ﾊﾅｺ,2016/05/10,女子,0:45.00" & vbCrLf)
+        Assert.Equal(1, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 選手マスタ WHERE 氏名 = '山田 花子'")))
+        Assert.Equal(45.0, CDbl(GetValuefromSQL("SELECT R.エントリー FROM 記録DB R INNER JOIN 競技DB E ON E.競技ID = R.競技ID WHERE E.種目ID = 13 AND R.選手ID = 1")))
+        main.Close()
+    End Sub
+
+    ''' <summary>特別資格がクラスにも OP にもない行は、エラーの一覧に出て何も入らない</summary>
+    <Fact>
+    Public Sub Import_UnknownSpecialQualification_IsListed()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        Dim errors As New List(Of String)
+        Import(0, "所属,氏名,ﾌﾘｶﾞﾅ,生年月日,性別,特別資格,自由形50m" & vbCrLf & "さくらSC,試験 花子,ｼｹﾝ ﾊﾅｺ,2016/04/02,女子,一般クラス,0:40.10" & vbCrLf, ReadErrors(errors))
+        Assert.Equal({"2行目 特別資格が登録されていません。（一般クラス）"}, errors)
+        Assert.Equal(0, CInt(GetValuefromSQL("SELECT COUNT(*) FROM 選手マスタ WHERE 氏名 = '試験 花子'")))
+        main.Close()
+    End Sub
+
+    ''' <summary>同じ所属の二つのチームが同じ競技・同じエントリータイムでも、泳者はそれぞれのチームに入る</summary>
+    <Fact>
+    Public Sub Import_TwoRelayTeamsWithTheSameTime_KeepTheirOwnSwimmers()
+        Dim main As Swimmy.frmMain = OpenSampleInMain()
+        UpdateDatabase(New List(Of String) From {"DELETE FROM 団体オーダーDB WHERE 記録ID = 33", "DELETE FROM 記録DB WHERE 記録ID = 33"})
+        Import(0, "所属,競技,エントリー,備考,第1泳者,第2泳者,第1泳者VIEW,第2泳者VIEW" & vbCrLf &
+                  "みなとスイミング,ﾘﾚｰ200m 女子 13歳以上 タイム決勝,2:30.00,A,田中 さくら_ﾀﾅｶ ｻｸﾗ_2010/06/30_女子,伊藤 結衣_ｲﾄｳ ﾕｲ_2009/09/12_女子,田中 さくら,伊藤 結衣" & vbCrLf &
+                  "みなとスイミング,ﾘﾚｰ200m 女子 13歳以上 タイム決勝,2:30.00,B,松本 彩_ﾏﾂﾓﾄ ｱﾔ_2011/04/20_女子,井上 七海_ｲﾉｳｴ ﾅﾅﾐ_2010/01/25_女子,松本 彩,井上 七海" & vbCrLf)
+        Dim legs As String() = GetTableFromSQL("SELECT R.備考, COUNT(*) FROM 記録DB R INNER JOIN 団体オーダーDB O ON O.記録ID = R.記録ID WHERE R.選手ID = 2 AND R.競技ID = 40 GROUP BY R.備考 ORDER BY R.備考").Rows.Cast(Of DataRow).Select(Function(r) String.Join(",", r.ItemArray)).ToArray()
+        Assert.Equal({"A,2", "B,2"}, legs)
+        main.Close()
+    End Sub
+
     <Fact>
     Public Sub Import_WithABadRow_ListsItAndImportsNothing()
         Dim main As Swimmy.frmMain = OpenSampleInMain()
