@@ -428,8 +428,8 @@ Public Class dlgImport
             End If
 
             '特別資格のチェック（OP 以外は個人のクラス名。取り込みでクラスIDに変える）
-            If Row("特別資格").ToString <> "" AndAlso Row("特別資格").ToString <> "OP" AndAlso GetValuefromSQL("SELECT クラスID FROM クラスマスタ WHERE 団体 = FALSE AND クラス = '" & _
-                                                                   EscapeSQL(Row("特別資格")) & "'") Is Nothing Then
+            If Row("特別資格").ToString <> "" AndAlso Row("特別資格").ToString <> "OP" AndAlso _
+                GetValuefromSQL("SELECT クラスID FROM クラスマスタ WHERE 団体 = FALSE AND クラス = '" & EscapeSQL(Row("特別資格")) & "'") Is Nothing Then
                 ErrTable.Rows.Add((xTable.Rows.IndexOf(Row) + 1 + 1).ToString & "行目",
                                   "特別資格が登録されていません。（" & Row("特別資格") & "）")
             End If
